@@ -1,0 +1,51 @@
+Partial Class xFEM100011
+    Inherits DevExpress.XtraBars.Ribbon.RibbonForm
+
+    Friend WithEvents RibbonControl As DevExpress.XtraBars.Ribbon.RibbonControl
+    Friend WithEvents RibbonPage1 As DevExpress.XtraBars.Ribbon.RibbonPage
+    Friend WithEvents RibbonPageGroup1 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents RibbonStatusBar As DevExpress.XtraBars.Ribbon.RibbonStatusBar
+    Friend WithEvents DefaultLookAndFeel1 As DevExpress.LookAndFeel.DefaultLookAndFeel
+    Friend WithEvents RibbonPage2 As DevExpress.XtraBars.Ribbon.RibbonPage
+    Friend WithEvents RibbonPageGroup2 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents RibbonPageGroup3 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents LargeImage As DevExpress.Utils.ImageCollection
+    Friend WithEvents rbbtnNueva As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents rbbtnPendienteEmitir As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents rbbtnPendienteEnvio As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents rbbtnEmitidas As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents rbbtnCanceladas As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents RibbonPageGroup4 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents rbbtnSatFile As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents rbbtnClientes As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents RibbonPage3 As DevExpress.XtraBars.Ribbon.RibbonPage
+    Friend WithEvents RibbonPageGroup5 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents rbbtnProductos As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents rbbtnEmpresa As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents rbbtnOperaciones As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents rbbtnSucursales As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents rbbtnCertificados As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents rbbtnFolios As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents rbbtnPlantillaCorreo As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents rbbtnFormatoImpresion As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents RibbonPageGroup6 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents rbbtnSalir1 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents rbbtnSalir2 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents RibbonPageGroup7 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents rbbtnSalir As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents RibbonPageGroup8 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents blblForma As DevExpress.XtraBars.BarStaticItem
+    Friend WithEvents blblVersion As DevExpress.XtraBars.BarStaticItem
+    Friend WithEvents SmallImageStatus As DevExpress.Utils.ImageCollection
+    Friend WithEvents blblUsuario As DevExpress.XtraBars.BarStaticItem
+    Friend WithEvents blblProyecto As DevExpress.XtraBars.BarStaticItem
+    Friend WithEvents ProcessesRibbonPage As DevExpress.XtraBars.Ribbon.RibbonPage
+    Friend WithEvents SendCFD2CustomerBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents ProcessesRibbonPageGroup As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents DeliveryBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents BarSubItem1 As DevExpress.XtraBars.BarSubItem
+    Friend WithEvents PopupMenu1 As DevExpress.XtraBars.PopupMenu
+    Friend WithEvents AddendasBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents IVADetBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents ConfigurationProcessRibbonPageGroup As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+End Class

@@ -1,0 +1,24 @@
+Partial Class xFEM100011
+    Inherits DevExpress.XtraBars.Ribbon.RibbonForm
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    'Form reemplaza a Dispose para limpiar la lista de componentes.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Requerido por el Diseñador de Windows Forms
+    Private components As System.ComponentModel.IContainer
+
+    Private bEnableEvents As Boolean = True
+    Private Operation As String = String.Empty
+    Private Series As String = String.Empty
+
+End Class

@@ -1,0 +1,3 @@
+Imports LORVAVEX.MINETRA.Satelites.ReciboNETCore.EntityLayer
+Namespace BusinessLayer
+End Namespace

@@ -1,0 +1,4 @@
+Imports LORVAVEX.RalriRa
+Imports LORVAVEX.MINETRA.Satelites.ReciboNETCore.EntityLayer
+Namespace BusinessLayer
+End Namespace
