@@ -1,0 +1,8 @@
+using System.Reflection;
+using System.Runtime.InteropServices;
+
+[assembly: AssemblyTitle("LORVAVEX.MINETRA.Satelites.AuditaNET")]
+[assembly: AssemblyProduct("LORVAVEX.MINETRA.Satelites.AuditaNET")]
+[assembly: ComVisible(false)]
+[assembly: AssemblyVersion("1.0.0.0")]
+[assembly: AssemblyFileVersion("1.0.0.0")]
