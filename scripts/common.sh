@@ -5,10 +5,19 @@ ROOT=$(cd "$(dirname "${BASH_SOURCE[0]}")/.." && pwd)
 RUN="$ROOT/run"            # state of this machine's services (logs, data, settings); not tracked
 export MONO_IOMAP=all
 
+# SQL Server stand-in (stubs/SqlServer) on this machine, over a private MariaDB; database names the settings use.
+SQL_PORT=${SQL_PORT:-14330}
+DB_SYSTEM=${DB_SYSTEM:-dbSistema}      # system / "book" database (SystemConnectionString)
+DB_ESTUDER=${DB_ESTUDER:-dbEstuder}    # users database (EstuderConnectionString)
+DB_PASS=${DB_PASS:-dbPassword}         # password database (PassConnectionString)
+SQL_USER=lorvavex SQL_PASSWORD=lorvavex
+SQL_ENV="$RUN/sqlserver.env"           # the values above and the connection strings, for the settings and the tests
+
 need_packages() {
   local missing=()
   command -v mono >/dev/null || missing+=(mono-devel)
   command -v xvfb-run >/dev/null || missing+=(xvfb xauth)
+  command -v mariadbd >/dev/null || missing+=(mariadb-server)
   if [ ${#missing[@]} -gt 0 ]; then
     apt-get update -qq
     DEBIAN_FRONTEND=noninteractive apt-get install -y -qq "${missing[@]}" >/dev/null
@@ -20,10 +29,80 @@ build() {
   dotnet build LORVAVEX.sln -nologo -v:q -clp:NoSummary
 }
 
-start_services() {
-  mkdir -p "$RUN"
+# MariaDB's socket (kept short: a Unix socket path has a length limit)
+mariadb_socket() {
+  local s="$RUN/mariadb.sock"
+  [ ${#s} -le 100 ] || s="/tmp/lorvavex-$(echo "$RUN" | md5sum | cut -c1-8).sock"
+  echo "$s"
 }
 
+start_mariadb() {
+  local data="$RUN/mariadb" sock; sock=$(mariadb_socket)
+  if [ ! -d "$data/mysql" ]; then
+    mariadb-install-db --no-defaults --datadir="$data" --user=root --auth-root-authentication-method=normal \
+      --skip-test-db >"$RUN/mariadb-install.log" 2>&1
+  fi
+  mariadbd --no-defaults --datadir="$data" --socket="$sock" --skip-networking --user=root \
+    --pid-file="$RUN/mariadb.pid" --log-error="$RUN/mariadb.log" --lower-case-table-names=1 \
+    --character-set-server=utf8mb4 --collation-server=utf8mb4_general_ci --transaction-isolation=READ-COMMITTED \
+    --sql-mode=NO_BACKSLASH_ESCAPES,NO_ENGINE_SUBSTITUTION --innodb-strict-mode=0 --max-allowed-packet=256M &
+  echo $! >"$RUN/mariadb.pid"
+  for _ in $(seq 1 120); do
+    mariadb-admin --no-defaults --socket="$sock" -uroot ping >/dev/null 2>&1 && return 0
+    sleep 0.5
+  done
+  echo "MariaDB did not start; see $RUN/mariadb.log" >&2; return 1
+}
+
+STANDIN="$ROOT/stubs/SqlServer/bin/Debug/net10.0/SqlServerStandIn.dll"
+
+# database/<key>/*.sql into fresh databases: key system -> $DB_SYSTEM, estuder -> $DB_ESTUDER, pass -> $DB_PASS,
+# any other folder -> $DB_<KEY> or the folder's own name. Files run in name order, batches split at GO lines.
+load_databases() {
+  local sock key var db files; sock=$(mariadb_socket)
+  local keys=(system estuder pass)
+  for d in "$ROOT"/database/*/; do [ -d "$d" ] && keys+=("$(basename "$d")"); done
+  for key in $(printf '%s\n' "${keys[@]}" | awk '!seen[$0]++'); do
+    var="DB_${key^^}"; db=${!var:-$key}
+    files=(); for f in "$ROOT/database/$key"/*.sql; do [ -f "$f" ] && files+=("$f"); done
+    dotnet "$STANDIN" load "$sock" "$db" "${files[@]}"
+  done
+}
+
+write_sql_env() {
+  local cs="Data Source=127.0.0.1,$SQL_PORT;User ID=$SQL_USER;Password=$SQL_PASSWORD;Initial Catalog="
+  {
+    echo "SQL_PORT=$SQL_PORT"
+    echo "DB_SYSTEM=$DB_SYSTEM"; echo "DB_ESTUDER=$DB_ESTUDER"; echo "DB_PASS=$DB_PASS"
+    echo "SQL_SYSTEM_CONNECTION='$cs$DB_SYSTEM'"
+    echo "SQL_ESTUDER_CONNECTION='$cs$DB_ESTUDER'"
+    echo "SQL_PASS_CONNECTION='$cs$DB_PASS'"
+  } >"$SQL_ENV"
+}
+
+start_services() {
+  mkdir -p "$RUN"
+  stop_services
+  start_mariadb
+  load_databases
+  dotnet "$STANDIN" serve "$SQL_PORT" "$(mariadb_socket)" >"$RUN/sqlserver.log" 2>&1 &
+  echo $! >"$RUN/sqlserver.pid"
+  for _ in $(seq 1 100); do
+    (exec 3<>"/dev/tcp/127.0.0.1/$SQL_PORT") 2>/dev/null && break
+    sleep 0.2
+  done
+  write_sql_env
+  set -a; source "$SQL_ENV"; set +a
+}
+
+# Ends what start_services started (by the ids it wrote), waiting for each to go.
 stop_services() {
-  :
+  local f pid
+  for f in "$RUN/sqlserver.pid" "$RUN/mariadb.pid"; do
+    [ -f "$f" ] || continue
+    pid=$(cat "$f"); rm -f "$f"
+    grep -qa -e mariadbd -e SqlServerStandIn "/proc/$pid/cmdline" 2>/dev/null || continue
+    kill "$pid" 2>/dev/null || continue
+    for _ in $(seq 1 100); do kill -0 "$pid" 2>/dev/null || break; sleep 0.2; done
+  done
 }
