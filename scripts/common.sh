@@ -45,7 +45,8 @@ start_mariadb() {
   mariadbd --no-defaults --datadir="$data" --socket="$sock" --skip-networking --user=root \
     --pid-file="$RUN/mariadb.pid" --log-error="$RUN/mariadb.log" --lower-case-table-names=1 \
     --character-set-server=utf8mb4 --collation-server=utf8mb4_general_ci --transaction-isolation=READ-COMMITTED \
-    --sql-mode=NO_BACKSLASH_ESCAPES,NO_ENGINE_SUBSTITUTION --innodb-strict-mode=0 --max-allowed-packet=256M &
+    --sql-mode=NO_BACKSLASH_ESCAPES,NO_ENGINE_SUBSTITUTION --innodb-strict-mode=0 --max-allowed-packet=256M \
+    >>"$RUN/mariadb.log" 2>&1 &
   echo $! >"$RUN/mariadb.pid"
   for _ in $(seq 1 120); do
     mariadb-admin --no-defaults --socket="$sock" -uroot ping >/dev/null 2>&1 && return 0

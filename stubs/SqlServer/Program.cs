@@ -27,7 +27,7 @@ namespace SqlServerStandIn
             if (args.Length < 2) { Console.Error.WriteLine("usage: serve <port> <mariadb-socket> | load <mariadb-socket> <database> <file.sql>..."); return 2; }
             string socket = args[0] == "serve" ? args[2] : args[1];
             Session.MySqlBase = $"Server={socket};Protocol=Unix;User ID=root;AllowUserVariables=True;IgnoreCommandTransaction=True;" +
-                                "ConvertZeroDateTime=True;Pooling=True;CharacterSet=utf8mb4;DefaultCommandTimeout=0";
+                                "ConvertZeroDateTime=True;NoBackslashEscapes=True;Pooling=True;CharacterSet=utf8mb4;DefaultCommandTimeout=0";
             Setup();
             if (args[0] == "serve") { Listener.Serve(int.Parse(args[1])); return 0; }
             return Load(args[2], args[3..]);

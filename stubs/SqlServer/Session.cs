@@ -276,7 +276,11 @@ namespace SqlServerStandIn
                 var stmts = Parser.ParseAll(TSql.Lex(sql));
                 if (stmts.Count > 0 && stmts[0].Kind == "ROUTINE") { CreateRoutine(stmts[0].Toks, sql); Out.Done(0, 0, 0); return true; }
                 varString.Clear();
-                foreach (var s in stmts) Exec(s);
+                // SqlClient sends SET FMTONLY/NO_BROWSETABLE ON in a batch of its own before a schema-only RPC and no
+                // reset after it: those options last until the end of the next request
+                bool optionsOnly = stmts.All(x => x.Kind == "SETOPT");
+                try { foreach (var s in stmts) Exec(s); }
+                finally { if (!optionsOnly) fmtOnly = browse = false; }
                 return true;
             }
             catch (ReturnSignal) { return true; }
@@ -334,6 +338,7 @@ namespace SqlServerStandIn
             catch (TSqlError e) { Report(e); }
             catch (MySqlException e) { Report(Map(e)); }
             catch (Exception e) { Report(new TSqlError(50000, e.Message)); Program.Log(e.ToString()); }
+            fmtOnly = browse = false;
             Out.ProcDepth--;
             Out.ReturnStatus(status);
             foreach (var o in outputs) Out.ReturnValue(o.ord, o.p.Name, o.p.Type, o.v);
@@ -510,6 +515,7 @@ namespace SqlServerStandIn
         {
             if (t.Count == 0) return;
             string opt = t[0].U; bool on = t.Count > 1 && t[t.Count - 1].Is("ON");
+            Program.Trace("SET " + TSql.Emit(t));
             switch (opt)
             {
                 case "NOCOUNT": noCount = on; break;

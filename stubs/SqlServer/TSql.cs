@@ -16,6 +16,7 @@ namespace SqlServerStandIn
     sealed class Tok
     {
         public TT T; public string S;
+        public bool Done;              // already translated (CONCAT made from +)
         public Tok(TT t, string s) { T = t; S = s; }
         public bool Is(string w) => T == TT.Word && string.Equals(S, w, StringComparison.OrdinalIgnoreCase);
         public bool IsOp(string o) => T == TT.Op && S == o;
@@ -528,7 +529,7 @@ namespace SqlServerStandIn
                 bool concat = parts.Count > 1 && parts.All(p => p.op == null || p.op == "+") && parts.Any(p => IsStringOperand(t, p.a, p.b, ctx));
                 if (concat)
                 {
-                    r.Add(Tok.W("CONCAT")); r.Add(Tok.O("("));
+                    r.Add(new Tok(TT.Word, "CONCAT") { Done = true }); r.Add(Tok.O("("));
                     for (int p = 0; p < parts.Count; p++)
                     {
                         if (p > 0) r.Add(Tok.O(","));
@@ -611,7 +612,7 @@ namespace SqlServerStandIn
                     continue;
                 }
                 if (k.Is("CURRENT_TIMESTAMP") && !(i + 1 < t.Count && t[i + 1].IsOp("("))) { r.AddRange(Raw("NOW(3)")); continue; }
-                if (!(k.T == TT.Word && i + 1 < t.Count && t[i + 1].IsOp("(")) || (i > 0 && t[i - 1].IsOp(".") && !(i > 1 && t[i - 2].Is("tsql"))))
+                if (!(k.T == TT.Word && i + 1 < t.Count && t[i + 1].IsOp("(")) || k.Done || (i > 0 && t[i - 1].IsOp(".") && !(i > 1 && t[i - 2].Is("tsql"))))
                 { r.Add(k); continue; }
                 var args = Args(t, i + 1, out int close);
                 List<Tok> A(int n) => n < args.Count ? Functions(args[n], ctx) : new List<Tok>();
