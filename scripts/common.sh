@@ -4,6 +4,7 @@ set -euo pipefail
 ROOT=$(cd "$(dirname "${BASH_SOURCE[0]}")/.." && pwd)
 RUN="$ROOT/run"            # state of this machine's services (logs, data, settings); not tracked
 export MONO_IOMAP=all
+export PATH="$PATH:/usr/sbin:/sbin"     # mariadbd
 
 # SQL Server stand-in (stubs/SqlServer) on this machine, over a private MariaDB; database names the settings use.
 SQL_PORT=${SQL_PORT:-14330}

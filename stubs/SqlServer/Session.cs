@@ -188,7 +188,7 @@ namespace SqlServerStandIn
     sealed class Proc
     {
         public string Name;
-        public List<(string name, bool isString, List<Tok> deflt, bool output)> Params = new List<(string, bool, List<Tok>, bool)>();
+        public List<(string name, string type, bool isString, List<Tok> deflt, bool output)> Params = new List<(string, string, bool, List<Tok>, bool)>();
         public List<Stmt> Body;
         public HashSet<string> Vars = new HashSet<string>(StringComparer.OrdinalIgnoreCase);
     }
@@ -208,6 +208,7 @@ namespace SqlServerStandIn
         bool noCount, fmtOnly, browse;
         byte[] tranId = new byte[8];
         readonly Dictionary<string, bool> varString = new Dictionary<string, bool>(StringComparer.OrdinalIgnoreCase);
+        readonly Dictionary<string, string> varType = new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase);
 
         public Session(string database)
         {
@@ -225,6 +226,9 @@ namespace SqlServerStandIn
         public string LastError => lastError;
         public int LastErrorNumber => lastErrorNumber;
         public bool IsStringVariable(string name) => varString.TryGetValue(name, out bool s) && s;
+        public string VariableType(string name) => varType.TryGetValue(name, out string t) ? t : null;
+        void Declared(string name, string type, bool isString) { varString[name] = isString; varType[name] = type?.ToLowerInvariant(); }
+        static string RpcType(ColType c) => c.Kind switch { Kind.Int or Kind.SmallInt or Kind.TinyInt => "int", Kind.Bit => "bit", _ => null };
         public bool IsStringColumn(string name)
         {
             string db = conn.Database.ToLowerInvariant();
@@ -275,7 +279,7 @@ namespace SqlServerStandIn
             {
                 var stmts = Parser.ParseAll(TSql.Lex(sql));
                 if (stmts.Count > 0 && stmts[0].Kind == "ROUTINE") { CreateRoutine(stmts[0].Toks, sql); Out.Done(0, 0, 0); return true; }
-                varString.Clear();
+                varString.Clear(); varType.Clear();
                 // SqlClient sends SET FMTONLY/NO_BROWSETABLE ON in a batch of its own before a schema-only RPC and no
                 // reset after it: those options last until the end of the next request
                 bool optionsOnly = stmts.All(x => x.Kind == "SETOPT");
@@ -311,12 +315,12 @@ namespace SqlServerStandIn
             var outputs = new List<(int ord, RpcParam p, object v)>();
             try
             {
-                varString.Clear();
+                varString.Clear(); varType.Clear();
                 if (proc.Equals("sp_executesql", StringComparison.OrdinalIgnoreCase))
                 {
                     string stmt = Convert.ToString(pars.Count > 0 ? pars[0].Value : "");
                     var binds = pars.Skip(2).ToList();
-                    foreach (var b in binds) varString[b.Name] = b.Type.IsString;
+                    foreach (var b in binds) Declared(b.Name, RpcType(b.Type), b.Type.IsString);
                     SetVars(binds.Select(b => (b.Name, b.Value)).ToList());
                     var stmts = Parser.ParseAll(TSql.Lex(stmt));
                     try { foreach (var s in stmts) Exec(s); } catch (ReturnSignal) { }
@@ -490,8 +494,9 @@ namespace SqlServerStandIn
                 if (item.Count < 2 || item[0].T != TT.Var) throw new TSqlError(50000, "DECLARE form not supported by the stand-in: " + TSql.Emit(item));
                 int i = 1; if (item[i].Is("AS")) i++;
                 if (item[i].Is("TABLE") || item[i].Is("CURSOR")) throw new TSqlError(50000, "table variables and cursors are not supported by the stand-in");
+                string tn = item[i].S;
                 TSql.ColumnType(item, ref i, out bool isString, out _);
-                varString[item[0].S] = isString;
+                Declared(item[0].S, tn, isString);
                 var init = i < item.Count && item[i].IsOp("=") ? item.GetRange(i + 1, item.Count - i - 1) : new List<Tok> { Tok.W("NULL") };
                 Run("SET " + item[0].S + " = " + TSql.Emit(TSql.Translate(init, this)));
             }
@@ -580,13 +585,14 @@ namespace SqlServerStandIn
             var saveNames = proc.Vars.ToList();
             var saved = saveNames.Count > 0 ? Eval(saveNames.Select(n => new List<Tok> { new Tok(TT.Var, n) }).ToList()) : new object[0];
             var savedTypes = new Dictionary<string, bool>(varString, StringComparer.OrdinalIgnoreCase);
+            var savedKinds = new Dictionary<string, string>(varType, StringComparer.OrdinalIgnoreCase);
             var binds = new List<(string, object)>();
             var setExprs = new List<(string, List<Tok>)>();
-            varString.Clear();
+            varString.Clear(); varType.Clear();
             int pos = 0;
             foreach (var pr in proc.Params)
             {
-                varString[pr.name] = pr.isString;
+                Declared(pr.name, pr.type, pr.isString);
                 var a = args.FirstOrDefault(x => x.Name != null && x.Name.Equals(pr.name, StringComparison.OrdinalIgnoreCase));
                 if (a == null && pos < args.Count && args[pos].Name == null) a = args[pos];
                 pos++;
@@ -611,6 +617,7 @@ namespace SqlServerStandIn
             }
             SetVars(saveNames.Select((n, k) => (n, saved[k])).ToList());
             varString.Clear(); foreach (var kv in savedTypes) varString[kv.Key] = kv.Value;
+            varType.Clear(); foreach (var kv in savedKinds) varType[kv.Key] = kv.Value;
             return (status, outs, proc.Params.Select(p => p.name).ToList());
         }
 
@@ -644,11 +651,12 @@ namespace SqlServerStandIn
             {
                 if (item.Count == 0) continue;
                 int k = 1; if (item[k].Is("AS")) k++;
+                string tn = item[k].S;
                 TSql.ColumnType(item, ref k, out bool isString, out _);
                 List<Tok> deflt = null; bool output = false;
                 if (k < item.Count && item[k].IsOp("=")) { k++; int st = k; while (k < item.Count && !item[k].Is("OUTPUT") && !item[k].Is("OUT") && !item[k].Is("READONLY")) k++; deflt = item.GetRange(st, k - st); }
                 if (k < item.Count && (item[k].Is("OUTPUT") || item[k].Is("OUT"))) output = true;
-                proc.Params.Add((item[0].S, isString, deflt, output));
+                proc.Params.Add((item[0].S, tn.ToLowerInvariant(), isString, deflt, output));
             }
             proc.Body = Parser.ParseAll(t.GetRange(asAt + 1, t.Count - asAt - 1));
             foreach (var x in t) if (x.T == TT.Var) proc.Vars.Add(x.S);
@@ -700,8 +708,9 @@ namespace SqlServerStandIn
             {
                 if (p.Count == 0) continue;
                 int k = 1; if (p[k].Is("AS")) k++;
+                string tn = p[k].S;
                 var mt = TSql.ColumnType(p, ref k, out bool isStr, out _);
-                varString[p[0].S] = isStr;
+                Declared(p[0].S, tn, isStr);
                 string pn = "p_" + p[0].S.TrimStart('@');
                 psig.Add("`" + pn + "` " + TSql.Emit(mt));
                 prologue.Append("SET " + p[0].S + " = `" + pn + "`; ");
@@ -735,8 +744,9 @@ namespace SqlServerStandIn
                     foreach (var item in SplitTop(s.Toks))
                     {
                         int i = 1; if (item[i].Is("AS")) i++;
+                        string tn = item[i].S;
                         TSql.ColumnType(item, ref i, out bool isString, out _);
-                        varString[item[0].S] = isString;
+                        Declared(item[0].S, tn, isString);
                         var init = i < item.Count && item[i].IsOp("=") ? item.GetRange(i + 1, item.Count - i - 1) : new List<Tok> { Tok.W("NULL") };
                         sb.Append("SET ").Append(item[0].S).Append(" = ").Append(X(init)).Append("; ");
                     }
@@ -910,7 +920,7 @@ namespace SqlServerStandIn
         {
             // an expression without alias has no name on SQL Server
             string name = c.ColumnName ?? "";
-            if (string.IsNullOrEmpty(c.BaseColumnName) && (name.Contains('(') || name.Length > 0 && (char.IsDigit(name[0]) || name[0] == '-'))) name = "";
+            if (string.IsNullOrEmpty(c.BaseTableName) && (name.Contains('(') || name.Length > 0 && (char.IsDigit(name[0]) || name[0] == '-'))) name = "";
             var ct = new ColType { Name = name, Nullable = c.AllowDBNull != false, Identity = c.IsAutoIncrement == true, Key = c.IsKey == true,
                                    BaseTable = string.IsNullOrEmpty(c.BaseTableName) ? null : c.BaseTableName, BaseColumn = c.BaseColumnName };
             ct.Updatable = ct.BaseTable != null && !ct.Identity;

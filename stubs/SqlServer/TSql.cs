@@ -40,6 +40,8 @@ namespace SqlServerStandIn
         /// <summary>True when a column of that name holds text in some table of the current database.</summary>
         bool IsStringColumn(string name);
         bool IsStringVariable(string name);
+        /// <summary>Declared T-SQL type of a variable (int, bit, varchar...), or null.</summary>
+        string VariableType(string name);
     }
 
     static class TSql
@@ -611,6 +613,13 @@ namespace SqlServerStandIn
                     }
                     continue;
                 }
+                if (k.T == TT.Var)
+                {
+                    // int and bit variables keep their type in results (MariaDB variables are BIGINT)
+                    string vt = ctx.VariableType(k.S);
+                    if (vt == "int" || vt == "smallint" || vt == "tinyint") { r.AddRange(Call("tsql.to_int", L(k))); continue; }
+                    if (vt == "bit") { r.AddRange(Call("tsql.to_bit", L(k))); continue; }
+                }
                 if (k.Is("CURRENT_TIMESTAMP") && !(i + 1 < t.Count && t[i + 1].IsOp("("))) { r.AddRange(Raw("NOW(3)")); continue; }
                 if (!(k.T == TT.Word && i + 1 < t.Count && t[i + 1].IsOp("(")) || k.Done || (i > 0 && t[i - 1].IsOp(".") && !(i > 1 && t[i - 2].Is("tsql"))))
                 { r.Add(k); continue; }
@@ -822,7 +831,9 @@ namespace SqlServerStandIn
                 if (k.Is("DEFAULT"))
                 {
                     int e = i + 1;
-                    if (e < it.Count && it[e].IsOp("(")) e = Close(it, e) + 1; else e++;
+                    if (e < it.Count && (it[e].IsOp("-") || it[e].IsOp("+"))) e++;
+                    if (e < it.Count && it[e].IsOp("(")) e = Close(it, e) + 1;
+                    else { e++; if (e < it.Count && it[e].IsOp("(") && it[e - 1].T == TT.Word) e = Close(it, e) + 1; }
                     r.Add(k);
                     var expr = Translate(it.GetRange(i + 1, e - i - 1), ctx);
                     if (!(expr.Count > 0 && expr[0].IsOp("("))) expr = Paren(expr);
