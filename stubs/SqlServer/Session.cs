@@ -2,10 +2,11 @@
 // and run here: control flow (IF/ELSE, WHILE, BEGIN/END, TRY/CATCH, RETURN), DECLARE/SET of @variables (kept as
 // MariaDB user variables of the same name), EXEC of stored procedures, transactions, and every other statement
 // translated by TSql and sent to MariaDB, its results going back as TDS result sets.
-// Stored procedures and triggers-free T-SQL: CREATE PROCEDURE keeps the T-SQL text in tsql.routines (per database);
+// Stored procedures: CREATE PROCEDURE keeps the T-SQL text in tsql.routines (per database);
 // EXEC and RPC calls bind the parameters as @variables (the caller's variables are saved and restored around the
 // call) and run the body here, statement by statement. CREATE FUNCTION (scalar) becomes a MariaDB stored function
 // whose body is the translated T-SQL (IF/WHILE/SET/DECLARE/RETURN), parameters again seen as @variables.
+// CREATE TRIGGER is recorded but never fires; cursors and table variables are refused.
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -57,7 +58,7 @@ namespace SqlServerStandIn
         {
             var r = new List<Tok>(); int d = 0, cs = 0;
             string first = condition ? "" : (Peek()?.U ?? "");
-            bool seenSet = false, seenRows = false, asSeen = false;
+            bool seenSet = false, seenRows = false;
             while (!End)
             {
                 var k = t[p];
@@ -81,10 +82,8 @@ namespace SqlServerStandIn
                     if (!cont) break;
                 }
                 if (d == 0 && k.Is("VALUES")) seenRows = true;
-                if (k.Is("AS")) asSeen = true;
                 r.Add(k); p++;
             }
-            _ = asSeen;
             return r;
         }
 

@@ -399,8 +399,7 @@ namespace SqlServerStandIn
         public const string SysObjects =
             "(SELECT CRC32(CONCAT(TABLE_SCHEMA,'.',LOWER(TABLE_NAME))) AS object_id, TABLE_NAME AS name, CASE TABLE_TYPE WHEN 'VIEW' THEN 'V' ELSE 'U' END AS type " +
             "FROM information_schema.TABLES WHERE TABLE_SCHEMA = DATABASE() " +
-            "UNION ALL SELECT CRC32(CONCAT(db,'.',LOWER(name))), name, type FROM tsql.routines WHERE db = DATABASE() " +
-            "UNION ALL SELECT CRC32(CONCAT(ROUTINE_SCHEMA,'.',LOWER(ROUTINE_NAME))), ROUTINE_NAME, 'FN' FROM information_schema.ROUTINES WHERE ROUTINE_SCHEMA = DATABASE() AND ROUTINE_TYPE = 'FUNCTION')";
+            "UNION ALL SELECT CRC32(CONCAT(db,'.',LOWER(name))), name, type FROM tsql.routines WHERE db = DATABASE())";
 
         /// <summary>Bare object name of a T-SQL name such as N'[dbo].[x]' or 'db.dbo.x'.</summary>
         public static string ObjectName(string s)
