@@ -14,6 +14,11 @@ DB_PASS=${DB_PASS:-dbPassword}         # password database (PassConnectionString
 SQL_USER=lorvavex SQL_PASSWORD=lorvavex
 SQL_ENV="$RUN/sqlserver.env"           # the values above and the connection strings, for the settings and the tests
 
+# Licence web service stand-in (stubs/LicenseService, always refuses) and the program's settings for this machine.
+LICENSE_PORT=${LICENSE_PORT:-14331}
+PROGRAM_DIR="$ROOT/007_LORVAVEXMINETRASatelitesDalvatix/src/bin/Debug"
+export LORVAVEX_SETTINGS_DIR="$PROGRAM_DIR"    # where CLS_Config99("Lorvavex").Read() finds Lorvavex.config.xml
+
 need_packages() {
   local missing=()
   command -v mono >/dev/null || missing+=(mono-devel)
@@ -57,6 +62,7 @@ start_mariadb() {
 }
 
 STANDIN="$ROOT/stubs/SqlServer/bin/Debug/net10.0/SqlServerStandIn.dll"
+LICENSE_STANDIN="$ROOT/stubs/LicenseService/bin/Debug/net10.0/LicenseServiceStandIn.dll"
 
 # database/<key>/*.sql into fresh databases: key system -> $DB_SYSTEM, estuder -> $DB_ESTUDER, pass -> $DB_PASS,
 # any other folder -> $DB_<KEY> or the folder's own name. Files run in name order, batches split at GO lines.
@@ -95,15 +101,42 @@ start_services() {
   done
   write_sql_env
   set -a; source "$SQL_ENV"; set +a
+  dotnet "$LICENSE_STANDIN" "$LICENSE_PORT" >"$RUN/licenseservice.log" 2>&1 &
+  echo $! >"$RUN/licenseservice.pid"
+  for _ in $(seq 1 100); do
+    (exec 3<>"/dev/tcp/127.0.0.1/$LICENSE_PORT") 2>/dev/null && break
+    sleep 0.2
+  done
+  write_program_settings
+}
+
+# The program's settings for this machine: Lorvavex.config.xml (CLS_Config99) and the licence-service address in
+# eFacturas.exe.config (My.Settings), both in the program's folder.
+write_program_settings() {
+  local x="<Lorvavex>
+  <SystemConnectionString>$SQL_SYSTEM_CONNECTION</SystemConnectionString>
+  <EstuderConnectionString>$SQL_ESTUDER_CONNECTION</EstuderConnectionString>
+  <PassConnectionString>$SQL_PASS_CONNECTION</PassConnectionString>
+  <Server>127.0.0.1,$SQL_PORT</Server>
+  <Username>$SQL_USER</Username>
+  <Password>$SQL_PASSWORD</Password>
+  <DbSystem>$DB_SYSTEM</DbSystem>
+  <ProjectName>LORVAVEX</ProjectName>
+</Lorvavex>"
+  mkdir -p "$PROGRAM_DIR"
+  echo "$x" >"$PROGRAM_DIR/Lorvavex.config.xml"
+  [ -f "$PROGRAM_DIR/eFacturas.exe.config" ] && sed -i \
+    "s#<value>http://[^<]*</value>#<value>http://127.0.0.1:$LICENSE_PORT/Service.asmx</value>#" "$PROGRAM_DIR/eFacturas.exe.config"
+  return 0
 }
 
 # Ends what start_services started (by the ids it wrote), waiting for each to go.
 stop_services() {
   local f pid
-  for f in "$RUN/sqlserver.pid" "$RUN/mariadb.pid"; do
+  for f in "$RUN/licenseservice.pid" "$RUN/sqlserver.pid" "$RUN/mariadb.pid"; do
     [ -f "$f" ] || continue
     pid=$(cat "$f"); rm -f "$f"
-    grep -qa -e mariadbd -e SqlServerStandIn "/proc/$pid/cmdline" 2>/dev/null || continue
+    grep -qa -e mariadbd -e SqlServerStandIn -e LicenseServiceStandIn "/proc/$pid/cmdline" 2>/dev/null || continue
     kill "$pid" 2>/dev/null || continue
     for _ in $(seq 1 100); do kill -0 "$pid" 2>/dev/null || break; sleep 0.2; done
   done
