@@ -67,3 +67,13 @@ CREATE TABLE dbTAB_EST (
     Status int NOT NULL DEFAULT 1
 )
 GO
+CREATE TABLE dbFileAttach (
+    Id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    ProgramSec nvarchar(128) NOT NULL,
+    IdSec int NOT NULL,
+    AttachDate datetime NULL,
+    FileName nvarchar(255) NULL,
+    FileData varbinary(max) NULL,
+    ContentType nvarchar(100) NULL
+)
+GO

@@ -28,3 +28,45 @@ Namespace eBook.EntityObjects.DefaultBooks
     End Class
 
 End Namespace
+
+Namespace eBook.EntityObjects.DefaultBooks
+
+    ''' <summary>
+    ''' A supplier (book eSupplier).
+    ''' </summary>
+    Public Class CLS_SupplierInfo
+        Public Property Id As Integer
+        Public Property RFC As String = ""
+        Public Property NombreComercial As String = ""
+        Public Property RazonSocial As String = ""
+    End Class
+
+    ''' <summary>
+    ''' A client (book eClient).
+    ''' </summary>
+    Public Class CLS_ClientInfo
+        Public Property Id As Integer
+        Public Property RFC As String = ""
+        Public Property CveCtaContable As String = ""
+    End Class
+
+End Namespace
+
+Namespace eBook.EntityObjects.Dalvatix
+
+    ''' <summary>
+    ''' The general settings of the invoicing module: the CFD version it issues.
+    ''' </summary>
+    Public Class CLS_GeneralConfigInfo
+        Public Enum eCFDVersion
+            V2
+            V3_2_XML
+            VER_33
+            Standar
+        End Enum
+
+        Public Property Id As Integer
+        Public Property CFDVersion As eCFDVersion
+    End Class
+
+End Namespace
