@@ -8,6 +8,7 @@ Imports LORVAVEX.PROCNASA.DataAccess
 ''' The base library against the stand-ins, with the settings the test script writes for this
 ''' machine (Lorvavex.config.xml, read as the program reads it).
 ''' </summary>
+<Collection("GUI")>
 Public Class BaseLibraryTests
 
     Private Shared Sub ReadSettings()

@@ -111,7 +111,7 @@ Namespace eBook.Forms
                         ' All loading, filtering and CRUD calls below go through this object, so
                         ' it must exist before CreateGridStyle, LoadStaticFilters and
                         ' LoadDataSource.
-                        SubsetWinForms = New CLS_Subset() With {.FilterBar = FilterBar,
+                        SubsetWinForms = New Common.CLS_Subset() With {.FilterBar = FilterBar,
                                                                 .Subset = m_Subset,
                                                                 .SubsetGridView = SubSetGridView,
                                                                 .TempGridCheckMarksSelection = TempGridCheckMarksSelection,
@@ -288,7 +288,7 @@ Namespace eBook.Forms
                                                 ' Reads row 0 of the signer-users table, so every
                                                 ' group reached here must have at least one signer
                                                 ' row.
-                                                If dtUsuariosFirmantes(0).Item("Iniciales") = sIniciales And dtFirmas Is Nothing Then
+                                                If dtUsuariosFirmantes.Rows(0).Item("Iniciales") = sIniciales And dtFirmas Is Nothing Then
                                                     objEBGruposFirmantesInfo = objEBGruposFirmantesBAL.GetEntityObject(drGrupoFirmantes.Item("NUM_DOC"))
                                                     Exit For
                                                 End If
@@ -567,7 +567,7 @@ Namespace eBook.Forms
                     bEnableEvents = False
                     Cursor = Cursors.WaitCursor
                     SetProgramMessage("Exportando al archivo de Excel...")
-                    CLS_Excel.ExportAndOpenExcelFile(SubsetGridControl)
+                    Common.Classes.CLS_Excel.ExportAndOpenExcelFile(SubsetGridControl)
                 Catch ex As Exception
                     MessageBox.Show(String.Format("ExportExcelBarButtonItem_ItemClick: {0}", ex.Message))
                 Finally

@@ -32,7 +32,7 @@ Partial Public Class xEBC560012_old
             Dim Destinatarios As New List(Of String)
             Destinatarios.Add(E_mail)
 
-            Dim ConfiguracionCorreos As eBook.EntityObjects.InternalBooks.CLS_EmailTemplateInfo
+            Dim ConfiguracionCorreos As CoreFoundation.eBook.EntityObjects.InternalBooks.CLS_EmailTemplateInfo
 
             ConfiguracionCorreos = LORVAVEX.MINETRA.WinForms.Common.Classes.CLS_Email.GetOrEditEmailTemplateConfig(m_Subset.EmailTemplate)
             Using f As New xFrmMailTemplate
@@ -143,8 +143,8 @@ Partial Public Class xEBC560012_old
 
     Public Sub setDefaultHistorialFirmas()
         Try
-            Dim FirmantesBal As New eBook.BusinessLayer.InternalBooks.CLS_GruposFirmantesBAL
-            Dim FirmantesBalPasos As New eBook.BusinessLayer.InternalBooks.CLS_PasosFlujoDeTrabajoBAL
+            Dim FirmantesBal As New CoreFoundation.eBook.BusinessLayer.InternalBooks.CLS_GruposFirmantesBAL
+            Dim FirmantesBalPasos As New CoreFoundation.eBook.BusinessLayer.InternalBooks.CLS_PasosFlujoDeTrabajoBAL
             Dim IniciaFirmas As Object = PROCNASA.GLOBAL.gUsuario.Iniciales
 
             ' Only signature type 4 gets per-step date formats.
@@ -153,7 +153,7 @@ Partial Public Class xEBC560012_old
                 'Obtenemos la informacion de los pasos del flujo de trabajo
                 Dim PasosDt As DataTable = Nothing
 
-                If m_CicloFirmasInfo.TipodeCiclo = eBook.EntityObjects.InternalBooks.CLS_CicloDeFirmasInfo.eTipoDeCiclo.Pasos Then
+                If m_CicloFirmasInfo.TipodeCiclo = CoreFoundation.eBook.EntityObjects.InternalBooks.CLS_CicloDeFirmasInfo.eTipoDeCiclo.Pasos Then
                     PasosDt = FirmantesBalPasos.GetEntityObject_dt(m_CicloFirmasInfo.Id)
                 Else
                     PasosDt = FirmantesBal.GetEntityObjects(m_CicloFirmasInfo.Id)
@@ -190,17 +190,17 @@ Partial Public Class xEBC560012_old
 
     Public Function LoadAdditionalProcess() As Boolean
         Try
-            Dim ButtonInfo As New eBook.EntityObjects.InternalBooks.CLS_ButtonInfo
+            Dim ButtonInfo As New CoreFoundation.eBook.EntityObjects.InternalBooks.CLS_ButtonInfo
 
             With ButtonInfo
                 ' Buttons are looked up by program xEBC560000, section Procedimientos and the
                 ' current signer group.
-                .ProgramName = eBook.EntityObjects.InternalBooks.CLS_ButtonInfo.eProgramName.xEBC560000.ToString
-                .ProgramSectionName = eBook.EntityObjects.InternalBooks.CLS_ButtonInfo.eSectionProgramName.Procedimientos.ToString
+                .ProgramName = CoreFoundation.eBook.EntityObjects.InternalBooks.CLS_ButtonInfo.eProgramName.xEBC560000.ToString
+                .ProgramSectionName = CoreFoundation.eBook.EntityObjects.InternalBooks.CLS_ButtonInfo.eSectionProgramName.Procedimientos.ToString
                 .IdConfiguracion = GrupoFirmanteId
             End With
-            Dim ButtonBusinessLayer As New eBook.BusinessLayer.InternalBooks.CLS_Button
-            Dim ButtonsInfoCollection As List(Of eBook.EntityObjects.InternalBooks.CLS_ButtonInfo)
+            Dim ButtonBusinessLayer As New CoreFoundation.eBook.BusinessLayer.InternalBooks.CLS_Button
+            Dim ButtonsInfoCollection As List(Of CoreFoundation.eBook.EntityObjects.InternalBooks.CLS_ButtonInfo)
 
             ButtonsInfoCollection = ButtonBusinessLayer.FindBy(ButtonInfo)
 
@@ -211,7 +211,7 @@ Partial Public Class xEBC560012_old
                 ProcessesRibbonPageGroup.Visible = True
                 Dim i As Integer = 0
 
-                For Each Button As eBook.EntityObjects.InternalBooks.CLS_ButtonInfo In ButtonsInfoCollection
+                For Each Button As CoreFoundation.eBook.EntityObjects.InternalBooks.CLS_ButtonInfo In ButtonsInfoCollection
                     If Button IsNot Nothing AndAlso Button.Id > 0 Then
                         Dim IconImage As System.Drawing.Image = Nothing
                         ' A local icon file is used when present. Otherwise the icon bytes are

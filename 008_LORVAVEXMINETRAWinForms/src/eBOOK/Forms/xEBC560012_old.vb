@@ -5,7 +5,7 @@ Imports LORVAVEX.MINETRA.WinForms.Common
 Namespace eBook.Forms
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class xEBC560012_old
-    Inherits LORVAVEX.MINETRA.WinForms.eBook.eBookGeneralRibbonForm
+    Inherits LORVAVEX.MINETRA.WinForms.eBookGeneralRibbonForm
 
     'Form reemplaza a Dispose para limpiar la lista de componentes.
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -94,11 +94,6 @@ Partial Class xEBC560012_old
     ''' </summary>
     Dim m_AllowEditLayout As Boolean
 
-
-    ''' <summary>
-    ''' Stays 0 until a caller sets it.
-    ''' </summary>
-    Property SessionId As Integer
 
     'Tipo de Firmas: 
     '1.-  Firmas Normales

@@ -1,3 +1,4 @@
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.DataAccessObjects.InternalBooks
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.InternalBooks
 Imports LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects
 

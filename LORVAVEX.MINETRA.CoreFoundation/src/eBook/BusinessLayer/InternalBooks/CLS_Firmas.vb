@@ -1,4 +1,8 @@
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.DataAccessObjects.InternalBooks
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
+Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.InternalBooks
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.InternalBooks
 
 Namespace eBook.BusinessLayer.InternalBooks
@@ -174,6 +178,107 @@ Namespace eBook.BusinessLayer.InternalBooks
             Dim file As CLS_FileAttachInfo = New CLS_FileAttach().GetFileAttach("iButtons", ButtonId, True)
             Return file.FileData
         End Function
+
+    End Class
+
+End Namespace
+
+Namespace eBook.EntityObjects.InternalBooks
+
+    ''' <summary>
+    ''' The signing of documents in a cycle by the signed-in user (initials gUsuario.Iniciales): a group
+    ''' signs a document only after the groups before it in the hierarchy signed it. It sits here, beside
+    ''' the cycle's entities, where the subset screen finds it. MensajesDataTable holds the outcome per
+    ''' document (Id, Mensaje).
+    ''' </summary>
+    Public Class CLS_FIrmaDeDocumento
+
+        Public ReadOnly Property MensajesDataTable As New DataTable("Mensajes")
+
+        Public Sub New()
+            MensajesDataTable.Columns.Add("Id", GetType(Integer))
+            MensajesDataTable.Columns.Add("Mensaje", GetType(String))
+        End Sub
+
+        ''' <summary>
+        ''' The signatures of the document by the group, Nothing when it has none.
+        ''' </summary>
+        Public Function GetFirmas(ByVal Ciclo As Integer, ByVal Grupo As Object, ByVal DocumentoId As Integer) As DataTable
+            Dim dt As DataTable = CLS_HistorialDeFirmasBAL.Book.Rows("Ciclo = @C AND GrupoFirmante = @G AND DocumentoId = @D AND Firmado = 1", "@C", Ciclo, "@G", CInt(Grupo), "@D", DocumentoId)
+            Return If(dt.Rows.Count = 0, Nothing, dt)
+        End Function
+
+        ''' <summary>
+        ''' The signers (Iniciales) of the group.
+        ''' </summary>
+        Public Function GetUsuariosFirmantes(ByVal Grupo As Object) As DataTable
+            Return CLS_GruposFirmantesBAL.Book.Lines(CInt(Grupo))
+        End Function
+
+        ''' <summary>
+        ''' The signer with those initials in the group, Nothing when the user does not sign in it.
+        ''' </summary>
+        Public Function GetUsuarioFirmante(ByVal Grupo As Object, ByVal Iniciales As String) As Object
+            Return GetUsuariosFirmantes(Grupo).Select().FirstOrDefault(Function(r) r("Iniciales").ToString() = Iniciales)
+        End Function
+
+        ''' <summary>
+        ''' True when the user signed the document in the group; DocFirmado takes the number of
+        ''' signatures the document has in the group.
+        ''' </summary>
+        Public Function IsDocFirmado(ByVal Ciclo As Integer, ByVal Grupo As Object, ByVal DocumentoId As Integer, ByVal Iniciales As String, ByRef DocFirmado As Integer) As Boolean
+            Dim firmas As DataTable = GetFirmas(Ciclo, Grupo, DocumentoId)
+            DocFirmado = If(firmas Is Nothing, 0, firmas.Rows.Count)
+            Return firmas IsNot Nothing AndAlso firmas.Select().Any(Function(r) r("Iniciales").ToString() = Iniciales)
+        End Function
+
+        ''' <summary>
+        ''' Signs (Accion 0) or withdraws the user's signature from (Accion 1) each document, in the
+        ''' group GrupoFirmanteId or, when 0, in the user's first group (in hierarchical order) that fits.
+        ''' </summary>
+        Public Sub FirmarDocumento(ByVal Ciclo As CLS_CicloDeFirmasInfo, ByVal Ids As Integer(), ByVal Accion As Integer, ByVal GrupoFirmanteId As Integer, ByVal Reservado As Integer)
+            Dim user As String = LORVAVEX.PROCNASA.GLOBAL.gUsuario.Iniciales
+            Dim grupos As New CLS_GruposFirmantesBAL
+            Dim all As DataTable = grupos.GetEntityObjects(Ciclo.Id)
+            Dim mine As List(Of DataRow) = grupos.GetEntityObjects(Ciclo.Id, user).Select().Where(Function(g) GrupoFirmanteId = 0 OrElse CInt(g("NUM_DOC")) = GrupoFirmanteId).ToList()
+            For Each id As Integer In Ids
+                Dim message As String
+                If mine.Count = 0 Then
+                    message = "El usuario no es firmante del ciclo."
+                ElseIf Accion = 0 Then
+                    message = Sign(Ciclo, id, user, mine, all)
+                Else
+                    Dim signed As DataTable = CLS_HistorialDeFirmasBAL.Book.Rows("Ciclo = @C AND DocumentoId = @D AND Iniciales = @I AND Firmado = 1", "@C", Ciclo.Id, "@D", id, "@I", user)
+                    For Each r As DataRow In signed.Rows
+                        CLS_HistorialDeFirmasBAL.Book.Save(New With {.Firmado = False}, CInt(r("NUM_DOC")))
+                    Next
+                    message = If(signed.Rows.Count > 0, "Firma cancelada.", "El documento no está firmado por el usuario.")
+                End If
+                MensajesDataTable.Rows.Add(id, message)
+            Next
+        End Sub
+
+        Private Function Sign(ByVal Ciclo As CLS_CicloDeFirmasInfo, ByVal Id As Integer, ByVal User As String, ByVal Mine As List(Of DataRow), ByVal All As DataTable) As String
+            Dim count As Integer
+            Dim grupo As DataRow = Mine.FirstOrDefault(Function(g) Not IsDocFirmado(Ciclo.Id, g("NUM_DOC"), Id, User, count))
+            If grupo Is Nothing Then Return "El documento ya está firmado por el usuario."
+            Dim pending As DataRow = All.Select().FirstOrDefault(Function(g) CInt(g("OrdenJerarquico")) < CInt(grupo("OrdenJerarquico")) AndAlso GetFirmas(Ciclo.Id, g("NUM_DOC"), Id) Is Nothing)
+            If pending IsNot Nothing Then Return String.Format("Falta la firma del grupo [{0}].", pending("Clave"))
+            IsDocFirmado(Ciclo.Id, grupo("NUM_DOC"), Id, User, count)
+            Dim historial As New CLS_HistorialDeFirmasBAL
+            historial.Save(historial.CreateRegistroHistorialFirmasWF(Ciclo.Id, CInt(grupo("NUM_DOC")), Id, User, True, count + 1, CInt(grupo("OrdenJerarquico")), Ciclo.BookId))
+            Return "Documento firmado."
+        End Function
+
+        ''' <summary>
+        ''' Takes the documents out of the book (their number turns negative, as deleted documents).
+        ''' </summary>
+        Public Sub DescartarDocumento(ByVal Ids As Integer(), ByVal BookId As Integer)
+            Dim table As String = New CLS_MAESTRA().GetHeaderTableName(BookId)
+            For Each id As Integer In Ids
+                CLS_Db.Execute(Nothing, String.Format("UPDATE [{0}] SET NUM_DOC = -NUM_DOC WHERE NUM_DOC = @Id", table), "@Id", id)
+            Next
+        End Sub
 
     End Class
 

@@ -1,8 +1,9 @@
 Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
 
-Namespace eBook.BusinessLayer.InternalBooks
+Namespace eBook.DataAccessObjects.InternalBooks
 
     ''' <summary>
     ''' A book the framework keeps for itself (subsets, e-mail templates, signature cycles...). It is
