@@ -17,6 +17,13 @@ SQL_ENV="$RUN/sqlserver.env"           # the values above and the connection str
 # Licence web service stand-in (stubs/LicenseService, always refuses) and the program's settings for this machine.
 LICENSE_PORT=${LICENSE_PORT:-14331}
 PROGRAM_DIR="$ROOT/007_LORVAVEXMINETRASatelitesDalvatix/src/bin/Debug"
+
+# The SAT's FTP lists (certificates CSD.txt, approved folios foliosCFD.txt) served from run/ftp by pyftpdlib, and an
+# SMTP sink (aiosmtpd) that keeps each message in the maildir run/mail; the tests read both folders.
+FTP_PORT=${FTP_PORT:-14332}
+SMTP_PORT=${SMTP_PORT:-14333}
+export SAT_FTP_DIR="$RUN/ftp" SMTP_MAILDIR="$RUN/mail" SMTP_PORT
+SAT_FTP_PATH=agti_servicio_ftp/verifica_comprobante_ftp
 export LORVAVEX_SETTINGS_DIR="$PROGRAM_DIR"    # where CLS_Config99("Lorvavex").Read() finds Lorvavex.config.xml
 
 need_packages() {
@@ -24,6 +31,8 @@ need_packages() {
   command -v mono >/dev/null || missing+=(mono-devel)
   command -v xvfb-run >/dev/null || missing+=(xvfb xauth)
   command -v mariadbd >/dev/null || missing+=(mariadb-server)
+  /usr/bin/python3 -c "import pyftpdlib" 2>/dev/null || missing+=(python3-pyftpdlib)
+  /usr/bin/python3 -c "import aiosmtpd" 2>/dev/null || missing+=(python3-aiosmtpd)
   if [ ${#missing[@]} -gt 0 ]; then
     apt-get update -qq
     DEBIAN_FRONTEND=noninteractive apt-get install -y -qq "${missing[@]}" >/dev/null
@@ -107,6 +116,17 @@ start_services() {
     (exec 3<>"/dev/tcp/127.0.0.1/$LICENSE_PORT") 2>/dev/null && break
     sleep 0.2
   done
+  mkdir -p "$SAT_FTP_DIR/$SAT_FTP_PATH" "$SMTP_MAILDIR"/{tmp,new,cur}
+  /usr/bin/python3 -m pyftpdlib -i 127.0.0.1 -p "$FTP_PORT" -d "$SAT_FTP_DIR" >"$RUN/ftp.log" 2>&1 &
+  echo $! >"$RUN/ftp.pid"
+  /usr/bin/python3 -m aiosmtpd -n -l "127.0.0.1:$SMTP_PORT" -c aiosmtpd.handlers.Mailbox "$SMTP_MAILDIR" >"$RUN/smtp.log" 2>&1 &
+  echo $! >"$RUN/smtp.pid"
+  for port in "$FTP_PORT" "$SMTP_PORT"; do
+    for _ in $(seq 1 100); do
+      (exec 3<>"/dev/tcp/127.0.0.1/$port") 2>/dev/null && break
+      sleep 0.2
+    done
+  done
   write_program_settings
 }
 
@@ -122,6 +142,8 @@ write_program_settings() {
   <Password>$SQL_PASSWORD</Password>
   <DbSystem>$DB_SYSTEM</DbSystem>
   <ProjectName>LORVAVEX</ProjectName>
+  <SatCertificatesUrl>ftp://127.0.0.1:$FTP_PORT/$SAT_FTP_PATH/CSD.txt</SatCertificatesUrl>
+  <SatFoliosUrl>ftp://127.0.0.1:$FTP_PORT/$SAT_FTP_PATH/foliosCFD.txt</SatFoliosUrl>
 </Lorvavex>"
   mkdir -p "$PROGRAM_DIR"
   echo "$x" >"$PROGRAM_DIR/Lorvavex.config.xml"
@@ -133,10 +155,10 @@ write_program_settings() {
 # Ends what start_services started (by the ids it wrote), waiting for each to go.
 stop_services() {
   local f pid
-  for f in "$RUN/licenseservice.pid" "$RUN/sqlserver.pid" "$RUN/mariadb.pid"; do
+  for f in "$RUN/smtp.pid" "$RUN/ftp.pid" "$RUN/licenseservice.pid" "$RUN/sqlserver.pid" "$RUN/mariadb.pid"; do
     [ -f "$f" ] || continue
     pid=$(cat "$f"); rm -f "$f"
-    grep -qa -e mariadbd -e SqlServerStandIn -e LicenseServiceStandIn "/proc/$pid/cmdline" 2>/dev/null || continue
+    grep -qa -e mariadbd -e SqlServerStandIn -e LicenseServiceStandIn -e pyftpdlib -e aiosmtpd "/proc/$pid/cmdline" 2>/dev/null || continue
     kill "$pid" 2>/dev/null || continue
     for _ in $(seq 1 100); do kill -0 "$pid" 2>/dev/null || break; sleep 0.2; done
   done
