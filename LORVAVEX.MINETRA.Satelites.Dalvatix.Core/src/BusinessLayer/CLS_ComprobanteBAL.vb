@@ -50,6 +50,13 @@ Namespace BusinessLayer
         End Sub
 
         ''' <summary>
+        ''' The declarations of the issued and received vouchers' books.
+        ''' </summary>
+        Friend Function GetBookStructures(ByVal AssemblyName As String) As List(Of CLS_BookStructure)
+            Return New List(Of CLS_BookStructure) From {m_Issued.GetBookStructure(AssemblyName), m_Received.GetBookStructure(AssemblyName)}
+        End Function
+
+        ''' <summary>
         ''' The active books of issued vouchers (key eFact_Cfds…), the default one created if missing.
         ''' </summary>
         Friend Shared Function IssuedBooks(ByVal ConnectionString As String) As List(Of CLS_BookInfo)

@@ -53,6 +53,10 @@ Public Class CLS_OperacionBAL
     End Function
 
 #Region "Books"
+    Friend Function GetBookStructure(ByVal AssemblyName As String) As CLS_BookStructure
+        Return m_Default.GetBookStructure(AssemblyName)
+    End Function
+
     Public Function CheckIfBookExists() As Boolean
         Return m_Default.Exists()
     End Function

@@ -4,6 +4,8 @@ Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
 Imports LORVAVEX.MINETRA.Satelites.Dalvatix
 Imports LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer
+Imports LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer.AssemblyStructures
+Imports LORVAVEX.MINETRA.CoreFoundation.Chk_Net.BusinessLayer
 Imports LORVAVEX.PROCNASA
 Imports LORVAVEX.PROCNASA.DataAccess
 Imports OperacionBAL = LORVAVEX.MINETRA.Satelites.Dalvatix.CLS_OperacionBAL
@@ -193,6 +195,56 @@ Public Class DalvatixTests
         Dim noMail As CLS_ComprobanteInfo = Comprobante(Tag, 10)
         noMail.Email = ""
         Assert.Throws(Of Exception)(Sub() bal.SendByMail(noMail, Nothing))
+    End Sub
+
+    <Fact>
+    Public Sub ProjectDatabasesVerifyTheBooksOfTheRegisteredModule()
+        CLS_Project.AssemblyStructures.Clear()
+        CLS_Project.AssemblyStructures.Add(Function() New CLS_eFacturacion())
+        Dim project As New CLS_Project
+        project.VerifyProjectDatabases([GLOBAL].CONFIG)
+        Dim steps As List(Of String) = project.ProgressTable.Rows.Cast(Of DataRow)().Select(Function(r) r("Paso").ToString()).ToList()
+        Assert.Contains("eFact_Folios", steps)
+        Assert.Contains("eFact_Cfds", steps)
+        Assert.True(New CLS_Book().ChkifBookExists("eFact_QRCode"))
+        Assert.Equal("eFacturas", New CLS_eFacturacion().GetAssemblyName())
+
+        Dim validaNet As New CLS_ChkValidaNet
+        validaNet.ExecuteAssemblyBookStructure()
+        Assert.Contains(validaNet.ProgressTable.Rows.Cast(Of DataRow)(), Function(r) r("Paso").ToString() = "eFact_ReceivedCFD")
+    End Sub
+
+    <Fact>
+    Public Sub PrintRuleOfAVoucherGivesItsFormatAndQRCodeIsStored()
+        Dim template As New CLS_PrintTemplateInfo With {.Descripcion = "Formato " & Tag, .ReportType = "Rptx", .ReportName = "r.repx", .Report = "<r/>"}
+        Call New CLS_PrintTemplateBAL().Save(template)
+        Dim rule As New CLS_RuleInfo With {.Nombre = "Regla " & Tag, .TemplateId = template.Id}
+        rule.Rules.Add(New CLS_RuleInfo.CLS_RuleFieldsInfo With {.RuleFieldName = "FolioSeries", .RuleFieldValue = Tag})
+        Call New CLS_PrintRuleBAL().Save(rule)
+        Assert.Equal(Tag, Assert.Single(New CLS_PrintRuleBAL().GetPrintRule(rule.Id).Rules).RuleFieldValue)
+
+        Dim bal As New CLS_ComprobanteBAL
+        Dim info As CLS_ComprobanteInfo = Comprobante(Tag, 3)
+        bal.Save(info)
+        Assert.Equal("Formato " & Tag, bal.GetComprobantePrintRule(info).Descripcion)
+        Assert.NotEqual("Formato " & Tag, bal.GetComprobantePrintRule(Comprobante("OTRA", 3))?.Descripcion)
+
+        Dim qr As New CLS_QRCodeBAL
+        qr.VerifyQRCodeProcedure()
+        qr.BuildAndInsertQRCode(info)
+        Dim png As Byte() = Convert.FromBase64String(SqlHelper.ExecuteDatatable("EXEC usp_GetQRCode " & info.ComprobanteBookId & ", " & info.Id, [GLOBAL].CONFIG.SystemConnectionString).Rows(0)(0).ToString())
+        Assert.Equal(&H89, CInt(png(0)))
+        Assert.Equal("PNG", Text.Encoding.ASCII.GetString(png, 1, 3))
+    End Sub
+
+    <Fact>
+    Public Sub UserPermissionsAreAllWhenNoneIsSetElseTheStoredFlags()
+        [GLOBAL].gUsuario = New Classes.CLS_USUARIO With {.Login = "u" & Tag}
+        Assert.Null(New CLS_PermissionBAL().GetUserPermissionsOverDalvatix())
+        Functions.InsertinBook("eFact_Permisos", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Usuario", "u" & Tag), New CLS_FieldValues("Permiso", 11), New CLS_FieldValues("Permitido", True)}, Nothing)
+        Dim flags As Classes.CLS_PERMISOS = New CLS_PermissionBAL().GetUserPermissionsOverDalvatix()
+        Assert.True(flags(11))
+        Assert.False(flags(10))
     End Sub
 
 End Class

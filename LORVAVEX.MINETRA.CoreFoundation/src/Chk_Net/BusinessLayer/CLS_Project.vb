@@ -11,6 +11,40 @@ Namespace Chk_Net.BusinessLayer
     Public Class CLS_Project
 
         ''' <summary>
+        ''' The modules (assembly structures) whose books the project's databases hold. The program
+        ''' registers its own at start, as it hands in the licence client; this library cannot name them.
+        ''' </summary>
+        Public Shared ReadOnly Property AssemblyStructures As New List(Of Func(Of eBook.BusinessLayer.CLS_AssemblyStructure))
+
+        ''' <summary>
+        ''' One row (Paso: the book's key) for each book VerifyProjectDatabases has verified.
+        ''' </summary>
+        Public ReadOnly Property ProgressTable As New DataTable("Progreso")
+
+        Public Sub New()
+            ProgressTable.Columns.Add("Paso", GetType(String))
+        End Sub
+
+        ''' <summary>
+        ''' Creates or completes (CLS_Book.VerifyBookStruct) every book of the registered modules in
+        ''' the project's book database (Config.SystemConnectionString).
+        ''' </summary>
+        Public Sub VerifyProjectDatabases(ByVal Config As CLS_Config99)
+            Try
+                Dim books As New eBook.BusinessLayer.CLS_Book With {.ConnectionString = Config.SystemConnectionString}
+                For Each factory As Func(Of eBook.BusinessLayer.CLS_AssemblyStructure) In AssemblyStructures
+                    For Each struct As eBook.BusinessLayer.CLS_BookStructure In factory.Invoke().GetDefaultBookStruct()
+                        Dim result As Boolean
+                        books.VerifyBookStruct(struct, result)
+                        ProgressTable.Rows.Add(struct.Book.Name)
+                    Next
+                Next
+            Catch ex As Exception
+                Throw New Exception("CLS_Project.VerifyProjectDatabases: " & ex.Message)
+            End Try
+        End Sub
+
+        ''' <summary>
         ''' The saved project list: Projects.xml (a serialized List(Of CLS_ProjectInfo)) in the
         ''' settings folder (CLS_Config99.SettingsDirectory). Empty when there is no such file.
         ''' </summary>

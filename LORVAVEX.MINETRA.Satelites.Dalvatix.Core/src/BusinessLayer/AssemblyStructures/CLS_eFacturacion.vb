@@ -1,0 +1,80 @@
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks
+
+Namespace BusinessLayer.AssemblyStructures
+
+    ''' <summary>
+    ''' The invoicing module (eFacturas): its name, which the licence check is asked about, and the
+    ''' books it declares.
+    ''' </summary>
+    Public Class CLS_eFacturacion
+        Inherits CLS_AssemblyStructure
+
+        Public Overrides Function GetAssemblyName() As String
+            Return MOD_Funciones.AssemblyName
+        End Function
+
+        Public Overrides Function GetAssemblyDescription() As String
+            Return "Módulo de Facturación Electrónica."
+        End Function
+
+        Public Overrides Function GetDefaultBookStruct() As List(Of CLS_BookStructure)
+            Dim name As String = GetAssemblyName()
+            Dim books As New List(Of CLS_BookStructure) From {
+                New Global.LORVAVEX.MINETRA.Satelites.Dalvatix.CLS_TipoComprobanteBAL().GetTipoOperacionBookStructure(),
+                New CLS_SerieBAL().GetSeriesBookStructure(name),
+                New CLS_CompaniaBAL().GetCompanyInfobookStructure(name),
+                New CLS_SucursalBAL().GetSucursalesBookStructure(name),
+                New Global.LORVAVEX.MINETRA.Satelites.Dalvatix.CLS_CertificadoBAL().GetCertificateBookStructure(name),
+                New CLS_MailTemplateBAL().GetEmailBookStructure(name),
+                New CLS_GeneralConfigBAL().GetBookStructure(name),
+                New CLS_QRCodeBAL().GetBookStructure(name),
+                New Global.LORVAVEX.MINETRA.Satelites.Dalvatix.CLS_PrintTemplateBAL().GetPrintTemplatesBookStructure(name),
+                New Global.LORVAVEX.MINETRA.Satelites.Dalvatix.CLS_PrintRuleBAL().GetPrintRulesBookStructure(name),
+                New CLS_AddendaBAL().GetBookStructure(name),
+                New CLS_AddendaTypeBAL().GetBookStructure(name),
+                New CLS_EmailRulerBAL().GetBookStructure(name),
+                CLS_ConfiguracionPacBAL.GetBookStructure(name),
+                New CLS_FoliosControlBAL().GetBookStructure(name),
+                CLS_ConcentradorBAL.GetBookStructure(name)}
+            books.AddRange(New CLS_ComprobanteBAL().GetBookStructures(name))
+            books.Add(New Global.LORVAVEX.MINETRA.Satelites.Dalvatix.CLS_OperacionBAL().GetBookStructure(name))
+            Return books
+        End Function
+
+        ''' <summary>
+        ''' The OpenSSL library the seals are made with: here the Debian package openssl, which must
+        ''' be installed (its program on the PATH); nothing is downloaded.
+        ''' </summary>
+        Public Shared Sub InstallOpenSSLLibrary()
+            Dim path As String = If(Environment.GetEnvironmentVariable("PATH"), "")
+            For Each folder As String In path.Split(IO.Path.PathSeparator)
+                If folder <> "" AndAlso (IO.File.Exists(IO.Path.Combine(folder, "openssl")) OrElse IO.File.Exists(IO.Path.Combine(folder, "openssl.exe"))) Then Exit Sub
+            Next
+            Throw New Exception("CLS_eFacturacion.InstallOpenSSLLibrary: No se encuentra OpenSSL; instale el paquete openssl.")
+        End Sub
+
+    End Class
+
+    ''' <summary>
+    ''' The validation of received vouchers (ValidaNET): the books it works on.
+    ''' </summary>
+    Public Class CLS_ChkValidaNet
+        Inherits CLS_AssemblyStructure
+
+        Public Overrides Function GetAssemblyName() As String
+            Return "ValidaNET"
+        End Function
+
+        Public Overrides Function GetDefaultBookStruct() As List(Of CLS_BookStructure)
+            Dim books As New List(Of CLS_BookStructure) From {
+                New CLS_CompaniaBAL().GetCompanyInfobookStructure(GetAssemblyName()),
+                New CLS_GeneralConfigBAL().GetBookStructure(GetAssemblyName()),
+                New CLS_QRCodeBAL().GetBookStructure(GetAssemblyName())}
+            books.AddRange(New CLS_ComprobanteBAL().GetBookStructures(GetAssemblyName()))
+            Return books
+        End Function
+
+    End Class
+
+End Namespace
