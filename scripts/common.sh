@@ -31,6 +31,7 @@ need_packages() {
   command -v mono >/dev/null || missing+=(mono-devel)
   command -v xvfb-run >/dev/null || missing+=(xvfb xauth)
   command -v mariadbd >/dev/null || missing+=(mariadb-server)
+  command -v openssl >/dev/null || missing+=(openssl)
   /usr/bin/python3 -c "import pyftpdlib" 2>/dev/null || missing+=(python3-pyftpdlib)
   /usr/bin/python3 -c "import aiosmtpd" 2>/dev/null || missing+=(python3-aiosmtpd)
   if [ ${#missing[@]} -gt 0 ]; then
@@ -116,7 +117,7 @@ start_services() {
     (exec 3<>"/dev/tcp/127.0.0.1/$LICENSE_PORT") 2>/dev/null && break
     sleep 0.2
   done
-  mkdir -p "$SAT_FTP_DIR/$SAT_FTP_PATH" "$SMTP_MAILDIR"/{tmp,new,cur}
+  mkdir -p "$SAT_FTP_DIR/$SAT_FTP_PATH" "$SAT_FTP_DIR/catalogos" "$SMTP_MAILDIR"/{tmp,new,cur}
   /usr/bin/python3 -m pyftpdlib -i 127.0.0.1 -p "$FTP_PORT" -d "$SAT_FTP_DIR" >"$RUN/ftp.log" 2>&1 &
   echo $! >"$RUN/ftp.pid"
   /usr/bin/python3 -m aiosmtpd -n -l "127.0.0.1:$SMTP_PORT" -c aiosmtpd.handlers.Mailbox "$SMTP_MAILDIR" >"$RUN/smtp.log" 2>&1 &
@@ -144,6 +145,7 @@ write_program_settings() {
   <ProjectName>LORVAVEX</ProjectName>
   <SatCertificatesUrl>ftp://127.0.0.1:$FTP_PORT/$SAT_FTP_PATH/CSD.txt</SatCertificatesUrl>
   <SatFoliosUrl>ftp://127.0.0.1:$FTP_PORT/$SAT_FTP_PATH/foliosCFD.txt</SatFoliosUrl>
+  <SatCatalogosUrl>ftp://127.0.0.1:$FTP_PORT/catalogos/catCFDI.xlsx</SatCatalogosUrl>
 </Lorvavex>"
   mkdir -p "$PROGRAM_DIR"
   echo "$x" >"$PROGRAM_DIR/Lorvavex.config.xml"

@@ -247,4 +247,20 @@ Public Class DalvatixTests
         Assert.False(flags(10))
     End Sub
 
+    <Fact>
+    Public Sub SatCatalogsAreDownloadedIntoTheirBooks()
+        Dim sheet As New DataTable("c_FormaPago")
+        sheet.Columns.Add("c_FormaPago")
+        sheet.Columns.Add("Descripcion")
+        sheet.Rows.Add("01", "Efectivo")
+        sheet.Rows.Add("03", "Transferencia electrónica de fondos")
+        LORVAVEX.PROCNASA.BusinessLayer.CLS_Excel.Save2ExcelFile(sheet, IO.Path.Combine(Environment.GetEnvironmentVariable("SAT_FTP_DIR"), "catalogos", "catCFDI.xlsx"))
+
+        Call New LORVAVEX.MINETRA.Satelites.Dalvatix.Business.CLS_CFDIMaster().DescargarCatalogosCfdi33(Nothing)
+
+        Dim rows As DataTable = SqlHelper.ExecuteDatatable("SELECT Clave, Descripcion FROM SAT_c_FormaPago ORDER BY Clave", [GLOBAL].CONFIG.SystemConnectionString)
+        Assert.Equal(2, rows.Rows.Count)
+        Assert.Equal("Transferencia electrónica de fondos", rows.Rows(1)("Descripcion").ToString())
+    End Sub
+
 End Class
