@@ -137,7 +137,7 @@ Module MOD_General
             Exit Sub
         End If
 
-        Dim myform As New Forms.xFEC760010
+        Dim myform As New xFEC760010
         If Not Parent Is Nothing Then
             myform.MdiParent = Parent
             myform.Show()
@@ -174,7 +174,7 @@ Module MOD_General
 
         End Using
 
-        Using myform As New Forms.xFEP140010
+        Using myform As New xFEP140010
 
             myform.ShowDialog()
 
@@ -810,7 +810,7 @@ Module MOD_General
             Exit Sub
         End If
 
-        Dim myForm As New eFacturasWinForms.xFEC510010
+        Dim myForm As New xFEC510010
         If Not Parent Is Nothing Then
             myForm.MdiParent = Parent
             myForm.ViewOperation = ViewOperation
@@ -1128,7 +1128,7 @@ Module MOD_General
     End Sub
 
     Public Sub PerformImportCfd(ByVal Parent As Form, ByVal CFDDirection As CLS_ComprobanteInfo.eCFDDirection, Optional ByVal AutoProcess As Boolean = False)
-        Dim A As New xFEC610014
+        Dim A As New xFEC610010
         A.CFDDirection = CFDDirection
         ' The direction is fixed by the caller, so the form's direction combo is locked.
         A.ImportDirectionComboBoxEdit.Properties.ReadOnly = True
@@ -1186,9 +1186,9 @@ Module MOD_General
     End Sub
 
     Public Sub PerformReceiveCFDsClick(Parent As Form, Optional ActivarFTP As Boolean = False, Optional ByVal path As String = "")
-        Dim A As xFEC610014
+        Dim A As xFEC610010
 
-        A = New xFEC610014
+        A = New xFEC610010
         ' This entry always auto-processes received invoices, and path defaults to empty.
         A.AutoProcess = True
         A.CFDDirection = CLS_ComprobanteInfo.eCFDDirection.Recibidas
@@ -2152,7 +2152,7 @@ Module MOD_General
             ' including a subset that cannot be loaded, is swallowed and no view opens.
             If subset.Processes Is Nothing Then subset.Processes = bll.GetSubsetProcessList(subset.Id)
 
-            Dim FoReQ As New eBook.Forms.xEBC560012(subset.Id)
+            Dim FoReQ As New eBook.Forms.xEBC560012_old(subset.Id)
             FoReQ.AllowEditLayout = False
             FoReQ.Show()
         Catch ex As Exception
@@ -2164,7 +2164,7 @@ Module MOD_General
             Dim subset As CLS_SubsetInfo = bll.GetSubSetConfiguration("RecepcionPagoRecibidosSubset")
             If subset.Processes Is Nothing Then subset.Processes = bll.GetSubsetProcessList(subset.Id)
 
-            Dim FoReQ As New eBook.Forms.xEBC560012(subset.Id)
+            Dim FoReQ As New eBook.Forms.xEBC560012_old(subset.Id)
             FoReQ.AllowEditLayout = False
             FoReQ.Show()
         Catch ex As Exception
@@ -2177,7 +2177,7 @@ Module MOD_General
             Dim subset As CLS_SubsetInfo = bll.GetSubSetConfiguration("SubSet-RetencionGeneradaView")
             If subset.Processes Is Nothing Then subset.Processes = bll.GetSubsetProcessList(subset.Id)
 
-            Dim FoReQ As New eBook.Forms.xEBC560012(subset.Id)
+            Dim FoReQ As New eBook.Forms.xEBC560012_old(subset.Id)
             FoReQ.AllowEditLayout = False
             FoReQ.Show()
         Catch ex As Exception
@@ -2728,6 +2728,26 @@ Module MOD_General
 
         End Try
         Return Datos_dt
+    End Function
+
+    ''' <summary>
+    ''' Gives the grid of a form back the layout (columns' order, visibility, width and grouping)
+    ''' that SaveDevexpressLayout kept for that form and view; nothing when none was kept.
+    ''' </summary>
+    Public Sub RestoreDevexpressLayout(ByVal Form As Form, ByVal View As GridView)
+        Dim LayoutFile As String = GetDevexpressLayoutFile(Form, View)
+        If File.Exists(LayoutFile) Then View.RestoreLayoutFromXml(LayoutFile)
+    End Sub
+
+    ''' <summary>
+    ''' Keeps the layout of a form's grid, one file per form and view in the user's data folder.
+    ''' </summary>
+    Public Sub SaveDevexpressLayout(ByVal Form As Form, ByVal View As GridView)
+        View.SaveLayoutToXml(GetDevexpressLayoutFile(Form, View))
+    End Sub
+
+    Private Function GetDevexpressLayoutFile(ByVal Form As Form, ByVal View As GridView) As String
+        Return Path.Combine(Application.UserAppDataPath, String.Format("{0}.{1}.xml", Form.Name, View.Name))
     End Function
 
     Public Sub PerformPagosMultiples()

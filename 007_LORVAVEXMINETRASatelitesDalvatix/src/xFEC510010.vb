@@ -9,6 +9,12 @@ Public Class xFEC510010
     Private DalvatixPermissions As LORVAVEX.PROCNASA.Classes.CLS_PERMISOS
     Private InvoiceFunctions As eFacturasWinForms.CLS_Invoices
 
+    ''' <summary>
+    ''' The operation and series asked for by the menu that opens the list ("C. Pendientes por Enviar").
+    ''' </summary>
+    Public Property ViewOperation As String = ""
+    Public Property ViewSeries As String = ""
+
     Private Sub xFEC510010_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Permissions are applied first. If they come back as Nothing or fail to load, the buttons
         ' keep the enabled state set in the designer.

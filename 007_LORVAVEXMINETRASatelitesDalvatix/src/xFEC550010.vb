@@ -27,6 +27,14 @@ Public Class xFEC550010
     Private bEnableEvents As Boolean = True
 
     ''' <summary>
+    ''' Set by the menus that open the list: the operation and series asked for, and whether it is
+    ''' the ReciboNET list ("F. Facturas Canceladas [CCC2]").
+    ''' </summary>
+    Public Property ViewOperation As String = ""
+    Public Property ViewSeries As String = ""
+    Public Property IsReciboNET As Boolean
+
+    ''' <summary>
     ''' The order matters. The check-mark selection must exist before preview or copy can pass
     ''' it on. CreateImageColumn relies on the designer's isCancelled column.
     ''' </summary>

@@ -92,7 +92,7 @@ Partial Public Class xFEM100011
     End Sub
 
     Private Sub rbbtnEmitidas_ItemClick(sender As System.Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles rbbtnEmitidas.ItemClick
-        PerformMenuComprobantesEmitidosClick(Me, "")
+        Dim myForm As New xFEC540010 With {.MdiParent = Me} : myForm.Show()
     End Sub
 
     Private Sub rbbtnCanceladas_ItemClick(sender As System.Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles rbbtnCanceladas.ItemClick
@@ -483,7 +483,7 @@ Partial Public Class xFEM100011
     End Sub
 
 
-    Private Sub DescargarCatalogosCfdi33BarButtonItem_ItemClick(sender As System.Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles DescargarCatalogosCfdi33BarButtonItem.ItemClick
+    Private Sub DescargarCatalogosCfdi33BarButtonItem_ItemClick(sender As System.Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles DescargarCatalogosCfdi33BarButtonItem.ItemClick, BarButtonItem3.ItemClick
         If bEnableEvents Then
             bEnableEvents = False
             Cursor = Cursors.WaitCursor

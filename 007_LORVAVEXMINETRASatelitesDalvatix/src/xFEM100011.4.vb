@@ -106,13 +106,13 @@ Partial Public Class xFEM100011
         dlg.ShowDialog()
     End Sub
 
-    Private Sub ImportArchivoExcelOpenNAudioBButtonItm_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles ImportArchivoExcelOpenNAudioBButtonItm.ItemClick
+    Private Sub ImportArchivoExcelOpenNAudioBButtonItm_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles ImportArchivoExcelMiveViaBButtonItm.ItemClick
         Dim dlg As xFEC640011
         dlg = New xFEC640011
         dlg.ShowDialog()
     End Sub
 
-    Private Sub ImportArchivosExcelDigitalWorksBButtonItm_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles ImportArchivosExcelDigitalWorksBButtonItm.ItemClick
+    Private Sub ImportArchivosExcelDigitalWorksBButtonItm_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles ImportArchivosExcelBellaLiaBButtonItm.ItemClick
         Dim dlg As xFEC650011
         dlg = New xFEC650011
         dlg.ShowDialog()
@@ -136,7 +136,7 @@ Partial Public Class xFEM100011
         dlg.ShowDialog()
     End Sub
 
-    Private Sub FacturasEmitidasDicasBButtonItm_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles FacturasEmitidasDicasBButtonItm.ItemClick
+    Private Sub FacturasEmitidasDicasBButtonItm_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles FacturasEmitidasSelneliaBButtonItm.ItemClick
         Dim dlg As xFEC540110
         dlg = New xFEC540110
         dlg.ShowDialog()

@@ -20,7 +20,7 @@ Public Class xFEP140010
             Me.Cursor = Cursors.WaitCursor
 
             Try
-                Dim oCLS_ComprobanteBAL As New CLS_ComprobanteBAL
+                Dim oCLS_ComprobanteBAL As New BusinessLayer.CLS_ComprobanteBAL
                 Dim yyyy As Integer = YearBarEditItem.EditValue
                 ' GetMesNumber returns 0 for any name it does not map, and the check below rejects
                 ' it.
@@ -89,7 +89,7 @@ Public Class xFEP140010
                         Dim OperationId As Integer = CheckMarkSelection.GetSelectedRow(i)("OperationId").ToString
                         Dim OperationBook As Integer = CheckMarkSelection.GetSelectedRow(i)("OperationBookId").ToString
 
-                        Dim oCLS_ComprobanteBAL As New CLS_ComprobanteBAL
+                        Dim oCLS_ComprobanteBAL As New BusinessLayer.CLS_ComprobanteBAL
                         Dim oCLS_ComprobanteInfo As New CLS_ComprobanteInfo
                         oCLS_ComprobanteInfo.Id = NumDoc
                         oCLS_ComprobanteInfo.ComprobanteBookId = BookId

@@ -509,6 +509,30 @@ namespace DevExpress.XtraGrid.Views.Grid
             ColumnsChanged();
         }
 
+        /// <summary>Writes each column's layout (field, place, width, grouping) to an XML file.</summary>
+        public void SaveLayoutToXml(string xmlFile)
+        {
+            var layout = new DataTable("Column");
+            foreach (var name in new[] { "FieldName", "VisibleIndex", "Width", "GroupIndex" }) layout.Columns.Add(name);
+            foreach (var c in Columns.Where(c => c.FieldName != "")) layout.Rows.Add(c.FieldName, c.VisibleIndex, c.Width, c.GroupIndex);
+            layout.WriteXml(xmlFile, XmlWriteMode.WriteSchema);
+        }
+
+        /// <summary>Gives the columns named in a file that SaveLayoutToXml wrote their saved place, width and grouping.</summary>
+        public void RestoreLayoutFromXml(string xmlFile)
+        {
+            var layout = new DataTable();
+            layout.ReadXml(xmlFile);
+            foreach (DataRow row in layout.Rows)
+            {
+                var c = Columns.ColumnByFieldName((string)row["FieldName"]);
+                if (c == null) continue;
+                c.VisibleIndex = int.Parse((string)row["VisibleIndex"]);
+                c.Width = int.Parse((string)row["Width"]);
+                c.GroupIndex = int.Parse((string)row["GroupIndex"]);
+            }
+        }
+
         public void BestFitColumns() => Table?.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.DisplayedCells);
         public void RefreshData() { groups = null; Table?.Invalidate(); }
 

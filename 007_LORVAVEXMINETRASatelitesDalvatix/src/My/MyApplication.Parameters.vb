@@ -15,6 +15,36 @@ Namespace My
             If CLS_Project.AssemblyStructures.Count = 0 Then CLS_Project.AssemblyStructures.Add(Function() New CLS_eFacturacion())
         End Sub
 
+        ''' <summary>
+        ''' Runs what the third command-line argument (AppParams) asks for. It is looked up among the
+        ''' program's parameters (My.Resources.ParametrosDalvatix, through GetParametrosDalvatix),
+        ''' which sets ExistParam; a parameter that exists names the MOD_General routine that takes
+        ''' the start-up arguments, which reads URLDOC= and the further arguments from them.
+        ''' </summary>
+        Private Sub CheckAndPerformAppParams(ByVal e As Microsoft.VisualBasic.ApplicationServices.StartupEventArgs)
+            MOD_General.GetParametrosDalvatix(AppParams, ExistParam)
+            If Not ExistParam Then Exit Sub
+
+            Select Case AppParams
+                Case "PerformMenuCompaniaClick"
+                    MOD_General.PerformMenuCompaniaClick(e)
+                Case "PerformMenuAlmacenClick"
+                    MOD_General.PerformMenuAlmacenClick(e)
+                Case "PerformMenuTipoOperacionClick"
+                    MOD_General.PerformMenuTipoOperacionClick(e)
+                Case "PerformMenuSucursalesClick"
+                    MOD_General.PerformMenuSucursalesClick(e)
+                Case "PerformMenuCertificadoClick"
+                    MOD_General.PerformMenuCertificadoClick(Nothing, e)
+                Case "PerformMenuDocRelacionClick"
+                    MOD_General.PerformMenuDocRelacionClick(Nothing, e)
+                Case "PerformMenuCorreoTemplateClick"
+                    MOD_General.PerformMenuCorreoTemplateClick(Nothing, e)
+                Case "PerformValidaContraSATClick"
+                    MOD_General.PerformValidaContraSATClick(e)
+            End Select
+        End Sub
+
     End Class
 
 End Namespace
