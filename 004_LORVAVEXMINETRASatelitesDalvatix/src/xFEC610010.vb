@@ -16,6 +16,38 @@ Public Class xFEC610010
     Private dtCFDin As DataTable
     Private TempGridCheckMarksSelection As MINETRA.WinForms.Common.GridCheckMarksSelection
 
+#Region "Caller settings"
+
+    ''' <summary>
+    ''' Set by the callers before Show: the import direction (index of the "Importar En" item that
+    ''' the screen selects), whether it processes on its own, the folder to read and whether through
+    ''' FTP.
+    ''' </summary>
+    Public Property CFDDirection As CLS_ComprobanteInfo.eCFDDirection
+    Public Property AutoProcess As Boolean
+    Public Property Path As String = ""
+    Public Property ActivarFTP As Boolean
+
+    ''' <summary>
+    ''' The direction editor and the general page as the callers reach them: the editor's
+    ''' Properties are the "Importar En" combo's (ReadOnly locks it); this screen has bars, not a
+    ''' ribbon, so the page only keeps the colour of its category.
+    ''' </summary>
+    Public ReadOnly Property ImportDirectionComboBoxEdit As New DirectionEdit
+    Public ReadOnly Property RibbonPageGeneral As New DevExpress.XtraBars.Ribbon.RibbonPage
+
+    Public Class DirectionEdit
+        Public Property Properties As DevExpress.XtraEditors.Repository.RepositoryItemComboBox
+    End Class
+
+    Public Sub New()
+        InitializeComponent()
+        ImportDirectionComboBoxEdit.Properties = ImportInRepositoryItemComboBox
+        Call New DevExpress.XtraBars.Ribbon.RibbonPageCategory().Pages.AddRange({RibbonPageGeneral})
+    End Sub
+
+#End Region
+
 #Region "Form Events"
 
     Private Sub xFEC610010_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -206,8 +238,9 @@ Public Class xFEC610010
             ' Default schema; the user can replace it with the button on the XSD bar.
             XSDFilenameBarEditItem.EditValue = xsdFilepath
 
-            ' The first combo item, "Facturas Emitidas", is the default import target.
-            ImportInBarEditItem.EditValue = ImportInRepositoryItemComboBox.Items(0).ToString
+            ' The item of the caller's direction is the import target; the first one, "Facturas
+            ' Emitidas", by default.
+            ImportInBarEditItem.EditValue = ImportInRepositoryItemComboBox.Items(CFDDirection).ToString
 
         Catch ex As Exception
             MessageBox.Show(String.Format("InitData : {0}", ex.Message))

@@ -1,0 +1,225 @@
+Imports System.Xml.Linq
+Imports LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer
+Imports LORVAVEX.MINETRA.WinForms
+Imports LORVAVEX.MINETRA.WinForms.Common
+
+''' <summary>
+''' The actions of the vouchers' screens on the vouchers checked in their grids (rows with num_doc
+''' and BookId): preview, XML, mail, cancellation, copy of the pre-invoice, addenda, export.
+''' </summary>
+Public Class CLS_Invoices
+
+    Private ReadOnly m_Comprobantes As New CLS_ComprobanteBAL
+    Private m_ErrorMessage As String = ""
+
+    ''' <summary>
+    ''' The errors of the last action, one a line ("" when it had none).
+    ''' </summary>
+    Public ReadOnly Property ErrorMessage As String
+        Get
+            Return m_ErrorMessage
+        End Get
+    End Property
+
+#Region "Preview and XML"
+    Public Sub PrintPreview(ByVal Selection As GridCheckMarksSelection)
+        ForEachComprobante(Selection, Nothing, Sub(row, info) CLS_FacturaPreview.ShowPreviewSelector(info, 0))
+    End Sub
+
+    Public Sub PrintPreview(ByVal Row As DataRow)
+        CLS_FacturaPreview.ShowPreviewSelector(CLS_Utils.Comprobante(Row), 0)
+    End Sub
+
+    ''' <summary>
+    ''' The XML of the first checked voucher.
+    ''' </summary>
+    Public Sub ShowXML(ByVal Selection As GridCheckMarksSelection, ByVal Owner As Form)
+        If Not HasSelection(Selection) Then Exit Sub
+        Using viewer As New xFEC750010(CLS_Utils.Comprobante(Selection.GetSelectedRow(0)))
+            viewer.ShowDialog(Owner)
+        End Using
+    End Sub
+#End Region
+
+#Region "Mail"
+    ''' <summary>
+    ''' Mails each checked voucher to the address of its row (Email).
+    ''' </summary>
+    Public Sub ReSendByEmail(ByVal Selection As GridCheckMarksSelection, ByVal Progress As XtraProgressControl)
+        Dim sent As Integer = ForEachComprobante(Selection, Progress, Sub(row, info)
+                                                                          info.Email = CType(row, DataRowView)("Email").ToString()
+                                                                          If SendByMailSelector(info) <= 0 Then Throw New Exception(m_ErrorMessage)
+                                                                      End Sub)
+        If sent > 0 Then MessageBox.Show(String.Format("Se enviaron {0} factura(s).", sent), "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
+    End Sub
+
+    ''' <summary>
+    ''' Mails the voucher to its address (Email) with the format of its print rule and records it
+    ''' as sent: 1 once sent; 0 when it failed (the reason in ErrorMessage).
+    ''' </summary>
+    Public Function SendByMailSelector(ByVal Info As CLS_ComprobanteInfo) As Integer
+        Try
+            m_Comprobantes.SendByMail(Info, m_Comprobantes.GetComprobantePrintRule(Info))
+            m_ErrorMessage = ""
+            Return 1
+        Catch ex As Exception
+            m_ErrorMessage = ex.Message
+            Return 0
+        End Try
+    End Function
+#End Region
+
+#Region "Changes"
+    ''' <summary>
+    ''' Cancels the checked vouchers not yet cancelled: each is recorded as cancelled now (what the
+    ''' SAT's monthly report reads). Asks first unless Silencioso.
+    ''' </summary>
+    Public Sub Cancel(ByVal Selection As GridCheckMarksSelection, ByVal Progress As XtraProgressControl, ByVal Silencioso As Boolean)
+        If Not HasSelection(Selection) Then Exit Sub
+        If Not Silencioso AndAlso MessageBox.Show(String.Format("¿Desea cancelar la(s) [{0}] factura(s) seleccionada(s)?", Selection.SelectedCount), "Pregunta",
+                                                  MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then Exit Sub
+        Dim cancelled As Integer = ForEachComprobante(Selection, Progress, Sub(row, info) CancelComprobante(info))
+        If Not Silencioso Then MessageBox.Show(String.Format("Se cancelaron {0} factura(s).", cancelled), "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
+    End Sub
+
+    Friend Sub CancelComprobante(ByVal Info As CLS_ComprobanteInfo)
+        If Info.IsCancelled Then Throw New Exception(String.Format("La factura {0}{1} ya está cancelada.", Info.FolioSeries, Info.FolioNumber))
+        Info.IsCancelled = True
+        Info.CancelledOn = Now
+        m_Comprobantes.Save(Info)
+    End Sub
+
+    ''' <summary>
+    ''' Copies the pre-invoice of each checked voucher into a new pre-invoice of the same book (not
+    ''' yet invoiced, dated today) and tells their numbers.
+    ''' </summary>
+    Public Sub CopyOperation(ByVal Selection As GridCheckMarksSelection, ByVal Progress As XtraProgressControl)
+        Dim copies As New List(Of Integer)
+        ForEachComprobante(Selection, Progress, Sub(row, info)
+                                                    Dim operations As New CLS_OperacionBAL
+                                                    Dim op As CLS_OperacionInfo = operations.GetOperacionByComprobante(Nothing, info.OperationBookId, info.OperationId)
+                                                    If op Is Nothing Then Throw New Exception(String.Format("La factura {0}{1} no tiene prefactura.", info.FolioSeries, info.FolioNumber))
+                                                    op.FolioNumber = 0
+                                                    op.UUID = ""
+                                                    op.IsGenerated = False
+                                                    op.FechaFactura = Date.Today
+                                                    op.InvoiceDate = Nothing
+                                                    op.FechaTimbrado = Nothing
+                                                    copies.Add(operations.Save(op))
+                                                End Sub)
+        If copies.Count > 0 Then MessageBox.Show(String.Format("Se crearon las prefacturas: {0}.", String.Join(", ", copies)), "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
+    End Sub
+
+    ''' <summary>
+    ''' Checks the addenda of each checked voucher (CLS_Addenda.VerifyAddenda).
+    ''' </summary>
+    Public Sub AddAddenda(ByVal Selection As GridCheckMarksSelection)
+        ForEachComprobante(Selection, Nothing, Sub(row, info) CLS_Addenda.VerifyAddenda(info))
+    End Sub
+#End Region
+
+#Region "Export"
+    ''' <summary>
+    ''' Writes the XML of each checked voucher into the folder the user picks.
+    ''' </summary>
+    Public Sub ExportXML(ByVal Selection As GridCheckMarksSelection)
+        ExportFiles(Selection, Sub(folder, info) CLS_Utils.WriteFiles(folder, info, True, False))
+    End Sub
+
+    ''' <summary>
+    ''' Writes a PDF of each checked voucher into the folder the user picks: its printed
+    ''' representation; for a received voucher, the PDF attached to it when there is one.
+    ''' </summary>
+    Public Sub ExportPDF(ByVal Selection As GridCheckMarksSelection, Optional ByVal Direction As CLS_ComprobanteInfo.eCFDDirection = CLS_ComprobanteInfo.eCFDDirection.Emitidas)
+        ExportFiles(Selection, Sub(folder, info)
+                                   If Direction = CLS_ComprobanteInfo.eCFDDirection.Recibidas AndAlso CLS_FacturaPreview.AttachedPdf(info, folder) <> "" Then Exit Sub
+                                   CLS_Utils.WriteFiles(folder, info, False, True)
+                               End Sub)
+    End Sub
+
+    Private Sub ExportFiles(ByVal Selection As GridCheckMarksSelection, ByVal Write As Action(Of String, CLS_ComprobanteInfo))
+        If Not HasSelection(Selection) Then Exit Sub
+        Dim folder As String = CLS_Utils.AskForFolder()
+        If folder = "" Then Exit Sub
+        Dim written As Integer = ForEachComprobante(Selection, Nothing, Sub(row, info) Write(folder, info))
+        MessageBox.Show(String.Format("Se exportaron {0} archivo(s) a {1}.", written, folder), "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
+    End Sub
+#End Region
+
+#Region "SAT"
+    ''' <summary>
+    ''' Checks the CFD file Archivo against the SAT's list of certificates (loaded by the download of
+    ''' the certificates): its issuer's certificate must be in force on the voucher's date. Shows
+    ''' the answer.
+    ''' </summary>
+    Public Sub ValidarContraElSAT(ByVal Archivo As String)
+        Try
+            Dim root As XElement = XDocument.Load(Archivo).Root
+            Dim emisor As XElement = root.Elements().FirstOrDefault(Function(x) x.Name.LocalName = "Emisor")
+            Dim rfc As String = Attribute(emisor, "Rfc")
+            Dim serial As String = Attribute(root, "NoCertificado")
+            Dim fecha As Date = Date.Parse(Attribute(root, "Fecha"), Globalization.CultureInfo.InvariantCulture)
+            If New CLS_CertificadoBAL().CertificateIsValidForSAT(rfc, serial, fecha) Then
+                MessageBox.Show(String.Format("El certificado {0} de {1} está vigente ante el SAT el {2:d}.", serial, rfc, fecha), "Validación SAT", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Else
+                MessageBox.Show(String.Format("El certificado {0} de {1} no está vigente ante el SAT el {2:d}.", serial, rfc, fecha), "Validación SAT", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            End If
+        Catch ex As Exception
+            MessageBox.Show(String.Format("CLS_Invoices.ValidarContraElSAT: {0}", ex.Message))
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' An attribute's value whatever its case (CFD 2 writes rfc, CFDI 3.3 Rfc); "" when missing.
+    ''' </summary>
+    Private Shared Function Attribute(ByVal Element As XElement, ByVal Name As String) As String
+        If Element Is Nothing Then Return ""
+        Dim a As XAttribute = Element.Attributes().FirstOrDefault(Function(x) String.Equals(x.Name.LocalName, Name, StringComparison.OrdinalIgnoreCase))
+        Return If(a Is Nothing, "", a.Value)
+    End Function
+#End Region
+
+    ''' <summary>
+    ''' False, after telling the user, when no voucher is checked.
+    ''' </summary>
+    Private Shared Function HasSelection(ByVal Selection As GridCheckMarksSelection) As Boolean
+        If Selection IsNot Nothing AndAlso Selection.SelectedCount > 0 Then Return True
+        MessageBox.Show("Debe seleccionar al menos una factura.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Runs Work on each checked row and its voucher, a step of Progress each; the errors go to
+    ''' ErrorMessage and are shown at the end. Returns on how many it succeeded.
+    ''' </summary>
+    Private Function ForEachComprobante(ByVal Selection As GridCheckMarksSelection, ByVal Progress As XtraProgressControl, ByVal Work As Action(Of Object, CLS_ComprobanteInfo)) As Integer
+        If Not HasSelection(Selection) Then Return 0
+        Dim rows As List(Of Object) = CLS_Utils.SelectedRows(Selection)
+        Dim errors As New List(Of String)
+        Dim done As Integer = 0
+        If Progress IsNot Nothing Then
+            Progress.Visible = True
+            Progress.BringToFront()
+            Progress.Reset()
+            Progress.MaxValue = rows.Count
+        End If
+        Try
+            For Each row As Object In rows
+                Try
+                    Work(row, CLS_Utils.Comprobante(row))
+                    done += 1
+                Catch ex As Exception
+                    errors.Add(ex.Message)
+                End Try
+                If Progress IsNot Nothing Then Progress.PerformStep()
+                Application.DoEvents()
+            Next
+        Finally
+            If Progress IsNot Nothing Then Progress.Visible = False
+        End Try
+        m_ErrorMessage = String.Join(Environment.NewLine, errors)
+        If errors.Count > 0 Then MessageBox.Show(m_ErrorMessage, "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+        Return done
+    End Function
+
+End Class

@@ -1,0 +1,44 @@
+Imports LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer
+
+''' <summary>
+''' "Nueva Operación" (menus A. Nueva Factura [CA] and I. Nueva Prefactura [130110]): picks the
+''' series (cboSerie, its value the series' Id); Serie is the chosen one and OperationBook the book
+''' of its pre-invoices (0 while none is chosen).
+''' </summary>
+Public Class FC210010
+    Inherits LORVAVEX.PROCNASA.Forms.Generic.xFrmSimpleComboSelector
+
+    Public cboSerie As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .DisplayMember = "Serie", .ValueMember = "Id"}
+    Public Property ViewSeries As String = ""
+    Public Property ViewOperation As String = ""
+
+    Public Sub New()
+        Text = "Nueva Operación"
+        InstructionsLabelControl.Text = "Seleccione la serie de la operación."
+        LabelControl.Text = "Serie:"
+        cboSerie.Bounds = ComboBoxEdit.Bounds
+        ComboBoxEdit.Visible = False
+        Controls.Add(cboSerie)
+    End Sub
+
+    Private Sub FC210010_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        Try
+            cboSerie.DataSource = New CLS_SerieBAL().GetSeries()
+        Catch ex As Exception
+            MessageBox.Show(String.Format("FC210010_Load: {0}", ex.Message))
+        End Try
+    End Sub
+
+    Public ReadOnly Property Serie As CLS_SerieInfo
+        Get
+            Return TryCast(cboSerie.SelectedItem, CLS_SerieInfo)
+        End Get
+    End Property
+
+    Public ReadOnly Property OperationBook As Integer
+        Get
+            Return If(Serie Is Nothing, 0, Serie.BookId)
+        End Get
+    End Property
+
+End Class

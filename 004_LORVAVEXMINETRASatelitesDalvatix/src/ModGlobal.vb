@@ -1,0 +1,96 @@
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
+Imports LORVAVEX.PROCNASA.BusinessLayer
+
+''' <summary>
+''' The invoicing entries that the main screen calls from this library, and its embedded files.
+''' </summary>
+Public Module ModGlobal
+
+    ''' <summary>
+    ''' The full name of the program's issued-invoices screen ("Facturas Emitidas"). The program
+    ''' references this library, so the screen is found among the loaded assemblies by name.
+    ''' </summary>
+    Private Const ComprobantesEmitidosForm As String = "LORVAVEX.MINETRA.Satelites.Dalvatix.xFEC540010"
+
+    ''' <summary>
+    ''' The book of the folio series (CLS_SerieBAL's book).
+    ''' </summary>
+    Private Const SeriesBookKey As String = "eFact_Folios"
+
+    ''' <summary>
+    ''' The folios: the series' folio book (eFact_Folios) in the book editor.
+    ''' </summary>
+    Public Sub PerformMenuFoliosClick(ByVal Parent As Form, ByVal e As Microsoft.VisualBasic.ApplicationServices.StartupEventArgs)
+        PerformBookClick(SeriesBookKey, e)
+    End Sub
+
+    ''' <summary>
+    ''' The series: the series book (eFact_Folios, each document a series) in the book editor.
+    ''' </summary>
+    Public Sub PerformMenuSeriesClick(ByVal Parent As Form, ByVal e As Microsoft.VisualBasic.ApplicationServices.StartupEventArgs)
+        PerformBookClick(SeriesBookKey, e)
+    End Sub
+
+    ''' <summary>
+    ''' Opens the book BookKey in the book editor, with the help address of the URLDOC argument
+    ''' when the program was started with one.
+    ''' </summary>
+    Private Sub PerformBookClick(ByVal BookKey As String, ByVal e As Microsoft.VisualBasic.ApplicationServices.StartupEventArgs)
+        Try
+            Dim BookId As Integer = New CLS_Book().GetId(BookKey)
+            If BookId <= 0 Then
+                MessageBox.Show(String.Format("No existe el book {0}", BookKey), "Importante", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
+            End If
+            Using myForm As New WinForms.eBook.xEBC110014
+                With myForm
+                    .BookId = BookId
+                    If Not e Is Nothing Then
+                        Dim strDocumentation As String = CLS_ExecutableArguments.ArgumentRequest(e.CommandLine, "URLDOC")
+                        If Not String.IsNullOrEmpty(strDocumentation) Then .UrlDocumentation = strDocumentation
+                    End If
+                    .WindowState = FormWindowState.Normal
+                    .ShowDialog()
+                End With
+            End Using
+        Catch ex As Exception
+            MessageBox.Show(String.Format("{0}{1}", "ModGlobal.PerformBookClick: ", ex.Message))
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The issued invoices ("Facturas Emitidas"): inside Parent, or as a dialog when there is none.
+    ''' That screen takes no operation or series, so ViewOperation and ViewSeries are not passed on.
+    ''' </summary>
+    Public Sub PerformMenuComprobantesEmitidosClick(ByVal Parent As Form, ByVal ViewOperation As String, Optional ByVal ViewSeries As String = "")
+        Try
+            Dim formType As Type = (From a In AppDomain.CurrentDomain.GetAssemblies() Let t = a.GetType(ComprobantesEmitidosForm) Where t IsNot Nothing Select t).FirstOrDefault()
+            If formType Is Nothing Then Throw New Exception(String.Format("No se encuentra la forma {0}.", ComprobantesEmitidosForm))
+            Dim myForm As Form = CType(Activator.CreateInstance(formType), Form)
+            If Not Parent Is Nothing Then
+                myForm.MdiParent = Parent
+                myForm.Show()
+            Else
+                myForm.ShowDialog()
+            End If
+        Catch ex As Exception
+            MessageBox.Show(String.Format("{0}{1}", "ModGlobal.PerformMenuComprobantesEmitidosClick: ", ex.Message))
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The bytes of a file embedded in this library; ResourceName is its full manifest name
+    ''' (e.g. "LORVAVEX.MINETRA.Satelites.Dalvatix.eFacturasWinForms.Amece.xsd").
+    ''' </summary>
+    Public Function LoadEmbeddedFileResource(ByVal ResourceName As String) As Byte()
+        Try
+            Using stream As IO.Stream = Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(ResourceName)
+                If stream Is Nothing Then Throw New Exception(String.Format("No existe el recurso {0}.", ResourceName))
+                Return CLS_FileAccess.GetStreamAsByteArray(stream)
+            End Using
+        Catch ex As Exception
+            Throw New Exception(String.Format("ModGlobal.LoadEmbeddedFileResource: {0}", ex.Message))
+        End Try
+    End Function
+
+End Module
