@@ -17,6 +17,11 @@ namespace DevExpress.XtraReports.UI
         internal byte[] Layout = Encoding.UTF8.GetBytes("<XtraReportsLayout />");
 
         public void SaveLayout(Stream stream) => stream.Write(Layout, 0, Layout.Length);
+
+        public void LoadLayout(Stream stream)
+        {
+            using (var copy = new MemoryStream()) { stream.CopyTo(copy); Layout = copy.ToArray(); }
+        }
     }
 }
 

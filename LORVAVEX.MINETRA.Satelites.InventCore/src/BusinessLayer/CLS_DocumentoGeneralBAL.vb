@@ -1,0 +1,70 @@
+Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
+Imports LORVAVEX.MINETRA.Satelites.InventCore.EntityObjects
+
+Namespace BusinessLayer
+
+    ''' <summary>
+    ''' The general documents of a warehouse, kept in its book INV_DocumentoGeneral.
+    ''' </summary>
+    Public Class CLS_DocumentoGeneralBAL
+
+        Public Const BookName As String = "INV_DocumentoGeneral"
+
+        ''' <summary>
+        ''' Saves the document with its lines in the warehouse's database (ConnString) and gives its
+        ''' number.
+        ''' </summary>
+        Public Function Save(ByVal Info As CLS_DocumentoGeneralInfo, ByVal ConnString As String) As Integer
+            Try
+                Dim header As New List(Of CLS_FieldValues) From {
+                    New CLS_FieldValues("TipodeDocumento", Info.TipodeDocumento), New CLS_FieldValues("ClaveDepartamen", Info.ClaveDepartamen),
+                    New CLS_FieldValues("NombreDepartame", Info.NombreDepartame), New CLS_FieldValues("Estatus", Info.Estatus),
+                    New CLS_FieldValues("Factura", Info.Factura), New CLS_FieldValues("FechaDocumento", Info.FechaDocumento),
+                    New CLS_FieldValues("Observaciones2", Info.Observaciones2), New CLS_FieldValues("TipodeIVA", Info.TipodeIVA),
+                    New CLS_FieldValues("RFCCliente", Info.RFCCliente), New CLS_FieldValues("RSCliente", Info.RSCliente),
+                    New CLS_FieldValues("TotalSubTotal", Info.TotalSubTotal), New CLS_FieldValues("TotalImpuestos", Info.TotalImpuestos),
+                    New CLS_FieldValues("IEPS", Info.IEPS), New CLS_FieldValues("TotalGeneral", Info.TotalGeneral), New CLS_FieldValues("GranTotal", Info.GranTotal)}
+                Dim lines As New List(Of List(Of CLS_FieldValues))
+                For Each line As CLS_DocumentoGeneralDETInfo In Info.Detalle
+                    lines.Add(New List(Of CLS_FieldValues) From {
+                        New CLS_FieldValues("Codigo", line.Codigo), New CLS_FieldValues("Descripcion", line.Descripcion),
+                        New CLS_FieldValues("Cantidad", line.Cantidad), New CLS_FieldValues("PrecioUnitario", line.PrecioUnitario),
+                        New CLS_FieldValues("SubTotal", line.SubTotal), New CLS_FieldValues("PorcIVA", line.PorcIVA),
+                        New CLS_FieldValues("ValorIVA", line.ValorIVA), New CLS_FieldValues("PorcIEPS", line.PorcIEPS),
+                        New CLS_FieldValues("ValorIEPS", line.ValorIEPS)})
+                Next
+                Return Functions.InsertinBook(BookName, header, lines, ConnString)
+            Catch ex As Exception
+                Throw New Exception("CLS_DocumentoGeneralBAL.Save: " & ex.Message)
+            End Try
+        End Function
+
+    End Class
+
+    ''' <summary>
+    ''' The departments of a warehouse, kept in its book INV_Departamento.
+    ''' </summary>
+    Public Class CLS_DepartamentoBAL
+
+        Public Const BookName As String = "INV_Departamento"
+
+        ''' <summary>
+        ''' The first department meeting the condition (SQL on the book's columns) in the warehouse's
+        ''' database (ConnString); Nothing when none does.
+        ''' </summary>
+        Public Function GetEntityObject(ByVal Filter As String, ByVal ConnString As String) As CLS_DepartamentoInfo
+            Try
+                Dim table As String = Functions.GetHeaderTableName(BookName, ConnString)
+                If table = "" Then Return Nothing
+                Dim rows As DataTable = PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(String.Format("SELECT Clave, Descripcion FROM [{0}] WHERE NUM_DOC > 0 AND ({1})", table, Filter), ConnString)
+                If rows.Rows.Count = 0 Then Return Nothing
+                Return New CLS_DepartamentoInfo With {.Clave = rows.Rows(0)("Clave").ToString(), .Descripcion = rows.Rows(0)("Descripcion").ToString()}
+            Catch ex As Exception
+                Throw New Exception("CLS_DepartamentoBAL.GetEntityObject: " & ex.Message)
+            End Try
+        End Function
+
+    End Class
+
+End Namespace

@@ -1,0 +1,8 @@
+Imports System.Reflection
+Imports System.Runtime.InteropServices
+
+<Assembly: AssemblyTitle("LORVAVEX.MINETRA.Satelites.InventCore")>
+<Assembly: AssemblyProduct("LORVAVEX.MINETRA.Satelites.InventCore")>
+<Assembly: ComVisible(False)>
+<Assembly: AssemblyVersion("1.0.0.0")>
+<Assembly: AssemblyFileVersion("1.0.0.0")>
