@@ -30,6 +30,7 @@ need_packages() {
   local missing=()
   command -v mono >/dev/null || missing+=(mono-devel)
   command -v xvfb-run >/dev/null || missing+=(xvfb xauth)
+  command -v xdotool >/dev/null || missing+=(xdotool)
   command -v mariadbd >/dev/null || missing+=(mariadb-server)
   command -v openssl >/dev/null || missing+=(openssl)
   /usr/bin/python3 -c "import pyftpdlib" 2>/dev/null || missing+=(python3-pyftpdlib)

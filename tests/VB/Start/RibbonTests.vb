@@ -1,0 +1,237 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports DevExpress.XtraBars
+Imports DevExpress.XtraGrid
+Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.InternalBooks
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.InternalBooks
+Imports LORVAVEX.MINETRA.Satelites.Dalvatix
+Imports LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer.AssemblyStructures
+Imports LORVAVEX.MINETRA.WinForms
+Imports LORVAVEX.PROCNASA
+
+''' <summary>
+''' The handlers of the main form's ribbon and application menu, one test per group of jobs, each
+''' reaching the first-commit screens of its group. Behind the licence check: the test sets CONFIG
+''' and gUsuario itself and shows the main form with its Load skipped (Load signs in and checks the
+''' licence, whose refusal ends the process).
+''' </summary>
+<Collection("GUI")>
+Public Class RibbonTests
+    Implements IDisposable
+
+    Private ReadOnly Main As xFEM100011
+
+    Public Sub New()
+        [GLOBAL].CONFIG = New BusinessLayer.CLS_Config99("Lorvavex")
+        [GLOBAL].CONFIG.Read()
+        [GLOBAL].gUsuario = New Classes.CLS_USUARIO With {.ID = 1, .Login = "prueba", .Nombre = "Usuario de prueba"}
+        Call New CLS_eFacturacion().ExecuteAssemblyBookStructure()
+        Main = New xFEM100011
+        ' Load returns at once while bEnableEvents is False; its Finally sets it back to True.
+        GetType(xFEM100011).GetField("bEnableEvents", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Main, False)
+        Main.Show()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Main.Close()
+        Main.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' A series for the menus that need one configured (ValidaSeries).
+    ''' </summary>
+    Private Shared Sub NewSerie()
+        DalvatixTests.NewSerie(Guid.NewGuid().ToString("N").Substring(0, 6).ToUpperInvariant(), New CLS_Book().GetId("eFact_Operaciones"))
+    End Sub
+
+    ''' <summary>
+    ''' Clicks the ribbon or menu item and gives the form of type T it opened, as a child of the main
+    ''' form, a window of its own or a dialog; Look sees it before it is closed. Any other dialog on
+    ''' the way is handed to Answer (closed when none is given), its caption kept for the message.
+    ''' </summary>
+    Private Function Click(Of T As Form)(ByVal itemName As String, Optional ByVal answer As Action(Of Form) = Nothing, Optional ByVal look As Action(Of T) = Nothing) As T
+        Dim item As BarItem = CType(GetType(xFEM100011).GetProperty(itemName, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(Main), BarItem)
+        Dim seen As T = Nothing
+        Dim others As New List(Of String)
+        Using timer As New Timer With {.Interval = 100}
+            AddHandler timer.Tick,
+                Sub()
+                    For Each dialog As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToArray()
+                        If TypeOf dialog Is T Then
+                            seen = CType(dialog, T)
+                            If look IsNot Nothing Then look(seen)
+                            dialog.Close()
+                        ElseIf answer IsNot Nothing AndAlso Not others.Contains(dialog.Text) Then
+                            others.Add(dialog.Text)
+                            answer(dialog)
+                        Else
+                            others.Add(dialog.Text)
+                            dialog.Close()
+                        End If
+                    Next
+                End Sub
+            timer.Start()
+            item.PerformClick()
+            Application.DoEvents()
+        End Using
+        If seen Is Nothing Then
+            seen = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+            Assert.True(seen IsNot Nothing, String.Format("{0} did not open {1} (dialogs: {2})", itemName, GetType(T).Name, String.Join(", ", others)))
+            If look IsNot Nothing Then look(seen)
+            seen.Close()
+        End If
+        Return seen
+    End Function
+
+    ''' <summary>
+    ''' Catalogues (A. Empresa): the book editor on the company book.
+    ''' </summary>
+    <Fact>
+    Public Sub CatalogueOpensItsBookInTheBookEditor()
+        Assert.Equal(New CLS_Book().GetId("eFact_CompanyInfo"), Click(Of eBook.xEBC110014)("rbbtnEmpresa").BookId)
+    End Sub
+
+    ''' <summary>
+    ''' SAT seals and folios (T. Actualización de Sellos y Folios del SAT).
+    ''' </summary>
+    <Fact>
+    Public Sub SatSealsAndFoliosOpenTheirSchedule()
+        Click(Of xFEC720010)("AcualizacionSellosFoliosSATBButtonItm")
+    End Sub
+
+    ''' <summary>
+    ''' Print formats (W. Formatos Impresión).
+    ''' </summary>
+    <Fact>
+    Public Sub PrintFormatsOpenTheirList()
+        Click(Of xFEC710011)("FormatosImpresionBButtonItm")
+    End Sub
+
+    ''' <summary>
+    ''' Configuration assistants: the general one and the ReciboNET one (which marks the screen).
+    ''' </summary>
+    <Fact>
+    Public Sub ConfigurationAssistantsOpenTheParametersScreen()
+        Assert.False(Click(Of xFEC790010)("AsistenteBarButtonItem").IsReciboNET)
+        Assert.True(Click(Of xFEC790010)("AsistConfigInicialRecibonetBButtonItm").IsReciboNET)
+    End Sub
+
+    ''' <summary>
+    ''' Addenda configuration (H. Configuración Addenda).
+    ''' </summary>
+    <Fact>
+    Public Sub AddendaConfigurationOpensThePrintFilters()
+        Click(Of xFEC700010)("BarButtonItemAddenda")
+    End Sub
+
+    ''' <summary>
+    ''' Invoicing: pending to send (the 007 list, with a series configured) and the import to pre-invoices.
+    ''' </summary>
+    <Fact>
+    Public Sub InvoicingOpensPendingToSendAndImportToPreInvoices()
+        NewSerie()
+        Click(Of xFEC510010)("PendienteEnvioBarButtonItem")
+        Click(Of xFEC640013)("ImportBarButtonItem")
+    End Sub
+
+    ''' <summary>
+    ''' Imports: each Excel import of the menu, and the CFD import after its direction is picked.
+    ''' </summary>
+    <Fact>
+    Public Sub ImportsOpenTheirScreens()
+        Click(Of xFEC640010)("ImportacionPrefacturasExcelBButtonItm")
+        Click(Of xFEC640013)("ImportacionFacturasExcelInterfaseBButtonItm")
+        Click(Of xFEC750013)("ImportacionFacturasExcelInterfaseTMPBButtonItm")
+        Click(Of xFEC780010)("ImportacionFacturasExcelInterfase2018BButtonItm")
+        Dim import As eFacturasWinForms.xFEC610010 = Click(Of eFacturasWinForms.xFEC610010)("ImportCFDBarButtonItem",
+            Sub(selector)
+                CType(selector, Forms.Generic.xFrmSimpleComboSelector).ComboBoxEdit.SelectedIndex = 1
+                selector.DialogResult = DialogResult.OK
+            End Sub)
+        Assert.Equal(CLS_ComprobanteInfo.eCFDDirection.Recibidas, import.CFDDirection)
+    End Sub
+
+    ''' <summary>
+    ''' Queries: issued and cancelled invoices (the cancelled ReciboNET ones marked as such).
+    ''' </summary>
+    <Fact>
+    Public Sub QueriesOpenIssuedAndCancelledInvoices()
+        NewSerie()
+        Click(Of xFEC540010)("rbbtnEmitidas")
+        Assert.False(Click(Of xFEC550010)("rbbtnCanceladas").IsReciboNET)
+        Assert.True(Click(Of xFEC550010)("FacturasCanceladasBButtonItm").IsReciboNET)
+    End Sub
+
+    ''' <summary>
+    ''' Payments and withholdings: each subset opens in the subset viewer.
+    ''' </summary>
+    <Fact>
+    Public Sub PaymentsAndWithholdingsOpenTheirSubsets()
+        Dim bookId As Integer = New CLS_Book().GetId("eFact_Folios")
+        For Each code As String In {"RecepcionPagoSubset", "RecepcionPagoRecibidosSubset", "SubSet-RetencionGeneradaView"}
+            If New CLS_SubSet().GetSubSetConfiguration(code) Is Nothing Then
+                Call New CLS_SubSet().Save(New CLS_SubsetInfo With {.Code = code, .Title = code, .SourceType = CLS_SubsetInfo.eSubSetSourceType.Book, .SourceId = bookId})
+            End If
+        Next
+        For Each item As String In {"PagosEmitidasFormButton", "PagosRecibidosFormButton", "RetencionesEmitidasFormButton"}
+            Click(Of eBook.Forms.xEBC560012_old)(item)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' SAT file, stock exits, sending a CFD, daily close and rebuilding pre-invoices.
+    ''' </summary>
+    <Fact>
+    Public Sub ProcessesOpenTheirScreens()
+        NewSerie()
+        Click(Of xFEC560010)("rbbtnSatFile")
+        Click(Of xFEC760010)("rbbtnSalidaInventarios")
+        Click(Of xFEC760010)("MonitorInterfaseBButtonItm")
+        Click(Of xFEP110010)("SendCFD2CustomerBarButtonItem")
+        Click(Of xFEP140010)("CierreDiarioBarButtonItem")
+        Click(Of xFEP140010)("ReconstruirPrefacturaBarButtonItem")
+    End Sub
+
+    ''' <summary>
+    ''' Parameters in use: the program's parameters (My.Resources.ParametrosDalvatix) in its grid.
+    ''' </summary>
+    <Fact>
+    Public Sub ParametersInUseShowTheProgramsParameters()
+        Dim parameters As DataTable = Nothing
+        Click(Of xFEC790010)("ParametrosUsoBarButtonItem",
+                             look:=Sub(screen) parameters = CType(CType(screen.Controls.Find("ParamGridControl", True).Single(), GridControl).DataSource, DataTable))
+        Assert.Contains(parameters.Rows.Cast(Of DataRow)(), Function(r) r("Parameter").ToString() = "login")
+        Assert.Contains(parameters.Rows.Cast(Of DataRow)(), Function(r) r("Parameter").ToString() = "URLDOC=")
+    End Sub
+
+    ''' <summary>
+    ''' The visible "Descargar Catalogos del SAT" button loads the SAT's catalogue workbook into its books.
+    ''' </summary>
+    <Fact>
+    Public Sub DownloadSatCataloguesButtonLoadsTheCatalogues()
+        Dim sheet As New DataTable("c_Moneda")
+        sheet.Columns.Add("c_Moneda")
+        sheet.Columns.Add("Descripcion")
+        sheet.Rows.Add("MXN", "Peso Mexicano")
+        BusinessLayer.CLS_Excel.Save2ExcelFile(sheet, IO.Path.Combine(Environment.GetEnvironmentVariable("SAT_FTP_DIR"), "catalogos", "catCFDI.xlsx"))
+        Dim item As BarItem = CType(GetType(xFEM100011).GetProperty("BarButtonItem3", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Main), BarItem)
+        item.PerformClick()
+        Assert.Equal("Peso Mexicano", DataAccess.SqlHelper.ExecuteScalar("SELECT Descripcion FROM SAT_c_Moneda WHERE Clave = 'MXN'", [GLOBAL].CONFIG.SystemConnectionString).ToString())
+    End Sub
+
+    ''' <summary>
+    ''' Customer menus whose Handles named other controls: the two Excel imports and the Selnelia
+    ''' issued invoices.
+    ''' </summary>
+    <Fact>
+    Public Sub CustomerMenusOpenTheirScreens()
+        Click(Of xFEC640011)("ImportArchivoExcelMiveViaBButtonItm")
+        Click(Of xFEC650011)("ImportArchivosExcelBellaLiaBButtonItm")
+        Click(Of xFEC540110)("FacturasEmitidasSelneliaBButtonItm")
+    End Sub
+
+End Class
