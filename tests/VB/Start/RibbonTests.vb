@@ -12,6 +12,10 @@ Imports LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer.AssemblyStructures
 Imports LORVAVEX.MINETRA.WinForms
 Imports LORVAVEX.PROCNASA
 
+' The tests share the program's one GLOBAL.CONFIG and the stand-ins' files (the SAT's FTP folder), so their
+' collections run one after another.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' The handlers of the main form's ribbon and application menu, one test per group of jobs, each
 ''' reaching the first-commit screens of its group. Behind the licence check: the test sets CONFIG
