@@ -98,9 +98,24 @@ write_sql_env() {
   } >"$SQL_ENV"
 }
 
+# One set of services per machine at a time: the ports are fixed, so a second checkout waits here until the first
+# one's run has ended (the lock is held until the calling script exits) and its ports are free.
+take_ports() {
+  exec 9>/tmp/lorvavex-services.lock
+  flock 9
+  local port
+  for port in "$SQL_PORT" "$LICENSE_PORT" "$FTP_PORT" "$SMTP_PORT"; do
+    for _ in $(seq 1 900); do
+      (exec 3<>"/dev/tcp/127.0.0.1/$port") 2>/dev/null || break
+      sleep 1
+    done
+  done
+}
+
 start_services() {
   mkdir -p "$RUN"
   stop_services
+  take_ports
   start_mariadb
   load_databases
   dotnet "$STANDIN" serve "$SQL_PORT" "$(mariadb_socket)" >"$RUN/sqlserver.log" 2>&1 &
