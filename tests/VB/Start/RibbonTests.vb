@@ -59,6 +59,10 @@ Public Class RibbonTests
     ''' </summary>
     Private Function Click(Of T As Form)(ByVal itemName As String, Optional ByVal answer As Action(Of Form) = Nothing, Optional ByVal look As Action(Of T) = Nothing) As T
         Dim item As BarItem = CType(GetType(xFEM100011).GetProperty(itemName, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(Main), BarItem)
+        Return Opens(Of T)(itemName, AddressOf item.PerformClick, answer, look)
+    End Function
+
+    Private Shared Function Opens(Of T As Form)(ByVal what As String, ByVal act As Action, Optional ByVal answer As Action(Of Form) = Nothing, Optional ByVal look As Action(Of T) = Nothing) As T
         Dim seen As T = Nothing
         Dim others As New List(Of String)
         Using timer As New Timer With {.Interval = 100}
@@ -79,12 +83,12 @@ Public Class RibbonTests
                     Next
                 End Sub
             timer.Start()
-            item.PerformClick()
+            act()
             Application.DoEvents()
         End Using
         If seen Is Nothing Then
             seen = Application.OpenForms.OfType(Of T)().FirstOrDefault()
-            Assert.True(seen IsNot Nothing, String.Format("{0} did not open {1} (dialogs: {2})", itemName, GetType(T).Name, String.Join(", ", others)))
+            Assert.True(seen IsNot Nothing, String.Format("{0} did not open {1} (dialogs: {2})", what, GetType(T).Name, String.Join(", ", others)))
             If look IsNot Nothing Then look(seen)
             seen.Close()
         End If
@@ -236,6 +240,25 @@ Public Class RibbonTests
         Click(Of xFEC640011)("ImportArchivoExcelMiveViaBButtonItm")
         Click(Of xFEC650011)("ImportArchivosExcelBellaLiaBButtonItm")
         Click(Of xFEC540110)("FacturasEmitidasSelneliaBButtonItm")
+    End Sub
+
+    ''' <summary>
+    ''' A launcher's third command-line argument (CheckAndPerformAppParams): a parameter of the list runs
+    ''' its MOD_General routine with the start-up arguments (here the company book, with the help address
+    ''' of URLDOC=); one not in the list runs nothing.
+    ''' </summary>
+    <Fact>
+    Public Sub CommandLineParameterOpensItsScreen()
+        Dim application As Object = Activator.CreateInstance(GetType(xFEM100011).Assembly.GetType("LORVAVEX.MINETRA.Satelites.Dalvatix.My.MyApplication"), True)
+        Dim perform As MethodInfo = application.GetType().GetMethod("CheckAndPerformAppParams", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim arguments As New ApplicationServices.StartupEventArgs(New System.Collections.ObjectModel.ReadOnlyCollection(Of String)({"prueba", "prueba", "PerformMenuCompaniaClick", "URLDOC=http://127.0.0.1/ayuda"}))
+        application.GetType().GetField("AppParams").SetValue(application, "PerformMenuCompaniaClick")
+        Dim editor As eBook.xEBC110014 = Opens(Of eBook.xEBC110014)("PerformMenuCompaniaClick", Sub() perform.Invoke(application, {arguments}))
+        Assert.Equal("http://127.0.0.1/ayuda", editor.UrlDocumentation)
+
+        application.GetType().GetField("AppParams").SetValue(application, "PerformMenuNoListada")
+        perform.Invoke(application, {arguments})
+        Assert.False(CBool(application.GetType().GetField("ExistParam").GetValue(application)))
     End Sub
 
 End Class
