@@ -7,12 +7,6 @@ Imports LORVAVEX.PROCNASA.BusinessLayer
 Public Module ModGlobal
 
     ''' <summary>
-    ''' The full name of the program's issued-invoices screen ("Facturas Emitidas"). The program
-    ''' references this library, so the screen is found among the loaded assemblies by name.
-    ''' </summary>
-    Private Const ComprobantesEmitidosForm As String = "LORVAVEX.MINETRA.Satelites.Dalvatix.xFEC540010"
-
-    ''' <summary>
     ''' The book of the folio series (CLS_SerieBAL's book).
     ''' </summary>
     Private Const SeriesBookKey As String = "eFact_Folios"
@@ -55,26 +49,6 @@ Public Module ModGlobal
             End Using
         Catch ex As Exception
             MessageBox.Show(String.Format("{0}{1}", "ModGlobal.PerformBookClick: ", ex.Message))
-        End Try
-    End Sub
-
-    ''' <summary>
-    ''' The issued invoices ("Facturas Emitidas"): inside Parent, or as a dialog when there is none.
-    ''' That screen takes no operation or series, so ViewOperation and ViewSeries are not passed on.
-    ''' </summary>
-    Public Sub PerformMenuComprobantesEmitidosClick(ByVal Parent As Form, ByVal ViewOperation As String, Optional ByVal ViewSeries As String = "")
-        Try
-            Dim formType As Type = (From a In AppDomain.CurrentDomain.GetAssemblies() Let t = a.GetType(ComprobantesEmitidosForm) Where t IsNot Nothing Select t).FirstOrDefault()
-            If formType Is Nothing Then Throw New Exception(String.Format("No se encuentra la forma {0}.", ComprobantesEmitidosForm))
-            Dim myForm As Form = CType(Activator.CreateInstance(formType), Form)
-            If Not Parent Is Nothing Then
-                myForm.MdiParent = Parent
-                myForm.Show()
-            Else
-                myForm.ShowDialog()
-            End If
-        Catch ex As Exception
-            MessageBox.Show(String.Format("{0}{1}", "ModGlobal.PerformMenuComprobantesEmitidosClick: ", ex.Message))
         End Try
     End Sub
 
