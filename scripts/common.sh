@@ -39,6 +39,10 @@ need_packages() {
     apt-get update -qq
     DEBIAN_FRONTEND=noninteractive apt-get install -y -qq "${missing[@]}" >/dev/null
   fi
+  if ! command -v cupsd >/dev/null && [ ! -x /usr/sbin/cupsd ]; then
+    apt-get update -qq
+    DEBIAN_FRONTEND=noninteractive apt-get install -y -qq --no-install-recommends cups-daemon >/dev/null
+  fi
 }
 
 build() {
@@ -144,7 +148,23 @@ start_services() {
       sleep 0.2
     done
   done
+  start_cups
   write_program_settings
+}
+
+# A printer for the screens that list the installed ones (PrinterSettings.InstalledPrinters asks CUPS): cupsd of
+# cups-daemon on a socket in run/ (CUPS_SERVER) with one raw queue, "Impresora", that prints to /dev/null.
+start_cups() {
+  local c="$RUN/cups"
+  mkdir -p "$c/spool" "$c/cache" "$c/state"; rm -f "$c/cups.sock"
+  printf 'ServerRoot %s\nRequestRoot %s/spool\nCacheDir %s/cache\nStateDir %s/state\nErrorLog %s/error_log\nAccessLog %s/access_log\nPageLog %s/page_log\nFileDevice Yes\n' \
+    "$c" "$c" "$c" "$c" "$c" "$c" "$c" >"$c/cups-files.conf"
+  printf 'Listen %s/cups.sock\nLogLevel warn\n' "$c" >"$c/cupsd.conf"
+  printf '<Printer Impresora>\nState Idle\nAccepting Yes\nDeviceURI file:///dev/null\n</Printer>\n' >"$c/printers.conf"
+  /usr/sbin/cupsd -f -c "$c/cupsd.conf" -s "$c/cups-files.conf" >>"$c/error_log" 2>&1 &
+  echo $! >"$RUN/cups.pid"
+  export CUPS_SERVER="$c/cups.sock"
+  for _ in $(seq 1 100); do [ -S "$CUPS_SERVER" ] && break; sleep 0.1; done
 }
 
 # The program's settings for this machine: Lorvavex.config.xml (CLS_Config99) and the licence-service address in
@@ -173,10 +193,10 @@ write_program_settings() {
 # Ends what start_services started (by the ids it wrote), waiting for each to go.
 stop_services() {
   local f pid
-  for f in "$RUN/smtp.pid" "$RUN/ftp.pid" "$RUN/licenseservice.pid" "$RUN/sqlserver.pid" "$RUN/mariadb.pid"; do
+  for f in "$RUN/cups.pid" "$RUN/smtp.pid" "$RUN/ftp.pid" "$RUN/licenseservice.pid" "$RUN/sqlserver.pid" "$RUN/mariadb.pid"; do
     [ -f "$f" ] || continue
     pid=$(cat "$f"); rm -f "$f"
-    grep -qa -e mariadbd -e SqlServerStandIn -e LicenseServiceStandIn -e pyftpdlib -e aiosmtpd "/proc/$pid/cmdline" 2>/dev/null || continue
+    grep -qa -e cupsd -e mariadbd -e SqlServerStandIn -e LicenseServiceStandIn -e pyftpdlib -e aiosmtpd "/proc/$pid/cmdline" 2>/dev/null || continue
     kill "$pid" 2>/dev/null || continue
     for _ in $(seq 1 100); do kill -0 "$pid" 2>/dev/null || break; sleep 0.2; done
   done

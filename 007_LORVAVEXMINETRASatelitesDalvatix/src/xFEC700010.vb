@@ -191,7 +191,7 @@ Public Class xFEC700010
                         ' must match that column.
                         Me.lupePlantilla.EditValue = System.Convert.ToDecimal(pInfo.TemplateId)
                         Me.spinCopias.Value = pInfo.Copias
-                        cmbPrinterList.SelectedText = pInfo.PrinterName
+                        cmbPrinterList.EditValue = pInfo.PrinterName
                         If Not pInfo.Rules Is Nothing AndAlso pInfo.Rules.Count > 0 Then
                             For Each pField As CLS_RuleInfo.CLS_RuleFieldsInfo In pInfo.Rules
                                 Dim pDtb As DataTable = CType(CType(Me.FieldsGridView.DataSource, System.Data.DataView).Table, System.Data.DataTable)

@@ -147,7 +147,11 @@ Public Class xFEC750013
 
         Catch ex As Exception
             ' Any read failure closes the form so a partly loaded sheet cannot be saved.
-            MessageBox.Show("ReadFileData: Verifique la información del archivo de excel la columna " & Val(rowFILE(0).ToString) + 1 & " correspondiente al RFC (" & rowFILE(2).ToString & " - " & rowFILE(3).ToString & ") se cerrará esta ventana para evitar cargar erróneas. " & ex.Message)
+            If rowFILE Is Nothing Then
+                MessageBox.Show("ReadFileData: " & ex.Message)
+            Else
+                MessageBox.Show("ReadFileData: Verifique la información del archivo de excel la columna " & Val(rowFILE(0).ToString) + 1 & " correspondiente al RFC (" & rowFILE(2).ToString & " - " & rowFILE(3).ToString & ") se cerrará esta ventana para evitar cargar erróneas. " & ex.Message)
+            End If
             Me.Close()
         End Try
     End Sub
