@@ -206,11 +206,12 @@ Namespace Interfaces
                                         ' with this exact casing are exempt from the empty check.
                                         If Not columna.ColumnName.Contains("Observaciones") Then
                                             If IsDBNull(Row(columna)) OrElse String.IsNullOrWhiteSpace(Row(columna).ToString) Then
-                                                ' The empty-value message is written to the new
-                                                ' header row, not to Row. ColDateFormatValidation
+                                                ' The empty-value message joins the row's other
+                                                ' messages in Row("ErrorMessage"), which is copied
+                                                ' to the header row last. ColDateFormatValidation
                                                 ' then stops validateFields from running catalog
                                                 ' checks on the empty value.
-                                                NewCEMUA_HeaderRow("ErrorMessage") = String.Format("{0} (El valor de la columna {1} del NumEmpleado [" & Row("NumEmpleado") & "] esta vacio , verificar informacion.)", NewCEMUA_HeaderRow("ErrorMessage"), columna)
+                                                Row("ErrorMessage") = String.Format("{0} (El valor de la columna {1} del NumEmpleado [" & Row("NumEmpleado") & "] esta vacio , verificar informacion.)", Row("ErrorMessage"), columna)
                                                 ColDateFormatValidation = False
                                             End If
                                         End If

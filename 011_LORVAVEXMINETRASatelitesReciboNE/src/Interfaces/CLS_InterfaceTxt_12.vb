@@ -644,14 +644,12 @@ Namespace Interfaces
 
                                     'Deducciones/Percepciones
                                     If IsValid(splitDash(1)) Then
-                                        ' IIf evaluates both calls. The code is looked up in both
-                                        ' the perception and the deduction catalogs, and a miss in
-                                        ' either one appends a message. Only one result is stored:
-                                        ' the perception value when the raw field is exactly
-                                        ' "014", otherwise the deduction value. The comparison
+                                        ' The code is looked up in one catalog: the perception
+                                        ' catalog when the raw field is exactly "014", otherwise
+                                        ' the deduction catalog. The comparison
                                         ' uses the untrimmed, unpadded field, so "14" is treated
                                         ' as a deduction here.
-                                        Row("TipoPercepcion_Deduccion") = IIf(splitDash(1) = "014", ValidateField(splitDash(1).Trim(), "TipoPercepcion", splitDash), ValidateField(splitDash(1).Trim(), "TipoDeduccion", splitDash))
+                                        Row("TipoPercepcion_Deduccion") = If(splitDash(1) = "014", ValidateField(splitDash(1).Trim(), "TipoPercepcion", splitDash), ValidateField(splitDash(1).Trim(), "TipoDeduccion", splitDash))
                                     Else
                                         ErroMessage = String.Format("{0} (El campo TipoPercepcion_Deduccion del RFC {1} en el grupo {2} es obligatorio)" & vbCrLf, ErroMessage, RFC, Grupo)
                                     End If
@@ -705,7 +703,7 @@ Namespace Interfaces
                                     ' concept is fixed to "INCAPACIDAD", and the discount also
                                     ' fills ImporteExento.
                                     If IsValid(splitDash(1)) Then
-                                        Row("TipoPercepcion_Deduccion") = IIf(splitDash(1) = "014", ValidateField(splitDash(1).Trim(), "TipoPercepcion", splitDash), ValidateField(splitDash(1).Trim(), "TipoDeduccion", splitDash))
+                                        Row("TipoPercepcion_Deduccion") = If(splitDash(1) = "014", ValidateField(splitDash(1).Trim(), "TipoPercepcion", splitDash), ValidateField(splitDash(1).Trim(), "TipoDeduccion", splitDash))
                                     Else
                                         ErroMessage = String.Format("{0} (El campo TipoPercepcion_Deduccion del RFC {1} en el grupo {2} es obligatorio)" & vbCrLf, ErroMessage, RFC, Grupo)
                                     End If

@@ -1,0 +1,343 @@
+Imports System.Globalization
+Imports System.Threading
+Imports NPOI.XSSF.UserModel
+Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks
+Imports LORVAVEX.MINETRA.CoreFoundation.Estuder.BusinessLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects
+Imports LORVAVEX.MINETRA.Satelites.Dalvatix
+Imports LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer
+Imports LORVAVEX.MINETRA.Satelites.ReciboNETCore.DataLayer
+Imports LORVAVEX.MINETRA.Satelites.ReciboNETCore.EntityLayer
+Imports LORVAVEX.MINETRA.Satelites.ReciboNETCore.Interfaces
+Imports LORVAVEX.PROCNASA
+Imports LORVAVEX.PROCNASA.DataAccess
+Imports ComprobanteBAL = LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer.CLS_ComprobanteBAL
+
+''' <summary>
+''' ReciboNET installed once as the launcher installs it (examples/Launcher): its SAT payroll catalogues come from
+''' a catalogue workbook the test places on the FTP stand-in.
+''' </summary>
+Public Class ReciboNetFixture
+
+    Public ReadOnly Modulo As New CLS_ReciboNet
+    Public ReadOnly Resultado As Integer
+
+    Public Sub New()
+        ReciboNetTests.Configura()
+        Dim book As New XSSFWorkbook()
+        For Each claves As String In {"c_Banco 002", "c_Estado NLE", "c_PeriodicidadPago 04", "c_RiesgoPuesto 1", "c_TipoContrato 01", "c_TipoDeduccion 002",
+                                      "c_TipoPercepcion 001 019 014", "c_TipoHoras 01", "c_TipoIncapacidad 01", "c_TipoJornada 01", "c_TipoNomina O",
+                                      "c_TipoOtroPago 002", "c_TipoRegimen 02", "c_OrigenRecurso IP", "c_RegimenFiscal 601"}
+            Dim catalogo As String() = claves.Split(" "c)
+            Dim sheet = book.CreateSheet(catalogo(0))
+            For r As Integer = 0 To catalogo.Length - 1
+                sheet.CreateRow(r).CreateCell(0).SetCellValue(If(r = 0, catalogo(0), catalogo(r)))
+                sheet.GetRow(r).CreateCell(1).SetCellValue(If(r = 0, "Descripcion", "Clave " & catalogo(r)))
+            Next
+        Next
+        Using file As New FileStream(Path.Combine(Environment.GetEnvironmentVariable("SAT_FTP_DIR"), "catalogos", "catCFDI.xlsx"), FileMode.Create)
+            book.Write(file)
+        End Using
+        Resultado = Modulo.ExecuteAssemblyBookStructure()
+    End Sub
+
+End Class
+
+''' <summary>
+''' The jobs of ReciboNETCore against the SQL Server and FTP stand-ins: the module's installation, the TXT and Excel
+''' importers (_12), the XML preview and import, and the receipts' data access. Behind the licence check: the test
+''' sets CONFIG and gUsuario.
+''' </summary>
+<Collection("ReciboNET")>
+Public Class ReciboNetTests
+    Implements IClassFixture(Of ReciboNetFixture)
+
+    Private ReadOnly Fixture As ReciboNetFixture
+    Private ReadOnly Tag As String = Guid.NewGuid().ToString("N").Substring(0, 6).ToUpperInvariant()
+    Private ReadOnly Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "recibonet-" & Guid.NewGuid().ToString("N"))).FullName
+
+    Public Sub New(ByVal Fixture As ReciboNetFixture)
+        Me.Fixture = Fixture
+        Configura()
+    End Sub
+
+    Friend Shared Sub Configura()
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("es-MX")
+        [GLOBAL].CONFIG = New BusinessLayer.CLS_Config99("Lorvavex")
+        [GLOBAL].CONFIG.Read()
+        [GLOBAL].gUsuario = New Classes.CLS_USUARIO With {.ID = 1, .Login = "prueba"}
+    End Sub
+
+    Private Shared Function Recibos(ByVal IdBitacora As Integer) As DataRow()
+        Return SqlHelper.ExecuteDatatable("SELECT * FROM eRecibos WHERE NUM_DOC > 0 AND IdBitacora = " & IdBitacora & " ORDER BY NUM_DOC", [GLOBAL].CONFIG.SystemConnectionString).Select()
+    End Function
+
+    ''' <summary>
+    ''' A line of the TXT layout: the tag and the fields given, then empty fields up to Count elements.
+    ''' </summary>
+    Private Shared Function Linea(ByVal Count As Integer, ByVal ParamArray Values() As String) As String
+        Dim fields(Count - 1) As String
+        Values.CopyTo(fields, 0)
+        Return String.Join("|", fields.Select(Function(f) If(f, "")))
+    End Function
+
+    Private Function ArchivoTxt(ByVal Rfc As String) As String
+        Dim dh As String() = Linea(32, "DH", "019", "019", "Horas extra", "100.00", "50.00").Split("|"c)
+        dh(28) = "1" : dh(29) = "01" : dh(30) = "2" : dh(31) = "150.00"
+        Dim file As String = Path.Combine(Folder, "nomina.txt")
+        IO.File.WriteAllLines(file, {
+            Linea(25, "FE", "A", "1", "MXN", "1", "1", "PUE", "Contado", "En una sola exhibicion", Rfc, "JUAN PEREZ PEREZ", "CALLE UNO", "10", "", "", "CENTRO", "",
+                  "MONTERREY", "NUEVO LEON", "MEXICO", "64000", "juan@example.com", "1000.00", "0", "900.00"),
+            Linea(2, "FD", "Pago de nomina quincenal"),
+            Linea(6, "GR", "O", "15/01/2017", "01/01/2017", "15/01/2017", "15"),
+            Linea(21, "DE"),
+            Linea(6, "EM", "", "A1234567890"),
+            Linea(21, "RE", "PEPJ800101HNLRRN09", "12345678901", "01/01/2010", "P7Y", "01", "No", "01", "02", "15", "VENTAS", "VENDEDOR", "1", "04", "002",
+                  "1234567890", "300.00", "310.00", "NLE"),
+            Linea(28, "DP", "001", "001", "Sueldo", "900.00", "100.00"),
+            Linea(5, "DD", "002", "002", "ISR", "100.00"),
+            String.Join("|", dh),
+            Linea(5, "DI", "014", "2", "01", "200.00"),
+            Linea(6, "DS", "10000", "5", "3000", "0", "10000"),
+            Linea(6, "DJ", "0", "0", "0", "0", "0"),
+            Linea(9, "DO", "002", "002", "Subsidio al empleo", "10", "10"),
+            "FR"})
+        Return file
+    End Function
+
+    Private Function ArchivoXml(ByVal Serie As String, ByVal Folio As Integer, ByVal Uuid As String, Optional ByVal Timbrado As Boolean = True) As String
+        Dim emisor As String = New CLS_CompaniaBAL().GetCompaniaInfo().Rfc.ToUpperInvariant()
+        Dim file As String = Path.Combine(Folder, "recibo" & Folio & ".xml")
+        IO.File.WriteAllText(file, String.Format(
+"<?xml version=""1.0"" encoding=""utf-8""?>
+<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" xmlns:nomina12=""http://www.sat.gob.mx/nomina12"" xmlns:tfd=""http://www.sat.gob.mx/TimbreFiscalDigital"" Version=""3.3"" Serie=""{0}"" Folio=""{1}"" Fecha=""2017-01-15T10:00:00"" Sello=""SELLO"" FormaPago=""99"" NoCertificado=""00001000000400000000"" SubTotal=""1000.00"" Descuento=""100.00"" Moneda=""MXN"" Total=""900.00"" TipoDeComprobante=""N"" MetodoPago=""PUE"" LugarExpedicion=""64000"">
+ <cfdi:Emisor Rfc=""{2}"" Nombre=""EMPRESA"" RegimenFiscal=""601""/>
+ <cfdi:Receptor Rfc=""PEPJ800101AB1"" Nombre=""JUAN PEREZ"" UsoCFDI=""P01""/>
+ <cfdi:Conceptos><cfdi:Concepto ClaveProdServ=""84111505"" Cantidad=""1"" ClaveUnidad=""ACT"" Descripcion=""Pago de nomina"" ValorUnitario=""1000.00"" Importe=""1000.00"" Descuento=""100.00""/></cfdi:Conceptos>
+ <cfdi:Impuestos TotalImpuestosTrasladados=""0""/>
+ <cfdi:Complemento>
+  <nomina12:Nomina Version=""1.2"" TipoNomina=""O"" FechaPago=""2017-01-15"" FechaInicialPago=""2017-01-01"" FechaFinalPago=""2017-01-15"" NumDiasPagados=""15"">
+   <nomina12:Emisor RegistroPatronal=""A1234567890""/>
+   <nomina12:Receptor Curp=""PEPJ800101HNLRRN09"" NumSeguridadSocial=""12345678901"" FechaInicioRelLaboral=""2010-01-01"" Antiguedad=""7"" TipoContrato=""01"" TipoJornada=""01"" TipoRegimen=""02"" NumEmpleado=""15"" Departamento=""VENTAS"" Puesto=""VENDEDOR"" RiesgoPuesto=""1"" PeriodicidadPago=""04"" Banco=""002"" SalarioBaseCotApor=""300.00"" SalarioDiarioIntegrado=""310.00"" ClaveEntFed=""NLE""/>
+   <nomina12:Percepciones TotalGravado=""900"" TotalExento=""100""><nomina12:Percepcion TipoPercepcion=""001"" Clave=""001"" Concepto=""Sueldo"" ImporteGravado=""900"" ImporteExento=""100""/></nomina12:Percepciones>
+   <nomina12:Deducciones TotalGravado=""100"" TotalExento=""0""><nomina12:Deduccion TipoDeduccion=""002"" Clave=""002"" Concepto=""ISR"" ImporteGravado=""100"" ImporteExento=""0""/></nomina12:Deducciones>
+  </nomina12:Nomina>
+  {3}
+ </cfdi:Complemento>
+</cfdi:Comprobante>", Serie, Folio, emisor,
+            If(Timbrado, "<tfd:TimbreFiscalDigital Version=""1.1"" UUID=""" & Uuid & """ FechaTimbrado=""2017-01-15T10:05:00"" RfcProvCertif=""AAA010101AAA"" SelloCFD=""S"" NoCertificadoSAT=""1"" SelloSAT=""S""/>", "")))
+        Return file
+    End Function
+
+    ''' <summary>
+    ''' The company the vouchers are issued by (the one stored, else one for the test).
+    ''' </summary>
+    Private Shared Sub Empresa()
+        If New CLS_CompaniaBAL().GetCompaniaInfo() IsNot Nothing Then Exit Sub
+        Functions.InsertinBook("eFact_CompanyInfo", New List(Of CLS_FieldValues) From {New CLS_FieldValues("rfc", "AAA010101AAA"), New CLS_FieldValues("razonSocial", "EMPRESA")}, Nothing)
+    End Sub
+
+    Private Shared Function VistaPrevia() As DataTable
+        Dim grid As New DataTable
+        For Each column As String In {"FullFileName", "FileName", "Serie", "Folio", "InvoiceDate", "EmisorRFC", "ReceptorRFC", "NumEmpleado", "SubTotal", "TotalAmount", "ResultMessage", "IsValid"}
+            grid.Columns.Add(column)
+        Next
+        Return grid
+    End Function
+
+    <Fact>
+    Public Sub ModuleInstallsItsBooksCatalogsMenusAndRibbonAsTheLauncherCallsIt()
+        Dim modulo As CLS_ReciboNet = Fixture.Modulo
+        Assert.Equal(1, Fixture.Resultado)
+        Assert.Equal("ReciboNET", modulo.GetAssemblyName())
+        Dim books As List(Of String) = modulo.GetDefaultBookStruct().Select(Function(b) b.Book.Name).ToList()
+        Assert.Equal(37, books.Count)
+        For Each key As String In {"eRecibos", "eRecibosBitacora", "eTipoNomina", "RECIBOGENERALCONFIG", "SAT_c_TipoPercepcion", "eFact_OperType"}
+            Assert.Contains(key, books)
+            Assert.True(New CLS_Book().GetId(key) > 0, key)
+        Next
+        Assert.True(New LORVAVEX.MINETRA.Satelites.Dalvatix.Business.CLS_SATBancosBAL().ExisteEnCatalogo("002"))
+        Assert.False(New LORVAVEX.MINETRA.Satelites.Dalvatix.Business.CLS_SATBancosBAL().ExisteEnCatalogo("999"))
+        Assert.True(SqlHelper.StoreProcedureExists("RPT_USP_GetRecibosTimbrados"))
+        Assert.NotNull(New CLS_ReportBAL().GetReport("ReciboNET - Recibos timbrados"))
+        Assert.NotNull(New CLS_TipoComprobanteBAL().GetTipoComprobanteByClave("R"))
+
+        Dim root As CLS_MenuInfo = Assert.Single(New CLS_MENU().FindBy(New CLS_MenuInfo With {.ParentId = 0, .OptionName = "ReciboNET"}))
+        Dim menu As DataTable = SqlHelper.ExecuteDatatable("SELECT OptionName, Executable, Arguments FROM dbMenu WHERE ProgramCode = 'ReciboNET'", [GLOBAL].CONFIG.EstuderConnectionString)
+        Assert.Contains(menu.Select(), Function(r) r("OptionName").ToString() = "Importacion de recibos" AndAlso r("Executable").ToString() = "ReciboNET.exe" AndAlso r("Arguments").ToString() = "&USR &PASS AAA")
+        Assert.Contains(menu.Select(), Function(r) r("OptionName").ToString() = "Verificacion de Tablas" AndAlso r("Arguments").ToString() = "&USR &PASS RECIBONET_CHK")
+        Dim ribbon As DataTable = New CLS_RibbonConfiguration().GetSimpleTable()
+        Dim tab As DataRow = ribbon.Select("Description = 'ReciboNET' AND ParentId = 0").Single()
+        Dim grupo As DataRow = ribbon.Select("Description = 'Operación Diaria' AND ParentId = " & tab("Id").ToString()).Single()
+        Assert.Equal(4, ribbon.Select("ParentId = " & grupo("Id").ToString()).Length)
+
+        ' A second installation adds no second menu and rewrites the payroll key of the receipts older than version 2.
+        Dim viejo As Integer = Functions.InsertinBook("eRecibos", New List(Of CLS_FieldValues) From {New CLS_FieldValues("ClaveNomina", "N" & Tag & "-VIEJO"),
+                                                      New CLS_FieldValues("ConceptoPago", "Pago Semanal"), New CLS_FieldValues("Procesado", 1),
+                                                      New CLS_FieldValues("ComprobanteId", 1), New CLS_FieldValues("ComprobanteBookId", 1)}, Nothing)
+        Assert.Equal(1, modulo.ExecuteAssemblyBookStructure())
+        Assert.Single(New CLS_MENU().FindBy(New CLS_MenuInfo With {.ParentId = 0, .OptionName = "ReciboNET"}))
+        Dim row As DataRow = SqlHelper.ExecuteDatatable("SELECT ClaveNomina, Version FROM eRecibos WHERE NUM_DOC = " & viejo, [GLOBAL].CONFIG.SystemConnectionString).Rows(0)
+        Assert.Equal("N" & Tag & "-PagoSemanal", row("ClaveNomina").ToString())
+        Assert.Equal(2.0, CDbl(row("Version")))
+    End Sub
+
+    ''' <summary>
+    ''' Imports and saves the test's TXT file; returns its log id.
+    ''' </summary>
+    Private Function ImportaTxt() As Integer
+        Dim importer As New CLS_InterfaceTxt_12
+        Dim data As CLS_BookDataset = Nothing
+        importer.ImportDocument(ArchivoTxt("PEPJ800101AB1"), data)
+        importer.Save(data)
+        Assert.Equal("", importer.ErroMessage)
+        Return CInt(data.HeaderTable.Rows(0)("IdBitacora"))
+    End Function
+
+    <Fact>
+    Public Sub TxtFileBecomesOneReceiptRowPerMovementAndItsLogEntry()
+        Dim id As Integer = ImportaTxt()
+        Dim rows As DataRow() = Recibos(id)
+        Assert.Equal({"P", "D", "H", "I", "S", "J", "O"}, rows.Select(Function(r) r("TipoMovimiento").ToString()).ToArray())
+        Assert.All(rows, Sub(r) Assert.Equal("PEPJ800101AB11520170101" & "20170115", r("ClaveNomina").ToString()))
+        Assert.Equal("014", rows(3)("TipoPercepcion_Deduccion").ToString())
+        Assert.Equal(150.0, CDbl(rows(2)("ImportePagadoHorasExtra")))
+        Assert.Equal(New Date(2017, 1, 15), CDate(rows(0)("FechaPago")))
+        Dim log As CLS_BitacoraInfo = New CLS_BitacoraBAL().GetentityObject(id)
+        Assert.Equal(7, log.NumRegistros)
+        Assert.Equal(1, log.NumRecibos)
+        Assert.False(log.HasError)
+    End Sub
+
+    <Fact>
+    Public Sub TxtFileWithFaultsIsLoggedWithErrorsOrStopped()
+        Dim file As String = ArchivoTxt("PEPJ800101AB")
+        Dim importer As New CLS_InterfaceTxt_12
+        Dim data As CLS_BookDataset = Nothing
+        importer.ImportDocument(file, data)
+        Assert.Contains("RFC", importer.ErroMessage)
+        Assert.True(New CLS_BitacoraBAL().GetentityObject(CInt(data.HeaderTable.Rows(0)("IdBitacora"))).HasError)
+
+        ' A line of the wrong length stops the file, naming its line and group.
+        Dim largo As String = Path.Combine(Folder, "largo.txt")
+        IO.File.WriteAllLines(largo, IO.File.ReadAllLines(file).Select(Function(l) If(l.StartsWith("GR|"), l & "|", l)))
+        Dim ex As Exception = Assert.ThrowsAny(Of Exception)(Sub() importer.ImportDocument(largo, data))
+        Assert.Contains("GR en el grupo 1", ex.Message)
+    End Sub
+
+    <Fact>
+    Public Sub ExcelSheetBecomesReceiptRowsWithTheirFaultsInErrorMessage()
+        Dim sheet As New DataTable("Nomina")
+        Dim columns As String() = {"RFC", "NumEmpleado", "RazonSocial", "Moneda", "FormaDePago", "MetodoDePago", "FechaPago", "FechaInicialPago", "FechaFinalPago",
+                                   "NumDiasPagados", "ConceptoPago", "TipoNomina", "TipoContrato", "TipoRegimen", "CURP", "PeriodicidadPago", "ClaveEntFed",
+                                   "RegistroPatronal", "Banco", "CuentaBancaria", "TipoMovimiento", "TipoPercepcion_Deduccion", "Clave", "Concepto",
+                                   "ImporteGravado", "ImporteExento", "Subtotal", "Total"}
+        For Each column As String In columns
+            sheet.Columns.Add(column)
+        Next
+        sheet.Rows.Add("PEPJ800101AB1", Tag, "JUAN PEREZ", "MXN", "99", "PUE", "15/01/2017", "01/01/2017", "15/01/2017", "15", "Quincena", "O", "1", "2",
+                       "PEPJ800101HNLRRN09", "4", "NLE", "A1234567890", "2", "002010077777777771", "P", "1", "1", "Sueldo", "900.00", "100.00", "1000.00", "900.00")
+        sheet.Rows.Add("PEPJ800101AB1", Tag, "JUAN PEREZ", "MXN", "99", "PUE", "15/01/2017", "01/01/2017", "15/01/2017", "15", "Quincena", "O", "01", "02",
+                       "", "04", "NLE", "A1234567890", "999", "002010077777777772", "D", "002", "002", "ISR", "100.00", "0", "1000.00", "900.00")
+        Dim file As String = Path.Combine(Folder, "nomina.xlsx")
+        BusinessLayer.CLS_Excel.Save2ExcelFile(sheet, file)
+
+        Dim importer As New CLS_InterfaceExcel_12
+        Dim data As CLS_BookDataset = Nothing
+        importer.ImportDocument(file, data)
+        importer.SaveDocument(data)
+
+        Dim rows As DataRow() = Recibos(CInt(data.HeaderTable.Rows(0)("IdBitacora")))
+        Assert.Equal(2, rows.Length)
+        Assert.Equal("PEPJ800101AB1" & Tag & "2017010120170115Quincena", rows(0)("ClaveNomina").ToString())
+        Assert.Equal("002", rows(0)("Banco").ToString())
+        Assert.Equal("001", rows(0)("TipoPercepcion_Deduccion").ToString())
+        Assert.Equal("99", rows(0)("FormaPago").ToString())
+        Assert.True(IsDBNull(rows(0)("ErrorMessage")), rows(0)("ErrorMessage").ToString())
+        Assert.Contains("CURP", rows(1)("ErrorMessage").ToString())
+        Assert.Contains("no existe en el catalogo de bancos", rows(1)("ErrorMessage").ToString())
+        Assert.Contains("control de la CLABE es incorrecto", rows(1)("ErrorMessage").ToString())
+        Assert.Equal(2, New CLS_BitacoraBAL().GetentityObject(CInt(rows(0)("IdBitacora"))).NumRegistros)
+    End Sub
+
+    <Fact>
+    Public Sub XmlPreviewMarksStampedPayrollValidAndUnstampedInvalid()
+        Empresa()
+        Dim grid As DataTable = VistaPrevia()
+        Dim row As DataRow = New CLS_ImportXml2ReciboBAL().GetXmlFileInfo(grid.NewRow(), ArchivoXml(Tag, 41, Guid.NewGuid().ToString()))
+        Assert.Equal(ShowInXml.Valid.ToString(), row("IsValid").ToString())
+        Assert.Equal(Tag, row("Serie").ToString())
+        Assert.Equal("15", row("NumEmpleado").ToString())
+
+        row = New CLS_ImportXml2ReciboBAL().GetXmlFileInfo(grid.NewRow(), ArchivoXml(Tag, 42, "", False))
+        Assert.Equal(ShowInXml.inValid.ToString(), row("IsValid").ToString())
+        Assert.Equal("El comprobante no está timbrado", row("ResultMessage").ToString())
+    End Sub
+
+    <Fact>
+    Public Sub StampedXmlIsSavedAsVoucherWithItsProcessedReceiptRows()
+        Empresa()
+        DalvatixTests.NewSerie(Tag, New CLS_Book().GetId("eFact_Operaciones"))
+        Dim uuid As String = Guid.NewGuid().ToString().ToUpperInvariant()
+        Dim file As String = ArchivoXml(Tag, 41, uuid)
+
+        Assert.Equal(0, New CLS_ImportXml2ReciboBAL().ImportXML(file))
+
+        Dim voucher As CLS_ComprobanteInfo = New ComprobanteBAL().GetComprobante(uuid)
+        Assert.Equal(900D, voucher.Total)
+        Assert.Equal("PEPJ800101AB1", voucher.ReceptorRfc)
+        Dim rows As DataTable = New CLS_ReciboBAL().GetRecibosBySeriesFolios(Tag & "41")
+        Assert.Equal({"D", "P"}, rows.Select("", "TipoMovimiento").Select(Function(r) r("TipoMovimiento").ToString()).ToArray())
+        Assert.All(rows.Select(), Sub(r)
+                                      Assert.Equal(voucher.Id, CInt(r("ComprobanteId")))
+                                      Assert.Equal(1, CInt(r("Procesado")))
+                                      Assert.Equal("Importado OK", r("ErrorMessage").ToString())
+                                  End Sub)
+        Assert.Equal(41L, New LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer.CLS_SerieBAL().GetSeriesBySerie(Tag).NextFolio)
+        ' The file is now in the database: its preview says so.
+        Assert.Equal("Ya existe el comprobante en la base de datos.", New CLS_ImportXml2ReciboBAL().GetXmlFileInfo(VistaPrevia().NewRow(), file)("ResultMessage").ToString())
+    End Sub
+
+    <Fact>
+    Public Sub ReceiptsAreLinkedToTheirVoucherFoundCancelledAndDeleted()
+        Dim dal As New CLS_ReciboDAL
+        Dim bitacora As Integer = New CLS_BitacoraBAL().Save(New CLS_BitacoraInfo With {.NombreArchivo = "dal", .FechaImportacion = Now})
+        Dim ids As New List(Of Integer)
+        For Each movimiento As String In {"P", "D"}
+            ids.Add(dal.Insert(New CLS_ReciboInfo With {.RFC = "PEPJ800101AB1", .NumEmpleado = Tag, .ClaveNomina = "K" & Tag, .TipoMovimiento = movimiento, .Total = 900D,
+                                                          .FechaPago = New Date(2017, 1, 15), .FechaInicialPago = New Date(2017, 1, 1), .FechaFinalPago = New Date(2017, 1, 15),
+                                                          .FechaInicioRelLaboral = New Date(2010, 1, 1), .IdBitacora = bitacora, .Banco = "002"}))
+        Next
+        Assert.False(dal.ClaveNominaExists("K" & Tag))
+        Assert.Equal(2, dal.Update(77, 5, String.Join(",", ids), Tag & "9", Tag, "9"))
+
+        Assert.True(dal.ClaveNominaExists("K" & Tag))
+        Assert.Equal(2, dal.GetRecibosBySeriesFolios(Tag & "9").Rows.Count)
+        Dim read As List(Of CLS_ReciboInfo) = dal.GetEntityObjects(bitacora)
+        Assert.Equal("002", read(0).Banco)
+        Assert.Equal(77, read(1).ComprobanteId)
+        Assert.Equal(New Date(2017, 1, 15), read(0).FechaPago)
+        Assert.Equal(2, dal.GetRecibosTimbrados("", "", "", "", "", "2017-01-01", "2017-01-31").Select("NumEmpleado = '" & Tag & "'").Length)
+
+        Assert.Equal(2, dal.SetCancelledRecibo(77, 5, "PEPJ800101AB1"))
+        Assert.Equal(0, dal.GetRecibosBySeriesFolios(Tag & "9").Rows.Count)
+        Assert.Equal(1, dal.Delete(ids(0)))
+        Assert.Single(dal.GetEntityObjects(bitacora))
+    End Sub
+
+    <Fact>
+    Public Sub DepurateTablePurgesUnprocessedReceiptsAndRecountsTheirLog()
+        Dim id As Integer = ImportaTxt()
+
+        Assert.True(New CLS_ReciboDAL().DepurateTable())
+
+        Assert.Empty(Recibos(id))
+        Dim log As CLS_BitacoraInfo = New CLS_BitacoraBAL().GetentityObject(id)
+        Assert.Equal(0, log.NumRegistros)
+        Assert.True(log.Completo)
+    End Sub
+
+End Class
