@@ -1575,7 +1575,7 @@ Namespace BusinessLayer
                             .ReceptorName = Comprobante.Receptor.Nombre
                             .SubTotal = Comprobante.SubTotal
                             .TasaIVA = oOperacion.TasaIva
-                            .Iva = Comprobante.Impuestos.TotalImpuestosTrasladados
+                            If Comprobante.Impuestos IsNot Nothing Then .Iva = Comprobante.Impuestos.TotalImpuestosTrasladados
                             .Total = Comprobante.Total
                             .Iva = iva
                             .Moneda = IIf(Not Comprobante.Moneda Is Nothing AndAlso Comprobante.Moneda <> String.Empty, Comprobante.Moneda, "MXN")

@@ -281,12 +281,13 @@ Namespace Interfaces
 
 
                                 ' ClaveNomina is built only when TipoNomina and both period dates
-                                ' are present. It holds the RFC, the placeholder "@NumEmp" and
-                                ' both dates as yyyyMMdd. The RE line later swaps the placeholder
-                                ' for the employee number, so GR must come before RE. For employee
-                                ' 57 the key becomes RFC, then "57", then both dates.
+                                ' are present. It holds the RFC, the placeholder "@NumEmp", both
+                                ' dates as yyyyMMdd and the payment concept of FD. The RE line later
+                                ' swaps the placeholder for the employee number, so GR must come
+                                ' before RE. For employee 57 the key becomes RFC, then "57", then
+                                ' both dates, then the concept.
                                 If IsValid(splitDash(1)) AndAlso IsValid(splitDash(3)) AndAlso IsValid(splitDash(4)) Then
-                                    Hashtable.Add("ClaveNomina", String.Format("{0}@NumEmp{1}{2}", RFC, CDate(Hashtable("FechaInicialPago")).ToString("yyyyMMdd"), CDate(Hashtable("FechaFinalPago")).ToString("yyyyMMdd"), Hashtable("ConceptoPago".ToString())))
+                                    Hashtable.Add("ClaveNomina", String.Format("{0}@NumEmp{1}{2}{3}", RFC, CDate(Hashtable("FechaInicialPago")).ToString("yyyyMMdd"), CDate(Hashtable("FechaFinalPago")).ToString("yyyyMMdd"), Hashtable("ConceptoPago".ToString())))
                                 End If
                             End If
 

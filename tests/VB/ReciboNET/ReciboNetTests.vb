@@ -117,7 +117,6 @@ Public Class ReciboNetTests
  <cfdi:Emisor Rfc=""{2}"" Nombre=""EMPRESA"" RegimenFiscal=""601""/>
  <cfdi:Receptor Rfc=""PEPJ800101AB1"" Nombre=""JUAN PEREZ"" UsoCFDI=""P01""/>
  <cfdi:Conceptos><cfdi:Concepto ClaveProdServ=""84111505"" Cantidad=""1"" ClaveUnidad=""ACT"" Descripcion=""Pago de nomina"" ValorUnitario=""1000.00"" Importe=""1000.00"" Descuento=""100.00""/></cfdi:Conceptos>
- <cfdi:Impuestos TotalImpuestosTrasladados=""0""/>
  <cfdi:Complemento>
   <nomina12:Nomina Version=""1.2"" TipoNomina=""O"" FechaPago=""2017-01-15"" FechaInicialPago=""2017-01-01"" FechaFinalPago=""2017-01-15"" NumDiasPagados=""15"">
    <nomina12:Emisor RegistroPatronal=""A1234567890""/>
@@ -202,7 +201,7 @@ Public Class ReciboNetTests
         Dim id As Integer = ImportaTxt()
         Dim rows As DataRow() = Recibos(id)
         Assert.Equal({"P", "D", "H", "I", "S", "J", "O"}, rows.Select(Function(r) r("TipoMovimiento").ToString()).ToArray())
-        Assert.All(rows, Sub(r) Assert.Equal("PEPJ800101AB11520170101" & "20170115", r("ClaveNomina").ToString()))
+        Assert.All(rows, Sub(r) Assert.Equal("PEPJ800101AB1152017010120170115Pago de nomina quincenal", r("ClaveNomina").ToString()))
         Assert.Equal("014", rows(3)("TipoPercepcion_Deduccion").ToString())
         Assert.Equal(150.0, CDbl(rows(2)("ImportePagadoHorasExtra")))
         Assert.Equal(New Date(2017, 1, 15), CDate(rows(0)("FechaPago")))
