@@ -53,10 +53,11 @@ End Class
 ''' </summary>
 <Collection("ReciboNET")>
 Public Class ReciboNetTests
-    Implements IClassFixture(Of ReciboNetFixture)
+    Implements IClassFixture(Of ReciboNetFixture), IDisposable
 
     Private ReadOnly Fixture As ReciboNetFixture
     Private ReadOnly Tag As String = Guid.NewGuid().ToString("N").Substring(0, 6).ToUpperInvariant()
+    Private EmpresaDePrueba As Integer
     Private ReadOnly Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "recibonet-" & Guid.NewGuid().ToString("N"))).FullName
 
     Public Sub New(ByVal Fixture As ReciboNetFixture)
@@ -132,11 +133,16 @@ Public Class ReciboNetTests
     End Function
 
     ''' <summary>
-    ''' The company the vouchers are issued by (the one stored, else one for the test).
+    ''' The company the vouchers are issued by: the one stored, else one for the test, removed by Dispose (other
+    ''' tests store their own).
     ''' </summary>
-    Private Shared Sub Empresa()
+    Private Sub Empresa()
         If New CLS_CompaniaBAL().GetCompaniaInfo() IsNot Nothing Then Exit Sub
-        Functions.InsertinBook("eFact_CompanyInfo", New List(Of CLS_FieldValues) From {New CLS_FieldValues("rfc", "AAA010101AAA"), New CLS_FieldValues("razonSocial", "EMPRESA")}, Nothing)
+        EmpresaDePrueba = Functions.InsertinBook("eFact_CompanyInfo", New List(Of CLS_FieldValues) From {New CLS_FieldValues("rfc", "AAA010101AAA"), New CLS_FieldValues("razonSocial", "EMPRESA")}, Nothing)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If EmpresaDePrueba > 0 Then SqlHelper.ExecuteNonQuery("DELETE FROM eFact_CompanyInfo WHERE NUM_DOC = " & EmpresaDePrueba, [GLOBAL].CONFIG.SystemConnectionString)
     End Sub
 
     Private Shared Function VistaPrevia() As DataTable
