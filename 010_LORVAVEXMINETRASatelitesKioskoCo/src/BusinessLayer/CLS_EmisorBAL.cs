@@ -268,7 +268,7 @@ namespace LORVAVEX.MINETRA.Satelites.KioskoCore.BusinessLayer
                     throw new Exception("Debe especificar un directorio temporal.");
                 }
 
-                if (string.IsNullOrEmpty(EmisorInfo.DalvatixProjectId.ToString()))
+                if (EmisorInfo.DalvatixProjectId <= 0)
                 {
                     throw new Exception("Debe especificar el proyecto de Dalvatix.");
                 }

@@ -6,10 +6,10 @@ namespace LORVAVEX.MINETRA.Satelites.KioskoCore.EntityObjects.Digitalizador
     {
         #region Propiedades Generales
             public Int32 Id { get; set; }
-            public String ClavePadre { get; set; }
-            public String ClaveDocto { get; set; }
-            public String Descripcion { get; set; }
-            public String CveEquivalencia_ERP { get; set; }
+            public String ClavePadre { get; set; } = "";
+            public String ClaveDocto { get; set; } = "";
+            public String Descripcion { get; set; } = "";
+            public String CveEquivalencia_ERP { get; set; } = "";
         #endregion
 
         #region Field Names

@@ -28,18 +28,18 @@ namespace LORVAVEX.MINETRA.Satelites.KioskoCore.EntityObjects.Digitalizador
         }
 
         private int mId;
-        private string mClavePropietario;
-        private string mNoControl;
-        private string mNoOrden;
-        private string mNoRemision;
-        private string mClavePadre;
-        private string mClaveDocto;
+        private string mClavePropietario = "";
+        private string mNoControl = "";
+        private string mNoOrden = "";
+        private string mNoRemision = "";
+        private string mClavePadre = "";
+        private string mClaveDocto = "";
         /// <summary>
         /// EquivalenciaErp has no matching entry in FieldName, so code mapping by those names never
         /// fills it.
         /// </summary>
         private string mEquivalenciaErp;
-        private string mFileFullName;
+        private string mFileFullName = "";
         private int mFileSize;
         /// <summary>
         /// FileData is a single byte, not a byte array, so it cannot hold a document's contents;
