@@ -328,6 +328,8 @@ namespace DevExpress.XtraGrid.Views.Grid
         public event CellValueChangedEventHandler CellValueChanged;
         public event CancelEventHandler ShowingEditor;
         public event EventHandler Click;
+        /// <summary>Raised when the columns shown, their order or their widths change.</summary>
+        public event EventHandler Layout;
 
         public GridColumnCollection Columns { get; }
         public GridOptionsView OptionsView { get; } = new GridOptionsView();
@@ -366,6 +368,7 @@ namespace DevExpress.XtraGrid.Views.Grid
                 table.CellBeginEdit += (s, e) => { var a = new CancelEventArgs(); ShowingEditor?.Invoke(this, a); e.Cancel = a.Cancel; };
                 table.CellContentClick += CellContentClick;
                 table.Click += (s, e) => Click?.Invoke(this, e);
+                table.ColumnWidthChanged += (s, e) => { if (!building) Layout?.Invoke(this, EventArgs.Empty); };
                 table.DataError += (s, e) => e.ThrowException = false;
                 Binding.PositionChanged += (s, e) => FocusChanged();
                 Binding.ListChanged += (s, e) => groups = null;
@@ -410,6 +413,7 @@ namespace DevExpress.XtraGrid.Views.Grid
                 if ((binding.Sort ?? "") != sort) binding.Sort = sort == "" ? null : sort;
             }
             building = false;
+            Layout?.Invoke(this, EventArgs.Empty);
         }
 
         void ApplyOptions()
