@@ -3,7 +3,7 @@ Namespace EntityObjects
     ''' <summary>
     ''' A general document of the warehouse (an exit of stock, for 007): header and lines.
     ''' </summary>
-    Public Class CLS_DocumentoGeneralInfo
+    Partial Public Class CLS_DocumentoGeneralInfo
         Public Property TipodeDocumento As Double
         Public Property ClaveDepartamen As String = ""
         Public Property NombreDepartame As String = ""
