@@ -353,7 +353,7 @@ namespace SqlServerStandIn
                             ("sys", "tables") => "(SELECT * FROM " + SysObjects + " o WHERE type = 'U')",
                             ("sys", "views") => "(SELECT * FROM " + SysObjects + " o WHERE type = 'V')",
                             ("sys", "triggers") => "(SELECT * FROM " + SysObjects + " o WHERE type = 'TR')",
-                            ("information_schema", "columns") => "(SELECT * FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = DATABASE())",
+                            ("information_schema", "columns") => InformationSchemaColumns,
                             ("information_schema", "tables") => "(SELECT * FROM information_schema.TABLES WHERE TABLE_SCHEMA = DATABASE())",
                             ("information_schema", "routines") => "(SELECT * FROM information_schema.ROUTINES WHERE ROUTINE_SCHEMA = DATABASE())",
                             ("information_schema", "views") => "(SELECT * FROM information_schema.VIEWS WHERE TABLE_SCHEMA = DATABASE())",
@@ -394,6 +394,15 @@ namespace SqlServerStandIn
 
         static readonly HashSet<string> ClauseWords = new HashSet<string>(StringComparer.OrdinalIgnoreCase)
         { "WHERE", "ORDER", "GROUP", "HAVING", "JOIN", "INNER", "LEFT", "RIGHT", "FULL", "CROSS", "OUTER", "ON", "UNION", "EXCEPT", "INTERSECT", "SELECT", "INSERT", "UPDATE", "DELETE", "SET", "IF", "ELSE", "BEGIN", "END", "WITH", "DECLARE", "EXEC", "EXECUTE", "RETURN", "FOR", "OPTION", "AND", "OR", "THEN", "WHEN", "LIMIT", "DROP", "CREATE", "ALTER", "PRINT", "WHILE", "TRUNCATE", "COMMIT", "ROLLBACK" };
+
+        /// <summary>Columns of the current database with the T-SQL type names the stand-in's text columns were made from
+        /// (nvarchar, nchar; nvarchar with length -1 for the long ones).</summary>
+        const string InformationSchemaColumns =
+            "(SELECT TABLE_CATALOG, TABLE_SCHEMA, TABLE_NAME, COLUMN_NAME, ORDINAL_POSITION, COLUMN_DEFAULT, IS_NULLABLE, " +
+            "CASE DATA_TYPE WHEN 'varchar' THEN 'nvarchar' WHEN 'char' THEN 'nchar' WHEN 'longtext' THEN 'nvarchar' ELSE DATA_TYPE END AS DATA_TYPE, " +
+            "CASE DATA_TYPE WHEN 'longtext' THEN -1 ELSE CHARACTER_MAXIMUM_LENGTH END AS CHARACTER_MAXIMUM_LENGTH, CHARACTER_OCTET_LENGTH, " +
+            "NUMERIC_PRECISION, NUMERIC_SCALE, DATETIME_PRECISION, CHARACTER_SET_NAME, COLLATION_NAME " +
+            "FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = DATABASE())";
 
         /// <summary>Objects of the current database as sys.objects shows them (object_id, name, type).</summary>
         public const string SysObjects =
