@@ -119,7 +119,9 @@ namespace DevExpress.XtraGrid.Columns
         public string FieldName { get => fieldName; set { fieldName = value ?? ""; Changed(); } }
         public string Caption { get => caption ?? fieldName; set { caption = value; Changed(); } }
         public string ToolTip { get; set; }
-        public int Width { get; set; } = 75;
+        int width = 75;
+        public int Width { get => width; set { if (width == value) return; width = value; Changed(); } }
+        internal void Resized(int value) => width = value;
         public int MinWidth { get; set; }
         public int MaxWidth { get; set; }
         public FormatInfo DisplayFormat { get; } = new FormatInfo();
@@ -368,7 +370,7 @@ namespace DevExpress.XtraGrid.Views.Grid
                 table.CellBeginEdit += (s, e) => { var a = new CancelEventArgs(); ShowingEditor?.Invoke(this, a); e.Cancel = a.Cancel; };
                 table.CellContentClick += CellContentClick;
                 table.Click += (s, e) => Click?.Invoke(this, e);
-                table.ColumnWidthChanged += (s, e) => { if (!building) Layout?.Invoke(this, EventArgs.Empty); };
+                table.ColumnWidthChanged += (s, e) => { if (building) return; (e.Column.Tag as GridColumn)?.Resized(e.Column.Width); Layout?.Invoke(this, EventArgs.Empty); };
                 table.DataError += (s, e) => e.ThrowException = false;
                 Binding.PositionChanged += (s, e) => FocusChanged();
                 Binding.ListChanged += (s, e) => groups = null;

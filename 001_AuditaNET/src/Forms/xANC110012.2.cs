@@ -12,8 +12,8 @@ using LORVAVEX.MINETRA.WinForms.Common;
 namespace AuditaNET.Forms
 {
     /// <summary>
-    /// The audit's master list (ImportGrid1: the vouchers of the origin chosen, checked rows being
-    /// the selection) and the export of its payroll receipts, employees and catalogues to an Espirit
+    /// The audit's master list (ImportGrid1: the vouchers (CLS_gMaestraInfo) of the origin chosen,
+    /// checked rows being the selection) and the export of its payroll receipts, employees and catalogues to an Espirit
     /// payroll database (ribbon page Espirit). The receipt export is offered once the employees and
     /// catalogues have gone.
     /// </summary>
@@ -118,6 +118,9 @@ namespace AuditaNET.Forms
             this.ImportGrid1.Name = "ImportGrid1";
             this.ImportGrid1.ViewCollection.AddRange(new DevExpress.XtraGrid.Views.Base.BaseView[] { this.ImportGrid1View });
             this.ImportGrid1View.GridControl = this.ImportGrid1;
+            this.ImportGrid1View.Columns.AddRange(new DevExpress.XtraGrid.Columns.GridColumn[] {
+                new DevExpress.XtraGrid.Columns.GridColumn { FieldName = "ID", Name = "colID", Caption = "ID", Visible = true, VisibleIndex = 0 },
+                new DevExpress.XtraGrid.Columns.GridColumn { FieldName = "Origen", Name = "colOrigen", Caption = "Origen", Visible = true, VisibleIndex = 1 } });
             this.ImportGrid1View.Name = "ImportGrid1View";
             this.ImportGrid1View.Layout += new EventHandler(this.ImportGrid1View_Layout);
             //
