@@ -26,6 +26,18 @@ namespace LORVAVEX.Tests
         }
 
         /// <summary>
+        /// The client's mail server is the SMTP sink of this machine (the VB tests may set it at the same
+        /// time, to the same sink).
+        /// </summary>
+        public static void MailServer()
+        {
+            string estuder = GLOBAL.CONFIG.EstuderConnectionString;
+            if (Convert.ToInt32(LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteScalar("SELECT COUNT(*) FROM dbClientConfiguration WHERE SmtpServer = '127.0.0.1'", estuder)) == 0)
+                LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteNonQuery("INSERT INTO dbClientConfiguration (ClientName, SmtpServer, SmtpPort, SmtpLogin, SmtpSSL) VALUES ('Pruebas', '127.0.0.1', " +
+                    Environment.GetEnvironmentVariable("SMTP_PORT") + ", 'facturas@example.com', 0)", estuder);
+        }
+
+        /// <summary>
         /// The messages the SMTP sink received (run/mail), each as its headers and its body decoded.
         /// </summary>
         public static IEnumerable<string> Mails()

@@ -147,7 +147,7 @@ namespace LORVAVEX.Tests.AuditaNET
         [Fact]
         public void NotificationGoesToTheSupplierWithTheEscalationContactsInCopy()
         {
-            Smtp();
+            Settings.MailServer();
             Template("Plantilla 6", "Aviso de pago", "Pago de @monto (@letra) del @FechaPago.<br>@tabla<br>Errores: @Errores");
             new CLS_ContactosPaper_BAL().GetCorreos("", "", 0);
             if (new CLS_ContactosPaper_BAL().GetCorreos("C100", "PC1", 2).Count == 0)
@@ -186,7 +186,7 @@ namespace LORVAVEX.Tests.AuditaNET
         [Fact]
         public void SupplierOnlyTemplateWithoutSupplierAddressIsNotSent()
         {
-            Smtp();
+            Settings.MailServer();
             Template("Plantilla 2", "Recordatorio", "@tabla");
             string docto = KioskoCore.KioskoModule.Unique("D");
             Row(docto, "V", 6, "F11", correo: "", plantilla: 2, notificar: true);
@@ -233,14 +233,6 @@ namespace LORVAVEX.Tests.AuditaNET
                 table.DrawToBitmap(picture, new Rectangle(0, 0, table.Width, table.Height));
                 Assert.Equal(Color.LightCoral.ToArgb(), picture.GetPixel(cell.X + cell.Width / 2, cell.Y + cell.Height / 2).ToArgb());
             }
-        }
-
-        private static void Smtp()
-        {
-            string estuder = GLOBAL.CONFIG.EstuderConnectionString;
-            SqlHelper.ExecuteNonQuery("DELETE FROM dbClientConfiguration", estuder);
-            SqlHelper.ExecuteNonQuery("INSERT INTO dbClientConfiguration (ClientName, SmtpServer, SmtpPort, SmtpLogin, SmtpSSL) VALUES ('Paper', '127.0.0.1', " +
-                Environment.GetEnvironmentVariable("SMTP_PORT") + ", 'pagos@example.com', 0)", estuder);
         }
 
         private static void Template(string name, string subject, string body)

@@ -168,10 +168,7 @@ namespace LORVAVEX.Tests.KioskoCore
         [Fact]
         public void WelcomeMailReachesTheNewUser()
         {
-            string estuder = GLOBAL.CONFIG.EstuderConnectionString;
-            SqlHelper.ExecuteNonQuery("DELETE FROM dbClientConfiguration", estuder);
-            SqlHelper.ExecuteNonQuery("INSERT INTO dbClientConfiguration (ClientName, SmtpServer, SmtpPort, SmtpLogin, SmtpSSL) VALUES ('Kiosko Pruebas', '127.0.0.1', " +
-                Environment.GetEnvironmentVariable("SMTP_PORT") + ", 'kiosko@example.com', 0)", estuder);
+            Settings.MailServer();
             string user = KioskoModule.Unique("usr");
             CLS_EndUserBAL bal = new CLS_EndUserBAL();
 
@@ -181,7 +178,8 @@ namespace LORVAVEX.Tests.KioskoCore
             string mail = Settings.Mails().Single(m => m.Contains(user));
             Assert.Contains("To: ana@example.com", mail);
             Assert.Contains("Ana L&#243;pez", mail);
-            Assert.Contains("Kiosko Pruebas - Bienvenido al sistema", mail);
+            Assert.Contains("- Bienvenido al sistema", mail);
+            Assert.DoesNotContain("{@", mail);
             Assert.Throws<Exception>(() => bal.SendWelcomeUserTemplate(null, new CLS_EstuderConfigurationInfo()));
         }
         /// <summary>
