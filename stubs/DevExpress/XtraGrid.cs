@@ -119,7 +119,9 @@ namespace DevExpress.XtraGrid.Columns
         public string FieldName { get => fieldName; set { fieldName = value ?? ""; Changed(); } }
         public string Caption { get => caption ?? fieldName; set { caption = value; Changed(); } }
         public string ToolTip { get; set; }
-        public int Width { get; set; } = 75;
+        int width = 75;
+        public int Width { get => width; set { if (width == value) return; width = value; Changed(); } }
+        internal void Resized(int value) => width = value;
         public int MinWidth { get; set; }
         public int MaxWidth { get; set; }
         public FormatInfo DisplayFormat { get; } = new FormatInfo();
@@ -328,6 +330,8 @@ namespace DevExpress.XtraGrid.Views.Grid
         public event CellValueChangedEventHandler CellValueChanged;
         public event CancelEventHandler ShowingEditor;
         public event EventHandler Click;
+        /// <summary>Raised when the columns shown, their order or their widths change.</summary>
+        public event EventHandler Layout;
 
         public GridColumnCollection Columns { get; }
         public GridOptionsView OptionsView { get; } = new GridOptionsView();
@@ -366,6 +370,7 @@ namespace DevExpress.XtraGrid.Views.Grid
                 table.CellBeginEdit += (s, e) => { var a = new CancelEventArgs(); ShowingEditor?.Invoke(this, a); e.Cancel = a.Cancel; };
                 table.CellContentClick += CellContentClick;
                 table.Click += (s, e) => Click?.Invoke(this, e);
+                table.ColumnWidthChanged += (s, e) => { if (building) return; (e.Column.Tag as GridColumn)?.Resized(e.Column.Width); Layout?.Invoke(this, EventArgs.Empty); };
                 table.DataError += (s, e) => e.ThrowException = false;
                 Binding.PositionChanged += (s, e) => FocusChanged();
                 Binding.ListChanged += (s, e) => groups = null;
@@ -410,6 +415,7 @@ namespace DevExpress.XtraGrid.Views.Grid
                 if ((binding.Sort ?? "") != sort) binding.Sort = sort == "" ? null : sort;
             }
             building = false;
+            Layout?.Invoke(this, EventArgs.Empty);
         }
 
         void ApplyOptions()
