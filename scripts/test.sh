@@ -6,4 +6,5 @@ build
 start_services
 trap stop_services EXIT
 cd "$ROOT"
-xvfb-run -a dotnet test LORVAVEX.sln --no-build -nologo
+# -m:1: the test assemblies share the databases, so they run one after the other
+xvfb-run -a dotnet test LORVAVEX.sln --no-build -nologo -m:1

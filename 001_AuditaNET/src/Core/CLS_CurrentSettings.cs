@@ -1,4 +1,5 @@
 using LORVAVEX.MINETRA.Satelites.Dalvatix.Business;
+using LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer;
 
 namespace LORVAVEX.MINETRA.Satelites.AuditaNET.Core
 {

@@ -1,4 +1,5 @@
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
 Imports LORVAVEX.MINETRA.Satelites.Dalvatix.DataLayer
 Imports LORVAVEX.MINETRA.Satelites.ReciboNETCore.DataLayer
 
@@ -44,6 +45,16 @@ Namespace BusinessLayer
 
         Public Function GetRFCs(ByVal Data As DataTable) As String()
             Return New CLS_ReciboDAL().GetRFCs(Data)
+        End Function
+
+        ''' <summary>
+        ''' The receipts of the criteria's voucher (ComprobanteId), as AuditaNET reads them; Nothing when the book does not exist.
+        ''' </summary>
+        Public Function FindBy(ByVal Criteria As Dalvatix.Entity.CLS_ReciboInfo) As List(Of Dalvatix.Entity.CLS_ReciboInfo)
+            Dim bookInfo As CLS_BookInfo = New CLS_Book With {.ConnectionString = CLS_Sql.Connection(Nothing)}.GetBook(CLS_ReciboDAL.BookName)
+            If bookInfo Is Nothing Then Return Nothing
+            Return (From row As DataRow In CLS_Sql.Table(Nothing, String.Format("SELECT ComprobanteId FROM [{0}] WHERE NUM_DOC > 0 AND ComprobanteId = @Id", bookInfo.HeaderTableName), "@Id", Criteria.ComprobanteId).Rows
+                    Select CLS_DalvatixBook.ToEntity(Of Dalvatix.Entity.CLS_ReciboInfo)(row)).ToList()
         End Function
 
     End Class

@@ -18,21 +18,4 @@ Namespace Business
 
     End Class
 
-    ''' <summary>
-    ''' The payroll receipts (book eRecibos of ReciboNET) as the audit reads them.
-    ''' </summary>
-    Public Class CLS_ReciboBAL
-
-        ''' <summary>
-        ''' The receipts of the criteria's voucher (ComprobanteId); Nothing when the book does not exist.
-        ''' </summary>
-        Public Function FindBy(ByVal Criteria As CLS_ReciboInfo) As List(Of CLS_ReciboInfo)
-            Dim book As CLS_BookInfo = New CLS_Book With {.ConnectionString = CLS_Sql.Connection(Nothing)}.GetBook("eRecibos")
-            If book Is Nothing Then Return Nothing
-            Return (From row As DataRow In CLS_Sql.Table(Nothing, String.Format("SELECT ComprobanteId FROM [{0}] WHERE NUM_DOC > 0 AND ComprobanteId = @Id", book.HeaderTableName), "@Id", Criteria.ComprobanteId).Rows
-                    Select CLS_DalvatixBook.ToEntity(Of CLS_ReciboInfo)(row)).ToList()
-        End Function
-
-    End Class
-
 End Namespace
