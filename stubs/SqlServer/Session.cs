@@ -6,7 +6,9 @@
 // EXEC and RPC calls bind the parameters as @variables (the caller's variables are saved and restored around the
 // call) and run the body here, statement by statement. CREATE FUNCTION (scalar) becomes a MariaDB stored function
 // whose body is the translated T-SQL (IF/WHILE/SET/DECLARE/RETURN), parameters again seen as @variables.
-// CREATE TRIGGER is recorded but never fires; cursors and table variables are refused.
+// CREATE TRIGGER is recorded; an AFTER/FOR INSERT trigger runs after an INSERT into its table (the rows inserted, by
+// the table's identity column, in a temporary table inserted); other triggers never fire. Cursors and table variables
+// are refused.
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -634,8 +636,8 @@ namespace SqlServerStandIn
             var proc = new Proc { Name = name };
             int i = 0;
             while (i < t.Count && !(t[i].Is("PROC") || t[i].Is("PROCEDURE"))) i++;
-            i++;
-            while (i < t.Count && (t[i].IsName || t[i].IsOp("."))) i++;
+            int nm = ++i;
+            while (i < t.Count && (t[i].IsName || t[i].IsOp(".")) && !(i > nm && t[i].IsName && !t[i - 1].IsOp("."))) i++;
             if (i < t.Count && t[i].T == TT.Semi) i += 2;
             int asAt = i, d = 0;
             for (; asAt < t.Count; asAt++)
@@ -849,6 +851,7 @@ namespace SqlServerStandIn
                     if (first == "INSERT" && cmd.LastInsertedId > 0) lastIdentity = cmd.LastInsertedId + Math.Max(0, affected - 1);
                     ushort cur = first == "INSERT" ? (ushort)0xC3 : first == "DELETE" ? (ushort)0xC4 : (ushort)0xC5;
                     Out.Done(noCount ? (ushort)0 : Response.DoneCount, cur, rowCount);
+                    if (first == "INSERT" && cmd.LastInsertedId > 0 && affected > 0) FireInsertTriggers(t, cmd.LastInsertedId, affected);
                 }
                 else
                 {
@@ -857,6 +860,42 @@ namespace SqlServerStandIn
                 }
             }
             if (ddl) System.Threading.Interlocked.Increment(ref ddlVersion);
+        }
+
+        /// <summary>The AFTER/FOR INSERT triggers of the table an INSERT wrote into: each body runs once, with the rows of
+        /// the table's identity column from first to first + count - 1 in the temporary table inserted.</summary>
+        void FireInsertTriggers(List<Tok> t, long first, long count)
+        {
+            int i = t.Count > 1 && t[1].Is("INTO") ? 2 : 1, st = i;
+            while (i < t.Count && (t[i].IsName || t[i].IsOp(".")) && !(i > st && t[i].IsName && !t[i - 1].IsOp("."))) i++;
+            string table = TSql.ObjectName(LastName(t, i));
+            var bodies = new List<List<Stmt>>();
+            var defs = new List<string>();
+            using (var cmd = new MySqlCommand("SELECT definition FROM tsql.routines WHERE db = DATABASE() AND type = 'TR'", conn))
+            using (var rd = cmd.ExecuteReader()) while (rd.Read()) defs.Add(rd.GetString(0));
+            foreach (var def in defs)
+            {
+                var d = TSql.Lex(def);
+                int on = d.FindIndex(x => x.Is("ON")), k = on + 1, asAt = d.FindIndex(x => x.Is("AS"));
+                while (k < d.Count && (d[k].IsName || d[k].IsOp(".")) && !(k > on + 1 && d[k].IsName && !d[k - 1].IsOp("."))) k++;
+                if (on < 0 || asAt < k || !TSql.ObjectName(LastName(d, k)).Equals(table, StringComparison.OrdinalIgnoreCase)) continue;
+                if (d[k].Is("INSTEAD") || !d.GetRange(k, asAt - k).Any(x => x.Is("INSERT"))) continue;
+                bodies.Add(Parser.ParseAll(d.GetRange(asAt + 1, d.Count - asAt - 1)));
+            }
+            if (bodies.Count == 0) return;
+            string col;
+            using (var cmd = new MySqlCommand("SELECT COLUMN_NAME FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = DATABASE() AND LOWER(TABLE_NAME) = LOWER(@t) AND EXTRA LIKE '%auto_increment%'", conn))
+            {
+                cmd.Parameters.AddWithValue("@t", table);
+                col = cmd.ExecuteScalar() as string;
+            }
+            if (col == null) return;
+            var (ident, rows, nc) = (lastIdentity, rowCount, noCount);
+            Run("DROP TEMPORARY TABLE IF EXISTS `inserted`");
+            Run($"CREATE TEMPORARY TABLE `inserted` AS SELECT * FROM `{table}` WHERE `{col}` BETWEEN {first} AND {first + count - 1}");
+            noCount = true; Out.ProcDepth++;
+            try { foreach (var body in bodies) foreach (var x in body) Exec(x); }
+            finally { Out.ProcDepth--; (lastIdentity, rowCount, noCount) = (ident, rows, nc); Run("DROP TEMPORARY TABLE IF EXISTS `inserted`"); }
         }
 
         /// <summary>SELECT ... INTO #t FROM ...: a temporary (or plain) table made from the query.</summary>

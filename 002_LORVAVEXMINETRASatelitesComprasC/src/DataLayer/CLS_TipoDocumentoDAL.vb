@@ -27,8 +27,8 @@ Public Class CLS_TipoDocumentoDAL
                 OReturnValue.Modificable = CStr(dt.Rows(0)("Modificable"))
                 OReturnValue.ControldePrecio = CStr(dt.Rows(0)("ControldePrecio"))
                 OReturnValue.TipodeDocumento = CDbl(dt.Rows(0)("TipodeDocumento"))
-                OReturnValue.Relacion1 = CDbl(dt.Rows(0)("Relacion1"))
-                OReturnValue.Relacion2 = CDbl(dt.Rows(0)("Relacion2"))
+                OReturnValue.Relacion1 = CDbl(IIf(IsDBNull(dt.Rows(0)("Relacion1")) = True, 0, dt.Rows(0)("Relacion1")))
+                OReturnValue.Relacion2 = CDbl(IIf(IsDBNull(dt.Rows(0)("Relacion2")) = True, 0, dt.Rows(0)("Relacion2")))
                 OReturnValue.NextFolio = CDbl(dt.Rows(0)("NextFolio"))
                 OReturnValue.GeneraPoliza = CStr(dt.Rows(0)("GeneraPoliza"))
 

@@ -1,0 +1,10 @@
+#!/usr/bin/env bash
+# Builds the solution, starts the stand-ins and runs the launcher example (examples/Launcher): it installs the books,
+# menus and ribbon entries of the modules it lists, printing what each call returns.
+source "$(dirname "$0")/common.sh"
+need_packages
+build
+start_services
+trap stop_services EXIT
+cd "$ROOT/examples/Launcher/bin/Debug"
+mono Launcher.exe "$@"
