@@ -12,6 +12,7 @@ Module Program
     ''' </summary>
     Function Modulos() As List(Of CLS_AssemblyStructure)
         Return New List(Of CLS_AssemblyStructure) From {
+            New LORVAVEX.MINETRA.Satelites.ComprasCore.BusinessLayer.CLS_ChkCompras(),
             New LORVAVEX.MINETRA.Satelites.KioskoCore.BusinessLayer.CLS_KioskoNet(),
             New LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer.CLS_ReciboNet()
         }
