@@ -136,6 +136,7 @@ Public Class xFEC510010
 
                         ' Obtener las entidades completas
                         objComprobanteInfo = objComprobanterBL.GetComprobante(objComprobanteInfo)
+                        nFactura = objComprobanteInfo.FolioSeries & objComprobanteInfo.FolioNumber
 
                         ' Validar si la factura requiere un proceso especial
                         Dim sAddendaTypeCode As String = New LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer.CLS_AddendaTypeBAL().GetAddendaTypeCode(objComprobanteInfo)
@@ -155,7 +156,7 @@ Public Class xFEC510010
                             ' replaces the one loaded with the invoice.
                             objComprobanteInfo.Email = CorreoElectronico
                             'Enviado por mail y grabar estatus
-                            result = New eFacturasWinForms.CLS_Invoices().SendByMailSelector(objComprobanteInfo)
+                            result = InvoiceFunctions.SendByMailSelector(objComprobanteInfo)
                             'Grabo el status
                             If result > 0 Then
                                 TryCast(TempGridCheckMarksSelection.GetSelectedRow(i), DataRowView)("IsSent") = 1

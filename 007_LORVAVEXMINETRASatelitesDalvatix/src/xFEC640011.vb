@@ -35,8 +35,9 @@ Public Class xFEC640011
                 ' Only the file of the first grid row is used. The sheet is read again from disk,
                 ' so what gets saved comes from the file, not from the grid.
                 Dim FileExcel As String = dtGrid.Rows(0)("FileExcel").ToString
-                SaveDataToPrefacturaMinetra(FileExcel)
-                MessageBox.Show("Informacion se guardo de forma correcta.", "Presione el botón para continuar", MessageBoxButtons.OK)
+                If SaveDataToPrefacturaMinetra(FileExcel) > 0 Then
+                    MessageBox.Show("Informacion se guardo de forma correcta.", "Presione el botón para continuar", MessageBoxButtons.OK)
+                End If
 
             End If
         Catch ex As Exception
@@ -179,6 +180,7 @@ Public Class xFEC640011
                     BALOperacion.Save(Serie, Operacion)
 
                 Next
+                Return dt.Rows.Count
             End If
 
         Catch ex As Exception

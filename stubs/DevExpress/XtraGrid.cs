@@ -82,7 +82,13 @@ namespace DevExpress.XtraGrid
         void Rebind()
         {
             var source = dataSource is DataSet ds ? (ds.Tables.Count > 0 ? ds.Tables[0] : null) : dataSource;
-            if (Binding.DataSource != source) Binding.DataSource = source ?? new List<object>();
+            if (Binding.DataSource != source)
+            {
+                // A BindingSource puts its own Filter (none) on the DataView it is given: the view keeps its RowFilter.
+                var filter = (source as DataView)?.RowFilter;
+                Binding.DataSource = source ?? new List<object>();
+                Binding.Filter = string.IsNullOrEmpty(filter) ? null : filter;
+            }
             mainView?.Attach();
         }
 
