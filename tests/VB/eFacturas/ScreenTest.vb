@@ -1,0 +1,210 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports DevExpress.XtraBars
+Imports DevExpress.XtraGrid.Views.Grid
+Imports LORVAVEX.MINETRA.Satelites.Dalvatix
+Imports LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer
+Imports LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer.AssemblyStructures
+Imports LORVAVEX.PROCNASA
+
+''' <summary>
+''' What a user does on 007's screens, for their tests: the main form shown behind the licence check
+''' (as RibbonTests does), the screens' items clicked and their editors set, and the dialogs they
+''' open answered: a file dialog gets the next file of the test, a folder dialog the test's folder,
+''' a question Yes, a message OK; any other window is handed to the test and closed.
+''' </summary>
+Public MustInherit Class ScreenTest
+    Implements IDisposable
+
+    Protected ReadOnly Main As xFEM100011
+    ''' <summary>
+    ''' Unique text for this test's series, customers and files (the databases live through a run).
+    ''' </summary>
+    Protected ReadOnly Tag As String = Guid.NewGuid().ToString("N").Substring(0, 6).ToUpperInvariant()
+    ''' <summary>
+    ''' The folder of the files made for the test and by the screens.
+    ''' </summary>
+    Protected ReadOnly Folder As String
+
+    Protected Sub New()
+        [GLOBAL].CONFIG = New BusinessLayer.CLS_Config99("Lorvavex")
+        [GLOBAL].CONFIG.Read()
+        [GLOBAL].gUsuario = New Classes.CLS_USUARIO With {.ID = 1, .Login = "prueba", .Nombre = "Usuario de prueba"}
+        Call New CLS_eFacturacion().ExecuteAssemblyBookStructure()
+        Folder = IO.Path.Combine(IO.Path.GetTempPath(), "pantallas" & Tag)
+        IO.Directory.CreateDirectory(Folder)
+        Main = New xFEM100011
+        ' Load returns at once while bEnableEvents is False; its Finally sets it back to True.
+        GetType(xFEM100011).GetField("bEnableEvents", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Main, False)
+        Main.Show()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Main.Close()
+        Main.Dispose()
+        IO.Directory.Delete(Folder, True)
+    End Sub
+
+    ''' <summary>
+    ''' A member of a screen (its designer's controls and items, its fields).
+    ''' </summary>
+    Protected Shared Function Member(Of T)(ByVal owner As Object, ByVal name As String) As T
+        Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+        Dim p As PropertyInfo = owner.GetType().GetProperty(name, flags)
+        Return CType(If(p IsNot Nothing, p.GetValue(owner), owner.GetType().GetField(name, flags).GetValue(owner)), T)
+    End Function
+
+    ''' <summary>
+    ''' Clicks the bar or ribbon item of the screen (or of the main form); gives the dialogs it opened.
+    ''' </summary>
+    Protected Function Click(ByVal owner As Object, ByVal item As String, ParamArray files() As String) As List(Of String)
+        Return Answering(AddressOf Member(Of BarItem)(owner, item).PerformClick, files)
+    End Function
+
+    ''' <summary>
+    ''' Runs a routine of MOD_General (the program's module), as its menus and command line do.
+    ''' </summary>
+    Protected Shared Sub Perform(ByVal routine As String, ParamArray args() As Object)
+        GetType(xFEM100011).Assembly.GetType("LORVAVEX.MINETRA.Satelites.Dalvatix.MOD_General").GetMethod(routine).Invoke(Nothing, args)
+    End Sub
+
+    ''' <summary>
+    ''' The screen of type T that the last action opened in the main form.
+    ''' </summary>
+    Protected Shared Function Opened(Of T As Form)() As T
+        Dim screen As T = Application.OpenForms.OfType(Of T)().LastOrDefault()
+        Assert.True(screen IsNot Nothing, GetType(T).Name & " is not open")
+        Return screen
+    End Function
+
+    ''' <summary>
+    ''' Runs Act, answering the dialogs it opens; gives them as "caption: text" in order. A window
+    ''' that is no file, folder or message dialog is handed to Look (after Act's own handler has
+    ''' returned, so what Look opens is answered too) and closed.
+    ''' </summary>
+    Protected Function Answering(ByVal act As Action, Optional ByVal files() As String = Nothing, Optional ByVal look As Action(Of Form) = Nothing) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim handled As New HashSet(Of Form)
+        Dim pending As New Queue(Of String)(If(files, {}))
+        Using timer As New Timer With {.Interval = 100}
+            AddHandler timer.Tick,
+                Sub()
+                    For Each dialog As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso Not handled.Contains(f)).ToArray()
+                        handled.Add(dialog)
+                        Answer(dialog, seen, pending, look)
+                    Next
+                End Sub
+            timer.Start()
+            act()
+            Application.DoEvents()
+        End Using
+        Return seen
+    End Function
+
+    Private Sub Answer(ByVal dialog As Form, ByVal seen As List(Of String), ByVal pending As Queue(Of String), ByVal look As Action(Of Form))
+        Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+        Dim all As List(Of Control) = Descendants(dialog)
+        If dialog.GetType().Name = "MessageBoxForm" Then
+            seen.Add(dialog.Text & ": " & CStr(dialog.GetType().GetField("msgbox_text", flags).GetValue(dialog)))
+            Dim buttons As Button() = CType(dialog.GetType().GetField("buttons", flags).GetValue(dialog), Button())
+            Dim answer As Button = buttons.FirstOrDefault(Function(b) b IsNot Nothing AndAlso b.DialogResult = DialogResult.Yes)
+            Call If(answer, buttons.First(Function(b) b IsNot Nothing)).PerformClick()
+        ElseIf all.Any(Function(c) c.GetType().Name = "FolderBrowserTreeView") Then
+            Dim tree As Control = all.First(Function(c) c.GetType().Name = "FolderBrowserTreeView")
+            Dim browser As FolderBrowserDialog = CType(tree.GetType().GetField("parentDialog", flags).GetValue(tree), FolderBrowserDialog)
+            browser.SelectedPath = Folder
+            CType(GetType(FolderBrowserDialog).GetField("okButton", flags).GetValue(browser), Button).PerformClick()
+        ElseIf dialog.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm" Then
+            Dim file As String = pending.Dequeue()
+            all.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+            all.OfType(Of Button)().First(Function(b) b.Visible AndAlso b.DialogResult <> DialogResult.Cancel AndAlso Not b.Text.Contains("Cancel") AndAlso Not b.Text.Contains("Help")).PerformClick()
+        Else
+            seen.Add(dialog.Text & ": " & String.Join(" ", all.Select(Function(c) c.Text).Where(Function(t) t <> "")))
+            dialog.BeginInvoke(Sub()
+                                   If look IsNot Nothing Then look(dialog)
+                                   dialog.Close()
+                               End Sub)
+        End If
+    End Sub
+
+    Protected Shared Function Descendants(ByVal parent As Control) As List(Of Control)
+        Dim all As New List(Of Control)
+        For Each c As Control In parent.Controls
+            all.Add(c)
+            all.AddRange(Descendants(c))
+        Next
+        Return all
+    End Function
+
+    ''' <summary>
+    ''' Ticks the rows of the screen's grid whose column has the value, as the user ticks the
+    ''' check-mark column (GridCheckMarksSelection); gives how many.
+    ''' </summary>
+    Protected Shared Function Tick(ByVal view As GridView, ByVal column As String, ByVal value As Object) As Integer
+        Dim ticked As List(Of Integer) = Rows(view).Where(Function(h) Equals(Convert.ToString(view.GetRowCellValue(h, column)), Convert.ToString(value))).ToList()
+        For Each h As Integer In ticked
+            view.SetRowCellValue(h, "CheckMarkSelection", True)
+        Next
+        Return ticked.Count
+    End Function
+
+    ''' <summary>
+    ''' The data rows the grid shows.
+    ''' </summary>
+    Protected Shared Function Rows(ByVal view As GridView) As List(Of Integer)
+        Return Enumerable.Range(0, view.RowCount).Select(Function(i) view.GetVisibleRowHandle(i)).Where(Function(h) view.IsDataRow(h)).ToList()
+    End Function
+
+    ''' <summary>
+    ''' The values of a column in the rows the grid shows.
+    ''' </summary>
+    Protected Shared Function Column(ByVal view As GridView, ByVal name As String) As List(Of String)
+        Return Rows(view).Select(Function(h) Convert.ToString(view.GetRowCellValue(h, name))).ToList()
+    End Function
+
+    ''' <summary>
+    ''' The folios of this test's series that the grid shows.
+    ''' </summary>
+    Protected Function Folios(ByVal view As GridView) As List(Of Integer)
+        Return Rows(view).Where(Function(h) Convert.ToString(view.GetRowCellValue(h, "FolioSeries")) = Tag).Select(Function(h) CInt(Val(Convert.ToString(view.GetRowCellValue(h, "FolioNumber"))))).ToList()
+    End Function
+
+    ''' <summary>
+    ''' A voucher of this test's series, issued on that date (what the stamping leaves in the books).
+    ''' </summary>
+    Protected Function Voucher(ByVal folio As Integer, ByVal fecha As Date, Optional ByVal email As String = "cliente@example.com", Optional ByVal addenda As String = "") As CLS_ComprobanteInfo
+        Dim info As New CLS_ComprobanteInfo With {.FolioSeries = Tag, .FolioNumber = folio, .FolioApprovalNumber = 4321, .InvoiceDate = fecha, .ReceptorRfc = "XAXX010101000",
+            .ReceptorName = "Cliente " & Tag, .SubTotal = 100D, .Iva = 16D, .Total = 116D, .UUID = Guid.NewGuid().ToString(), .Email = email,
+            .CFDXML = String.Format("<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" Serie=""{0}"" Folio=""{1}"" Total=""116"">{2}</cfdi:Comprobante>", Tag, folio,
+                                    If(addenda = "", "", "<cfdi:Addenda>" & addenda & "</cfdi:Addenda>"))}
+        Call New CLS_ComprobanteBAL().Save(info)
+        Return info
+    End Function
+
+    ''' <summary>
+    ''' The stored voucher.
+    ''' </summary>
+    Protected Shared Function Stored(ByVal info As CLS_ComprobanteInfo) As CLS_ComprobanteInfo
+        Return New CLS_ComprobanteBAL().GetComprobante(New CLS_ComprobanteInfo With {.Id = info.Id, .ComprobanteBookId = info.ComprobanteBookId})
+    End Function
+
+    ''' <summary>
+    ''' The mails the SMTP sink received that mention the text.
+    ''' </summary>
+    Protected Shared Function Mails(ByVal text As String) As List(Of String)
+        Return IO.Directory.GetFiles(IO.Path.Combine(Environment.GetEnvironmentVariable("SMTP_MAILDIR"), "new")).Select(Function(f) IO.File.ReadAllText(f)).
+            Where(Function(m) m.Contains(text)).ToList()
+    End Function
+
+    ''' <summary>
+    ''' The client's mail server: the SMTP sink of the test run.
+    ''' </summary>
+    Protected Shared Sub MailServer()
+        Dim estuder As String = [GLOBAL].CONFIG.EstuderConnectionString
+        DataAccess.SqlHelper.ExecuteNonQuery("DELETE FROM dbClientConfiguration", estuder)
+        DataAccess.SqlHelper.ExecuteNonQuery("INSERT INTO dbClientConfiguration (ClientName, SmtpServer, SmtpPort, SmtpLogin, SmtpSSL) VALUES ('Pruebas', '127.0.0.1', " &
+                                             Environment.GetEnvironmentVariable("SMTP_PORT") & ", 'facturas@example.com', 0)", estuder)
+    End Sub
+
+End Class
