@@ -86,6 +86,8 @@ namespace DevExpress.XtraGrid
             {
                 // A BindingSource puts its own Filter (none) on the DataView it is given: the view keeps its RowFilter.
                 var filter = (source as DataView)?.RowFilter;
+                // The DataGridView holds its current row in edit: end it, so values written to that row stay when the source changes.
+                if (Binding.Count > 0 && Binding.Position >= 0) Binding.EndEdit();
                 Binding.DataSource = source ?? new List<object>();
                 Binding.Filter = string.IsNullOrEmpty(filter) ? null : filter;
             }

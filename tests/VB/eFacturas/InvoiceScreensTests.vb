@@ -29,30 +29,36 @@ Public Class InvoiceScreensTests
     ''' </summary>
     <Fact>
     Public Sub SatFileListsTheMonthsVouchersAndWritesThem()
+        ' The company (its RFC names the file); one made here is removed after, as the company book holds one.
+        Dim company As Integer = 0
         If New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL().GetCompaniaInfo() Is Nothing Then
-            Functions.InsertinBook("eFact_CompanyInfo", New List(Of CLS_FieldValues) From {New CLS_FieldValues("rfc", "EMP010101AAA"), New CLS_FieldValues("razonSocial", "Empresa")}, Nothing)
+            company = Functions.InsertinBook("eFact_CompanyInfo", New List(Of CLS_FieldValues) From {New CLS_FieldValues("rfc", "EMP010101AAA"), New CLS_FieldValues("razonSocial", "Empresa")}, Nothing)
         End If
-        Voucher(1, New Date(2013, 2, 5, 9, 0, 0))
-        Dim cancelled As CLS_ComprobanteInfo = Voucher(2, New Date(2013, 2, 6, 9, 0, 0))
-        cancelled.IsCancelled = True
-        Call New CLS_ComprobanteBAL().Save(cancelled)
-        Voucher(3, New Date(2013, 3, 1))
-        Click(Main, "rbbtnSatFile")
-        Dim screen As xFEC560010 = Opened(Of xFEC560010)()
-        Member(Of DevExpress.XtraBars.BarEditItem)(screen, "benumAnio").EditValue = 2013
-        Member(Of DevExpress.XtraBars.BarEditItem)(screen, "becmbMes").EditValue = "febrero"
-        Assert.Equal({": Seleccione un mes a consultar."}, Click(screen, "bbtnGenerarArchivo"))
+        Try
+            Voucher(1, New Date(2013, 2, 5, 9, 0, 0))
+            Dim cancelled As CLS_ComprobanteInfo = Voucher(2, New Date(2013, 2, 6, 9, 0, 0))
+            cancelled.IsCancelled = True
+            Call New CLS_ComprobanteBAL().Save(cancelled)
+            Voucher(3, New Date(2013, 3, 1))
+            Click(Main, "rbbtnSatFile")
+            Dim screen As xFEC560010 = Opened(Of xFEC560010)()
+            Member(Of DevExpress.XtraBars.BarEditItem)(screen, "benumAnio").EditValue = 2013
+            Member(Of DevExpress.XtraBars.BarEditItem)(screen, "becmbMes").EditValue = "febrero"
+            Assert.Equal({": Seleccione un mes a consultar."}, Click(screen, "bbtnGenerarArchivo"))
 
-        Click(screen, "bbtnConsultar")
-        Dim view As GridView = Member(Of GridView)(screen, "GridView1")
-        Assert.Equal({1, 2}, Folios(view))
+            Click(screen, "bbtnConsultar")
+            Dim view As GridView = Member(Of GridView)(screen, "GridView1")
+            Assert.Equal({1, 2}, Folios(view))
 
-        Dim file As String = IO.Path.Combine(Folder, "sat.txt")
-        Click(screen, "bbtnGenerarArchivo", file)
-        Dim lines As String() = IO.File.ReadAllLines(file).Where(Function(l) l.Contains("|" & Tag & "|")).ToArray()
-        Assert.Equal(2, lines.Length)
-        Assert.Equal(String.Format("|XAXX010101000|{0}|1|4321|05/02/2013 09:00:00|116.00|16.00|1|I||||", Tag), lines(0))
-        Assert.EndsWith("|0|I||||", lines(1))
+            Dim file As String = IO.Path.Combine(Folder, "sat.txt")
+            Click(screen, "bbtnGenerarArchivo", file)
+            Dim lines As String() = IO.File.ReadAllLines(file).Where(Function(l) l.Contains("|" & Tag & "|")).ToArray()
+            Assert.Equal(2, lines.Length)
+            Assert.Equal(String.Format("|XAXX010101000|{0}|1|4321|05/02/2013 09:00:00|116.00|16.00|1|I||||", Tag), lines(0))
+            Assert.EndsWith("|0|I||||", lines(1))
+        Finally
+            If company > 0 Then DataAccess.SqlHelper.ExecuteNonQuery("DELETE FROM eFact_CompanyInfo WHERE NUM_DOC = " & company, [GLOBAL].CONFIG.SystemConnectionString)
+        End Try
     End Sub
 
     ''' <summary>
@@ -88,6 +94,8 @@ Public Class InvoiceScreensTests
         Click(Main, "PendienteEnvioBarButtonItem")
         Dim screen As xFEC510010 = Opened(Of xFEC510010)()
         Dim view As GridView = Member(Of GridView)(screen, "GridView1")
+        ' The user clicks the row, then ticks it.
+        view.FocusedRowHandle = Rows(view).Single(Function(h) view.GetRowCellValue(h, "FolioSeries").ToString() = Tag)
         Tick(view, "FolioSeries", Tag)
 
         Assert.Contains("Presione el boton para continuar: Estatus de envio actualizado", Click(screen, "bbtnDescartar"))
@@ -140,6 +148,7 @@ Public Class InvoiceScreensTests
         Dim screen As xFEC510010 = Opened(Of xFEC510010)()
         Dim view As GridView = Member(Of GridView)(screen, "GridView1")
         Dim row As Integer = Rows(view).Single(Function(h) view.GetRowCellValue(h, "FolioSeries").ToString() = Tag)
+        view.FocusedRowHandle = row
         view.SetRowCellValue(row, "Email", "otro" & Tag & "@example.com")
         Tick(view, "FolioSeries", Tag)
 
