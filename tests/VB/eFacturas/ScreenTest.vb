@@ -114,11 +114,9 @@ Public MustInherit Class ScreenTest
             Dim tree As Control = all.First(Function(c) c.GetType().Name = "FolderBrowserTreeView")
             Dim browser As FolderBrowserDialog = CType(tree.GetType().GetField("parentDialog", flags).GetValue(tree), FolderBrowserDialog)
             browser.SelectedPath = Folder
-            seen.Add(dialog.Text & ": " & Folder)
             CType(GetType(FolderBrowserDialog).GetField("okButton", flags).GetValue(browser), Button).PerformClick()
         ElseIf dialog.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm" Then
             Dim file As String = pending.Dequeue()
-            seen.Add(dialog.Text & ": " & file)
             all.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
             all.OfType(Of Button)().First(Function(b) b.Visible AndAlso b.DialogResult <> DialogResult.Cancel AndAlso Not b.Text.Contains("Cancel") AndAlso Not b.Text.Contains("Help")).PerformClick()
         Else
