@@ -130,6 +130,7 @@ Public Class xFEP110010
                     oCfdInfo.ComprobanteBookId = rowCmpBk
                     oCfdInfo.FolioSeries = rowCmpSeries
                     oCfdInfo = oCompBAL.GetComprobante(oCfdInfo)
+                    If Not ComprobanteIsValidToSend(oCfdInfo) Then Exit Sub
                     Dim oAddTypeBal As New CLS_AddendaTypeBAL
                     Dim AddTypeCode As String = oAddTypeBal.GetAddendaTypeCode(oCfdInfo)
                     ' A null or empty code means the customer has no addenda type, or the type is
