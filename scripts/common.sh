@@ -26,6 +26,16 @@ export SAT_FTP_DIR="$RUN/ftp" SMTP_MAILDIR="$RUN/mail" SMTP_PORT
 SAT_FTP_PATH=agti_servicio_ftp/verifica_comprobante_ftp
 export LORVAVEX_SETTINGS_DIR="$PROGRAM_DIR"    # where CLS_Config99("Lorvavex").Read() finds Lorvavex.config.xml
 
+# pyftpdlib's server, read-only: anonymous (the SAT's lists) and the account xPruebasFTP logs in with.
+FTP_SERVER='import sys
+from pyftpdlib.authorizers import DummyAuthorizer
+from pyftpdlib.handlers import FTPHandler
+from pyftpdlib.servers import FTPServer
+FTPHandler.authorizer = DummyAuthorizer()
+FTPHandler.authorizer.add_anonymous(sys.argv[2])
+FTPHandler.authorizer.add_user("<usuario>", "<contraseña>", sys.argv[2])
+FTPServer(("127.0.0.1", int(sys.argv[1])), FTPHandler).serve_forever()'
+
 need_packages() {
   local missing=()
   command -v mono >/dev/null || missing+=(mono-devel)
@@ -138,7 +148,7 @@ start_services() {
     sleep 0.2
   done
   mkdir -p "$SAT_FTP_DIR/$SAT_FTP_PATH" "$SAT_FTP_DIR/catalogos" "$SMTP_MAILDIR"/{tmp,new,cur}
-  /usr/bin/python3 -m pyftpdlib -i 127.0.0.1 -p "$FTP_PORT" -d "$SAT_FTP_DIR" >"$RUN/ftp.log" 2>&1 &
+  /usr/bin/python3 -c "$FTP_SERVER" "$FTP_PORT" "$SAT_FTP_DIR" >"$RUN/ftp.log" 2>&1 &
   echo $! >"$RUN/ftp.pid"
   /usr/bin/python3 -m aiosmtpd -n -l "127.0.0.1:$SMTP_PORT" -c aiosmtpd.handlers.Mailbox "$SMTP_MAILDIR" >"$RUN/smtp.log" 2>&1 &
   echo $! >"$RUN/smtp.pid"
@@ -182,6 +192,7 @@ write_program_settings() {
   <SatCertificatesUrl>ftp://127.0.0.1:$FTP_PORT/$SAT_FTP_PATH/CSD.txt</SatCertificatesUrl>
   <SatFoliosUrl>ftp://127.0.0.1:$FTP_PORT/$SAT_FTP_PATH/foliosCFD.txt</SatFoliosUrl>
   <SatCatalogosUrl>ftp://127.0.0.1:$FTP_PORT/catalogos/catCFDI.xlsx</SatCatalogosUrl>
+  <PruebasFtpUrl>ftp://127.0.0.1:$FTP_PORT/Dalvatix/facturaPDF.xml</PruebasFtpUrl>
 </Lorvavex>"
   mkdir -p "$PROGRAM_DIR"
   echo "$x" >"$PROGRAM_DIR/Lorvavex.config.xml"

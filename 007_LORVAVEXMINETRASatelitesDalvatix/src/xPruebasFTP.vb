@@ -33,7 +33,7 @@ Public Class xPruebasFTP
                     boleano = negocios.CertificateIsValidForSAT("AAA010101AAA", "00001000000000000000", Now)
 
                     'Prueba FCT con FTP LORVAVEX
-                    Dim strAddress As String = "ftp://files.example/Dalvatix/facturaPDF.xml"
+                    Dim strAddress As String = MOD_Funciones.RequiredSetting("PruebasFtpUrl")
                     Dim downloadFile As String = "C:\respaldoSQLpruebas\pruebaFtp.xml"
                     ' The downloads run in order; if one throws, control jumps to Catch, so later
                     ' downloads are skipped and no success message is shown for them.
@@ -41,14 +41,14 @@ Public Class xPruebasFTP
                     MessageBox.Show("Descargué del FTP LORVAVEX correctamente.")
 
                     'PRUEBAS ENCONTRAR SELLO Y FOLIOS EN EL FTP DEL SAT
-                    Dim strAddress2 As String = "ftp://ftp2.sat.gob.mx/agti_servicio_ftp/verifica_comprobante_ftp/CSD.txt"
+                    Dim strAddress2 As String = MOD_Funciones.RequiredSetting("SatCertificatesUrl")
                     Dim downloadFile2 As String = "C:\respaldoSQLpruebas\CSD.txt"
                     CLS_FTP.DownLoadFile(strAddress2, downloadFile2, "", "")
                     MessageBox.Show("Descargué SELLOS del FTP SAT correctamente.")
 
                     ' The three files are downloaded into C:\respaldoSQLpruebas, which must
                     ' already exist.
-                    Dim strAddress3 As String = "ftp://ftp2.sat.gob.mx/agti_servicio_ftp/verifica_comprobante_ftp/foliosCFD.txt"
+                    Dim strAddress3 As String = MOD_Funciones.RequiredSetting("SatFoliosUrl")
                     Dim downloadFile3 As String = "C:\respaldoSQLpruebas\FoliosFCD.txt"
                     CLS_FTP.DownLoadFile(strAddress3, downloadFile3, "", "")
                     MessageBox.Show("Descargué FOLIOS del FTP SAT correctamente.")
@@ -122,7 +122,7 @@ Public Class xPruebasFTP
         Dim sql As String = "RESTORE DATABASE " & nombre_bd & " FROM DISK = '" & ruta & "' WITH REPLACE"
         Dim sb As New SqlConnectionStringBuilder
 
-        sb.DataSource = "dbhost.example\SQLEXPRESS"
+        sb.DataSource = LORVAVEX.PROCNASA.GLOBAL.CONFIG.Server
         ' The connection opens master because SQL Server cannot restore a database that the
         ' connection itself is using.
         sb.InitialCatalog = "master"

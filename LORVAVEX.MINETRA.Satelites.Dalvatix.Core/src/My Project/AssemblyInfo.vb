@@ -6,5 +6,6 @@ Imports System.Runtime.InteropServices
 <Assembly: AssemblyProduct("LORVAVEX.MINETRA.Satelites.Dalvatix.Core")>
 <Assembly: ComVisible(False)>
 <Assembly: InternalsVisibleTo("LORVAVEX.MINETRA.Satelites.ReciboNETCore")>
+<Assembly: InternalsVisibleTo("eFacturas")>
 <Assembly: AssemblyVersion("1.0.0.0")>
 <Assembly: AssemblyFileVersion("1.0.0.0")>
