@@ -54,12 +54,10 @@ Public Class InvoiceProcessesTests
         Dim made As Boolean
         books.VerifyBookStruct(New DefaultBooks.CLS_ProductBAL().GetBookStructure("eFacturas"), made)
         books.VerifyBookStruct(New CLS_DocumentoGeneralBAL().GetBookStructure("InventCore"), made)
-        ' The warehouse's department catalogue, as the inventory module keeps it.
-        Dim departments As New CLS_Template With {.Description = "Departamentos"}
-        For Each field As String In {"Clave", "Descripcion"}
-            departments.Fields.Add(New CLS_Template_Fields With {.FieldName = field, .Description = field, .FieldType = "TEXTO", .Length = 250, .SectionType = "E"c})
-        Next
-        books.VerifyBookStruct(New CLS_BookStructure("InventCore", New CLS_BookInfo With {.Name = CLS_DepartamentoBAL.BookName, .Description = "Departamentos"}, "Departamentos", departments), made)
+        ' The warehouse's department catalogue, as the inventory module keeps it (with its seed row).
+        Dim departments As New CLS_DepartamentoBAL
+        books.VerifyBookStruct(departments.GetBookStructure("InventCore"), made)
+        departments.InsertaRegistrosDefault()
         Functions.InsertinBook(CLS_DepartamentoBAL.BookName, New List(Of CLS_FieldValues) From {New CLS_FieldValues("Clave", "V" & Tag), New CLS_FieldValues("Descripcion", "Ventas " & Tag)}, Nothing, connection)
         Functions.InsertinBook("eProduct", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Clave", article), New CLS_FieldValues("Descripcion", "Artículo " & Tag),
             New CLS_FieldValues("Exis_TeorU", stock), New CLS_FieldValues("Impuesto", 16), New CLS_FieldValues("IEPS", 0)}, Nothing, connection)
@@ -224,6 +222,28 @@ Public Class InvoiceProcessesTests
     End Sub
 
     ''' <summary>
+    ''' Opens D. Reconstruir Prefactura, queries May 2014, ticks this test's invoices when asked and
+    ''' rebuilds; gives what the screen said.
+    ''' </summary>
+    Private Function Rebuild(ByVal ticked As Boolean) As List(Of String)
+        Dim failure As String = ""
+        Dim said As List(Of String) = Answering(AddressOf Member(Of BarItem)(Main, "ReconstruirPrefacturaBarButtonItem").PerformClick,
+            look:=Sub(screen)
+                    Try
+                      ' A modal window is activated by the window manager, which the test display lacks.
+                      GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(screen, {EventArgs.Empty})
+                      Dim view As GridView = MayOf2014(screen)
+                      If ticked Then Tick(view, "FolioSeries", Tag)
+                      Member(Of BarItem)(screen, "ReconstruirBarLargeButtonItem").PerformClick()
+                    Catch ex As Exception
+                      failure = ex.ToString()
+                    End Try
+                  End Sub)
+        Assert.True(failure = "", failure)
+        Return said
+    End Function
+
+    ''' <summary>
     ''' Rebuilding pre-invoices (D. Reconstruir Prefactura): the ticked invoice's concepts (its XML,
     ''' addenda and complement aside) set the unit value of its pre-invoice's lines of the same code.
     ''' </summary>
@@ -243,24 +263,33 @@ Public Class InvoiceProcessesTests
             "</cfdi:Conceptos><cfdi:Complemento><tfd:TimbreFiscalDigital xmlns:tfd=""http://www.sat.gob.mx/TimbreFiscalDigital"" UUID=""" & info.UUID & """ /></cfdi:Complemento>" &
             "<cfdi:Addenda><requestForPayment /></cfdi:Addenda></cfdi:Comprobante>"
         Call New CLS_ComprobanteBAL().Save(info)
-        Dim failure As String = ""
-        Dim said As List(Of String) = Answering(AddressOf Member(Of BarItem)(Main, "ReconstruirPrefacturaBarButtonItem").PerformClick,
-            look:=Sub(screen)
-                    Try
-                      ' A modal window is activated by the window manager, which the test display lacks.
-                      GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(screen, {EventArgs.Empty})
-                      Tick(MayOf2014(screen), "FolioSeries", Tag)
-                      Member(Of BarItem)(screen, "ReconstruirBarLargeButtonItem").PerformClick()
-                    Catch ex As Exception
-                      failure = ex.ToString()
-                    End Try
-                  End Sub)
-        Assert.True(failure = "", failure)
+        Dim said As List(Of String) = Rebuild(True)
 
         Assert.Contains("Reconstruidos: Pre-facturas Reconstruidas: 2", said)
         Dim rebuilt As CLS_OperacionInfo = New LORVAVEX.MINETRA.Satelites.Dalvatix.CLS_OperacionBAL().GetOperacion(serie, operation)
         Assert.Equal({15D, 25.5D}, rebuilt.Detalle.Select(Function(d) d.ValorUnitario))
         Assert.Equal({30D, 76.5D}, rebuilt.Detalle.Select(Function(d) d.Importe))
+    End Sub
+
+    ''' <summary>
+    ''' Rebuilding with no invoice ticked: the user is told, and nothing is rebuilt.
+    ''' </summary>
+    <Fact>
+    Public Sub RebuildingWithNoInvoiceTickedSaysSo()
+        Dim said As List(Of String) = Rebuild(False)
+        Assert.Contains(": No se ha seleccionado ninguna Factura para Reconstruir.", said)
+        Assert.Contains("Reconstruidos: Pre-facturas Reconstruidas: 0", said)
+    End Sub
+
+    ''' <summary>
+    ''' Stock exits with no invoice ticked: no document is made.
+    ''' </summary>
+    <Fact>
+    Public Sub StockExitsWithNoInvoiceTickedMakeNoDocument()
+        Dim connection As String = Nothing
+        Dim screen As xFEC760010 = TodaysInvoices("R" & Tag, 6, connection)
+        Assert.Equal({": No se generó ningun documento"}, Click(screen, "btnSalidasInventario").Select(Function(m) m.Substring(m.IndexOf(":"c))))
+        Assert.Empty(Exits(connection).Rows)
     End Sub
 
 End Class
