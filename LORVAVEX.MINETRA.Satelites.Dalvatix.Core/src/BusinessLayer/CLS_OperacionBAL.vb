@@ -24,7 +24,7 @@ Public Class CLS_OperacionBAL
     Private Shared ReadOnly LineFieldSpecs As String() = {"Cantidad:NUMERO:D", "Unidades::D", "Identificacion::D", "Codigo::D", "Descripcion::D", "DescripcionLarga:MEMO:D",
         "ValorUnitario:NUMERO:D", "Importe:NUMERO:D", "DescuentoPorciento:NUMERO:D", "DescuentoImporte:NUMERO:D", "IepsPorcentaje:NUMERO:D", "IepsImporte:NUMERO:D",
         "IVARetPorcentaje:NUMERO:D", "IVARetImporte:NUMERO:D", "ISRRetPorcentaje:NUMERO:D", "ISRRetImporte:NUMERO:D", "ClaveProdServ::D", "ClaveUnidad::D",
-        "CuentaPredial::D", "Pedimento::D", "AduanaPedimento::D", "FhaPedimento:FECHA:D", "ExcluirDelCFD:LOGICO:D", "ExcluirDeImpresion:LOGICO:D",
+        "CuentaPredial::D", "Pedimento::D", "AduanaPedimento::D", "FhaPedimento::D", "ExcluirDelCFD:LOGICO:D", "ExcluirDeImpresion:LOGICO:D",
         "Observaciones::D", "Observaciones2::D", "Observaciones3::D", "Observaciones4::D", "Observaciones5::D", "Observaciones6::D", "Observaciones7::D",
         "Observaciones8::D", "Observaciones9::D", "Observaciones10::D", "ExtraNumerico1:NUMERO:D", "ExtraNumerico2:NUMERO:D", "ExtraNumerico3:NUMERO:D",
         "ExtraNumerico4:NUMERO:D", "ExtraNumerico5:NUMERO:D", "ExtraNumerico6:NUMERO:D", "ExtraNumerico7:NUMERO:D", "ExtraNumerico8:NUMERO:D",

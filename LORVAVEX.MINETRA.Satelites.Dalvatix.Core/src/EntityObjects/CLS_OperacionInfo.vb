@@ -87,7 +87,7 @@ Public Class CLS_OperacionDetalleInfo
     Public Property CuentaPredial As String = ""
     Public Property Pedimento As String = ""
     Public Property AduanaPedimento As String = ""
-    Public Property FhaPedimento As Date
+    Public Property FhaPedimento As String = ""
     Public Property Observaciones As String = ""
     Public Property Observaciones2 As String = ""
     Public Property Observaciones3 As String = ""
