@@ -179,6 +179,7 @@ Public Class xFEC610010
                         CfdFileName = TryCast(TempGridCheckMarksSelection.GetSelectedRow(i), DataRowView)("CfdFileName").ToString.Trim
                         xmlstring = CLS_Xml.GetXMLString(CfdFileName, "")
                         Dim objCfd As New CLS_ComprobanteBAL
+                        objCfd.ImportCFD(xmlstring, CType(ImportInRepositoryItemComboBox.Items.IndexOf(ImportInBarEditItem.EditValue), CLS_ComprobanteInfo.eCFDDirection))
                     Next
                     MessageBox.Show("Certificados importados correctamente.")
 
