@@ -13,7 +13,8 @@ Module Program
     ''' </summary>
     Function Modulos() As List(Of CLS_AssemblyStructure)
         Return New List(Of CLS_AssemblyStructure) From {
-            New LORVAVEX.MINETRA.Satelites.KioskoCore.BusinessLayer.CLS_KioskoNet()
+            New LORVAVEX.MINETRA.Satelites.KioskoCore.BusinessLayer.CLS_KioskoNet(),
+            New LORVAVEX.ESPIRIT.Layers.BAL.CLS_CHKEspiritBAL()
         }
     End Function
 
