@@ -90,6 +90,26 @@ Public Class FilesGenericDAOTests
     End Sub
 
     ''' <summary>
+    ''' A header in the older layout (element 1 is the voucher type) is read by its own positions; for
+    ''' hotels the ISH comes from the first two extra numbers.
+    ''' </summary>
+    <Fact>
+    Public Sub OlderLayoutIsReadByItsOwnPositions()
+        [GLOBAL].gSystemConfig.SucursalPrefix = "HOTEL"
+        File.WriteAllText(Path.Combine(Input, "V1.dig"), Record("", 58, 1, "I", 2, "20", 3, Tag, 4, "1", 8, "PUE", 10, "MXN", 12, Tag & "-2", 16, "XAXX010101000",
+                                                           34, "100.00", 41, "116.00", 48, "3", 49, "3.00", 56, "9"))
+        File.WriteAllText(Path.Combine(Input, "V1.cpo"), Record("", 14, 2, "2", 3, "PZA", 6, "Habitación", 7, "50.00", 12, "100.00"))
+
+        Dao.ImportDocuments()
+
+        Dim operacion As EntityObjects.CLS_InterfaseGenericOperationInfo = Dao.GetGenericSQLOperation(Tag & "-2")
+        Assert.True(operacion IsNot Nothing, String.Join("; ", Dao.Mensajes))
+        Assert.Equal({"I", Tag, "PUE", "XAXX010101000"}, {operacion.TipoComprobante.Descripcion, operacion.FolioSerie, operacion.MetodoPago, operacion.Receptor.Rfc})
+        Assert.Equal({20D, 116D, 3D, 3D}, {operacion.FolioNumber, operacion.TotalImporte, operacion.ISHPorciento, operacion.ISHImporte})
+        Assert.Equal("Habitación", operacion.Detalle.Single().Descripcion)
+    End Sub
+
+    ''' <summary>
     ''' Payment files wait while an invoice header is in the folder; a header without its lines goes,
     ''' with its companions, to the error folder, is logged and mailed; the payment file is then read into
     ''' the payments with the documents each pays, and the same control number again is refused.

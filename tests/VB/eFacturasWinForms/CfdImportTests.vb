@@ -126,4 +126,20 @@ Public Class CfdImportTests
         Assert.Equal({77D, 116D, 16D}, {imported.FolioNumber, imported.Total, imported.Iva})
     End Sub
 
+    ''' <summary>
+    ''' A CFD 2.2 (lower-case attributes, IVA by name and rate in percent) imported as issued goes to the
+    ''' issued vouchers with its values.
+    ''' </summary>
+    <Fact>
+    Public Sub Cfd22IsImportedAsAnIssuedVoucher()
+        Dim id As Integer = New CLS_ComprobanteBAL().ImportCFD("<Comprobante xmlns=""http://www.sat.gob.mx/cfd/2"" version=""2.2"" serie=""E"" folio=""9"" fecha=""2011-05-02T09:00:00"" " &
+            "noAprobacion=""12345"" subTotal=""50.00"" total=""58.00""><Emisor rfc=""EMP010101AAA"" nombre=""Empresa"" /><Receptor rfc=""CLI010101AAA"" />" &
+            "<Impuestos totalImpuestosTrasladados=""8.00""><Traslados><Traslado impuesto=""IVA"" tasa=""16.00"" importe=""8.00"" /></Traslados></Impuestos></Comprobante>",
+            CLS_ComprobanteInfo.eCFDDirection.Emitidas)
+
+        Dim issued As CLS_ComprobanteInfo = New CLS_ComprobanteBAL().GetComprobante(New CLS_ComprobanteInfo With {.Id = id})
+        Assert.Equal({"2.2", "E", "EMP010101AAA", "CLI010101AAA"}, {issued.Version, issued.FolioSeries, issued.EmisorRFC, issued.ReceptorRfc})
+        Assert.Equal({9D, 12345D, 58D, 8D, 16D}, {issued.FolioNumber, issued.FolioApprovalNumber, issued.Total, issued.Iva, issued.TasaIVA})
+    End Sub
+
 End Class
