@@ -25,6 +25,7 @@ Public Class FilesGenericDAOTests
     Private ReadOnly Input As String = Path.Combine(Path.GetTempPath(), "Interfase" & Guid.NewGuid().ToString("N"))
     Private ReadOnly Conn As String
     Private ReadOnly Dao As CLS_FilesGenericDAO
+    Private ReadOnly CompanyId As Integer
 
     Public Sub New()
         [GLOBAL].CONFIG = New BusinessLayer.CLS_Config99("Lorvavex")
@@ -36,12 +37,14 @@ Public Class FilesGenericDAOTests
         CLS_InterfaseGenericSQLBAL.CreateDatabaseTables(Conn)
         Dim result As Boolean
         Call New CLS_Book().VerifyBookStruct(New CLS_CompaniaBAL().GetCompanyInfobookStructure("eFacturas"), result)
-        If New CLS_CompaniaDAO().GetCompaniaInfo() Is Nothing Then Call New CLS_CompaniaDAO().Insert(New CLS_CompaniaInfo With {.Rfc = "EMP010101AAA", .RazonSocial = "Empresa"})
+        ' The company is left as it was found (other tests count on being the first to store one).
+        If New CLS_CompaniaDAO().GetCompaniaInfo() Is Nothing Then CompanyId = New CLS_CompaniaDAO().Insert(New CLS_CompaniaInfo With {.Rfc = "EMP010101AAA", .RazonSocial = "Empresa"})
         Dao = New CLS_FilesGenericDAO(Conn)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         [GLOBAL].gSystemConfig = Nothing
+        If CompanyId > 0 Then SqlHelper.ExecuteNonQuery("DELETE FROM eFact_CompanyInfo WHERE NUM_DOC = " & CompanyId, Conn)
         Directory.Delete(Input, True)
     End Sub
 
@@ -153,6 +156,7 @@ Public Class FilesGenericDAOTests
     <Fact>
     Public Sub ImportWithoutSettingsIsRefused()
         [GLOBAL].gSystemConfig = Nothing
+        If CompanyId > 0 Then SqlHelper.ExecuteNonQuery("DELETE FROM eFact_CompanyInfo WHERE NUM_DOC = " & CompanyId, Conn)
         Assert.Contains("Debe completar la configuración", Assert.ThrowsAny(Of Exception)(Sub() Dao.ImportDocuments()).Message)
     End Sub
 
