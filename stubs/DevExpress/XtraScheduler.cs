@@ -1,7 +1,10 @@
 // Stand-in for DevExpress WinForms (not served here): DevExpress.XtraScheduler, a plain stand-in written from this
 // project's callers only. The storage keeps its appointments: they are read from Appointments.DataSource through the
-// mappings, new ones are added to the storage (and to its DataTable) with the inserting/inserted events, and the
-// control lists them. Views, time rulers and the scheduler's ribbon items are accepted and do nothing.
+// mappings, new ones are added to the storage (and to its DataTable) with the inserting/inserted events, changes
+// (BeginUpdate/EndUpdate) and deletions raise the changing/changed and deleting events and reach the DataTable, and the
+// control lists them. Its list has no time cells: a double click edits an appointment, dragging one onto a day of a
+// DateNavigator (or DropAppointment) moves it there, and the ribbon items New, Open and Delete of a SchedulerBarController
+// work on the list's selection. Views, time rulers and the other scheduler ribbon items are accepted and do nothing.
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -89,10 +92,25 @@ namespace DevExpress.XtraScheduler
             get => values.TryGetValue(name, out var v) ? v : null;
             set => values[name] = value;
         }
+
+        internal CustomFieldCollection Copy()
+        {
+            var copy = new CustomFieldCollection();
+            foreach (var p in values) copy.values[p.Key] = p.Value;
+            return copy;
+        }
+    }
+
+    /// <summary>The resource id of an appointment that has no resource (the "any" resource).</summary>
+    public sealed class EmptyResourceId
+    {
+        public static readonly EmptyResourceId Id = new EmptyResourceId();
+        EmptyResourceId() { }
     }
 
     public class Appointment
     {
+        Appointment saved;
         public Appointment() { }
         public Appointment(AppointmentType type) { Type = type; }
         public string Subject { get; set; } = "";
@@ -104,17 +122,44 @@ namespace DevExpress.XtraScheduler
         public bool AllDay { get; set; }
         public int LabelId { get; set; }
         public int StatusId { get; set; }
-        public object ResourceId { get; set; }
+        public object ResourceId { get; set; } = EmptyResourceId.Id;
         public int PercentComplete { get; set; }
         public bool HasReminder { get; set; }
         public AppointmentType Type { get; set; }
-        public CustomFieldCollection CustomFields { get; } = new CustomFieldCollection();
+        public CustomFieldCollection CustomFields { get; private set; } = new CustomFieldCollection();
         internal DataRowView Row;
+        internal AppointmentStorage Storage;
+
+        /// <summary>Starts a change; EndUpdate hands it to the storage (which may refuse it), CancelUpdate undoes it.</summary>
+        public void BeginUpdate() { saved = (Appointment)MemberwiseClone(); saved.CustomFields = CustomFields.Copy(); }
+
+        public void EndUpdate()
+        {
+            if (saved == null) return;
+            if (Storage != null && !Storage.Change(this)) CancelUpdate();
+            saved = null;
+        }
+
+        public void CancelUpdate()
+        {
+            if (saved == null) return;
+            var old = saved;
+            saved = null;
+            Subject = old.Subject; Description = old.Description; Location = old.Location; Start = old.Start; End = old.End; AllDay = old.AllDay;
+            LabelId = old.LabelId; StatusId = old.StatusId; ResourceId = old.ResourceId; PercentComplete = old.PercentComplete;
+            HasReminder = old.HasReminder; Type = old.Type; CustomFields = old.CustomFields;
+        }
+
+        /// <summary>Removes the appointment from its storage unless an AppointmentDeleting handler cancels it.</summary>
+        public void Delete() => Storage?.Remove(this);
+
+        internal Appointment Copy() { var copy = (Appointment)MemberwiseClone(); copy.saved = null; copy.CustomFields = CustomFields.Copy(); return copy; }
         public override string ToString() => Start.ToString("g") + "  " + Subject;
     }
 
     public class Resource
     {
+        public static readonly Resource Empty = new Resource { Id = EmptyResourceId.Id, Caption = "(Cualquiera)" };
         public object Id { get; set; }
         public string Caption { get; set; } = "";
         public CustomFieldCollection CustomFields { get; } = new CustomFieldCollection();
@@ -165,7 +210,7 @@ namespace DevExpress.XtraScheduler
     public abstract class PersistentObjectStorage<T> where T : class
     {
         object dataSource;
-        protected readonly List<T> Items = new List<T>();
+        public List<T> Items { get; } = new List<T>();
 
         public object DataSource { get => dataSource; set { dataSource = value; Load(); } }
 
@@ -222,8 +267,9 @@ namespace DevExpress.XtraScheduler
             a.LabelId = Convert.ToInt32(Field(row, m.Label) ?? 0);
             a.StatusId = Convert.ToInt32(Field(row, m.Status) ?? 0);
             a.PercentComplete = Convert.ToInt32(Field(row, m.PercentComplete) ?? 0);
-            a.ResourceId = Field(row, m.ResourceId);
+            a.ResourceId = Field(row, m.ResourceId) ?? EmptyResourceId.Id;
             a.Type = (AppointmentType)Convert.ToInt32(Field(row, m.Type) ?? 0);
+            a.Storage = this;
             ReadCustom(row, CustomFieldMappings, a.CustomFields);
             return a;
         }
@@ -246,25 +292,53 @@ namespace DevExpress.XtraScheduler
             var view = View;
             if (view != null)
             {
-                var row = view.AddNew();
-                void Put(string column, object value) { if (!string.IsNullOrEmpty(column) && view.Table.Columns.Contains(column)) row[column] = value ?? DBNull.Value; }
-                var m = Mappings;
-                Put(m.Subject, appointment.Subject);
-                Put(m.Description, appointment.Description);
-                Put(m.Location, appointment.Location);
-                Put(m.Start, appointment.Start);
-                Put(m.End, appointment.End);
-                Put(m.AllDay, appointment.AllDay);
-                Put(m.Label, appointment.LabelId);
-                Put(m.Status, appointment.StatusId);
-                Put(m.PercentComplete, appointment.PercentComplete);
-                Put(m.ResourceId, appointment.ResourceId);
-                foreach (var map in CustomFieldMappings) Put(map.Member, appointment.CustomFields[map.Name]);
-                row.EndEdit();
-                appointment.Row = row;
+                appointment.Row = view.AddNew();
+                Write(appointment);
             }
+            appointment.Storage = this;
             Items.Add(appointment);
             storage.RaiseInserted(new PersistentObjectsEventArgs(new[] { appointment }));
+        }
+
+        /// <summary>A changed appointment: false when an AppointmentChanging handler cancels it, else written to its row.</summary>
+        internal bool Change(Appointment appointment)
+        {
+            var e = new PersistentObjectCancelEventArgs(appointment);
+            storage.RaiseChanging(e);
+            if (e.Cancel) return false;
+            Write(appointment);
+            storage.RaiseChanged(new PersistentObjectsEventArgs(new[] { appointment }));
+            return true;
+        }
+
+        internal void Remove(Appointment appointment)
+        {
+            var e = new PersistentObjectCancelEventArgs(appointment);
+            storage.RaiseDeleting(e);
+            if (e.Cancel) return;
+            appointment.Row?.Row.Delete();
+            Items.Remove(appointment);
+            storage.RaiseListChanged();
+        }
+
+        void Write(Appointment appointment)
+        {
+            var row = appointment.Row;
+            if (row == null) return;
+            void Put(string column, object value) { if (!string.IsNullOrEmpty(column) && row.Row.Table.Columns.Contains(column)) row[column] = value ?? DBNull.Value; }
+            var m = Mappings;
+            Put(m.Subject, appointment.Subject);
+            Put(m.Description, appointment.Description);
+            Put(m.Location, appointment.Location);
+            Put(m.Start, appointment.Start);
+            Put(m.End, appointment.End);
+            Put(m.AllDay, appointment.AllDay);
+            Put(m.Label, appointment.LabelId);
+            Put(m.Status, appointment.StatusId);
+            Put(m.PercentComplete, appointment.PercentComplete);
+            Put(m.ResourceId, appointment.ResourceId is EmptyResourceId ? null : appointment.ResourceId);
+            foreach (var map in CustomFieldMappings) Put(map.Member, appointment.CustomFields[map.Name]);
+            row.EndEdit();
         }
     }
 
@@ -282,10 +356,9 @@ namespace DevExpress.XtraScheduler
         }
 
         public Resource GetResourceById(object id) =>
-            Items.FirstOrDefault(r => Equals(r.Id, id) || r.Id != null && id != null && Convert.ToString(r.Id) == Convert.ToString(id)) ?? new Resource { Id = id };
+            Items.FirstOrDefault(r => Equals(r.Id, id) || r.Id != null && id != null && Convert.ToString(r.Id) == Convert.ToString(id)) ?? Resource.Empty;
     }
 
-#pragma warning disable CS0067 // raised by the real scheduler's own editing, which this stand-in has not
     public class SchedulerStorageBase : Component
     {
         public SchedulerStorageBase()
@@ -299,8 +372,14 @@ namespace DevExpress.XtraScheduler
         public event PersistentObjectsEventHandler AppointmentsChanged;
         public event PersistentObjectCancelEventHandler AppointmentDeleting;
 
+        internal event EventHandler ListChanged;
+
         internal void RaiseInserting(PersistentObjectCancelEventArgs e) => AppointmentInserting?.Invoke(this, e);
-        internal void RaiseInserted(PersistentObjectsEventArgs e) => AppointmentsInserted?.Invoke(this, e);
+        internal void RaiseInserted(PersistentObjectsEventArgs e) { AppointmentsInserted?.Invoke(this, e); RaiseListChanged(); }
+        internal void RaiseChanging(PersistentObjectCancelEventArgs e) => AppointmentChanging?.Invoke(this, e);
+        internal void RaiseChanged(PersistentObjectsEventArgs e) { AppointmentsChanged?.Invoke(this, e); RaiseListChanged(); }
+        internal void RaiseDeleting(PersistentObjectCancelEventArgs e) => AppointmentDeleting?.Invoke(this, e);
+        internal void RaiseListChanged() => ListChanged?.Invoke(this, EventArgs.Empty);
 
         public AppointmentStorage Appointments { get; }
         public ResourceStorage Resources { get; } = new ResourceStorage();
@@ -326,7 +405,10 @@ namespace DevExpress.XtraScheduler
 
     public class SchedulerViewBase
     {
+        internal SchedulerControl Control;
         public bool Enabled { get; set; } = true;
+
+        public void SelectAppointment(Appointment appointment) => Control?.Select(appointment);
     }
 
     public class DayView : SchedulerViewBase
@@ -338,6 +420,7 @@ namespace DevExpress.XtraScheduler
 
     public class SchedulerViewRepository
     {
+        internal SchedulerViewRepository(SchedulerControl control) { DayView.Control = WorkWeekView.Control = GanttView.Control = control; }
         public DayView DayView { get; } = new DayView();
         public DayView WorkWeekView { get; } = new DayView();
         public SchedulerViewBase GanttView { get; } = new SchedulerViewBase();
@@ -347,26 +430,38 @@ namespace DevExpress.XtraScheduler
     public class SchedulerControl : Control, ISupportInitialize
     {
         readonly ListBox list = new ListBox { Dock = DockStyle.Fill, IntegralHeight = false };
+        SchedulerStorage storage;
 
         public SchedulerControl()
         {
+            Views = new SchedulerViewRepository(this);
             Controls.Add(list);
-            list.DoubleClick += (s, e) =>
-            {
-                if (list.SelectedItem is Appointment a) EditAppointmentFormShowing?.Invoke(this, new AppointmentFormEventArgs(a));
-            };
+            list.DoubleClick += (s, e) => { if (list.SelectedItem is Appointment a) ShowEditAppointmentForm(a); };
+            list.MouseMove += (s, e) => { if (e.Button == MouseButtons.Left && list.SelectedItem is Appointment a) list.DoDragDrop(a, DragDropEffects.Move); };
         }
 
         public event AppointmentFormEventHandler EditAppointmentFormShowing;
         public event AppointmentDragEventHandler AppointmentDrop;
-#pragma warning restore CS0067
 
-        public SchedulerStorage Storage { get; set; }
+        public SchedulerStorage Storage
+        {
+            get => storage;
+            set
+            {
+                if (storage != null) storage.ListChanged -= OnListChanged;
+                storage = value;
+                if (storage != null) storage.ListChanged += OnListChanged;
+            }
+        }
         public DateTime Start { get; set; } = DateTime.Today;
         public SchedulerGroupType GroupType { get; set; }
         public SchedulerViewType ActiveViewType { get; set; }
-        public SchedulerViewRepository Views { get; } = new SchedulerViewRepository();
+        public SchedulerViewRepository Views { get; }
+        public SchedulerViewBase ActiveView => Views.DayView;
         public object MenuManager { get; set; }
+
+        public List<Appointment> SelectedAppointments =>
+            list.SelectedItem is Appointment a ? new List<Appointment> { a } : new List<Appointment>();
 
         /// <summary>Reads the storage's data sources again and lists the appointments.</summary>
         public void RefreshData()
@@ -374,6 +469,33 @@ namespace DevExpress.XtraScheduler
             if (Storage == null) return;
             Storage.Appointments.Load();
             Storage.Resources.Load();
+            ListAppointments();
+        }
+
+        /// <summary>Raises EditAppointmentFormShowing for the appointment (a new one is added by the form that edits it).</summary>
+        public void ShowEditAppointmentForm(Appointment appointment) =>
+            EditAppointmentFormShowing?.Invoke(this, new AppointmentFormEventArgs(appointment));
+
+        /// <summary>What dropping an appointment on another start does: AppointmentDrop sees the moved appointment, and
+        /// unless it disallows the move the change goes to the storage.</summary>
+        public void DropAppointment(Appointment appointment, DateTime start)
+        {
+            var source = appointment.Copy();
+            appointment.BeginUpdate();
+            var duration = appointment.Duration;
+            appointment.Start = start;
+            appointment.Duration = duration;
+            var e = new AppointmentDragEventArgs(source, appointment);
+            AppointmentDrop?.Invoke(this, e);
+            if (e.Allow) appointment.EndUpdate(); else appointment.CancelUpdate();
+        }
+
+        internal void Select(Appointment appointment) => list.SelectedItem = appointment;
+
+        void OnListChanged(object sender, EventArgs e) => ListAppointments();
+
+        void ListAppointments()
+        {
             list.Items.Clear();
             foreach (Appointment a in Storage.Appointments) list.Items.Add(a);
         }
@@ -382,8 +504,21 @@ namespace DevExpress.XtraScheduler
         void ISupportInitialize.EndInit() { }
     }
 
+    /// <summary>A month calendar; an appointment dragged from the scheduler onto one of its days moves to that day.</summary>
     public class DateNavigator : MonthCalendar, ISupportInitialize
     {
+        public DateNavigator()
+        {
+            AllowDrop = true;
+            DragEnter += (s, e) => e.Effect = e.Data.GetDataPresent(typeof(Appointment)) ? DragDropEffects.Move : DragDropEffects.None;
+            DragDrop += (s, e) =>
+            {
+                var hit = HitTest(PointToClient(new Point(e.X, e.Y)));
+                if (e.Data.GetData(typeof(Appointment)) is Appointment a && hit.HitArea == HitArea.Date)
+                    SchedulerControl?.DropAppointment(a, hit.Time.Date + a.Start.TimeOfDay);
+            };
+        }
+
         public SchedulerControl SchedulerControl { get; set; }
         public DateTime? HotDate { get; set; }
         void ISupportInitialize.BeginInit() { }
@@ -411,10 +546,37 @@ namespace DevExpress.XtraScheduler.UI
         void ISupportInitialize.EndInit() { }
     }
 
+    /// <summary>Joins its items to the control: New adds an appointment through the edit form, Open edits the selected one,
+    /// Delete deletes it.</summary>
     public class SchedulerBarController : Component, ISupportInitialize
     {
+        SchedulerControl control;
         public List<BarItem> BarItems { get; } = new List<BarItem>();
-        public SchedulerControl Control { get; set; }
+
+        public SchedulerControl Control
+        {
+            get => control;
+            set
+            {
+                control = value;
+                foreach (var item in BarItems) item.ItemClick += OnItemClick;
+            }
+        }
+
+        void OnItemClick(object sender, ItemClickEventArgs e)
+        {
+            var selected = control?.SelectedAppointments.FirstOrDefault();
+            if (e.Item is NewAppointmentItem && control?.Storage != null)
+            {
+                var a = control.Storage.CreateAppointment(AppointmentType.Normal);
+                a.Start = control.Start.Date.AddHours(9);
+                a.End = a.Start.AddMinutes(30);
+                control.ShowEditAppointmentForm(a);
+            }
+            else if (e.Item is EditAppointmentQueryItem && selected != null) control.ShowEditAppointmentForm(selected);
+            else if (e.Item is DeleteAppointmentsItem && selected != null) selected.Delete();
+        }
+
         void ISupportInitialize.BeginInit() { }
         void ISupportInitialize.EndInit() { }
     }

@@ -168,8 +168,7 @@ Namespace dbFACTURaNTsralriRaSetTableAdapters
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitConnection()
             Me._connection = New Global.System.Data.SqlClient.SqlConnection()
-            Me._connection.ConnectionString = "Data Source=dbserver.example;Initial Catalog=dbFACTURaNTsminetra;Persist Security In"& _ 
-                "fo=True;User ID=minetra"
+            Me._connection.ConnectionString = Global.LORVAVEX.PROCNASA.GLOBAL.CONFIG.EstuderConnectionString
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _

@@ -69,7 +69,13 @@ Namespace eBook.BusinessLayer.InternalBooks
     ''' </summary>
     Public Class CLS_ScheduleConfigBAL
 
-        Private Shared ReadOnly Book As New CLS_InternalBook("iScheduleConfig", "Agendas", "Code", "Name", "BookId:NUMERO", "Help1Id:NUMERO")
+        Private Shared ReadOnly Book As New CLS_InternalBook("iScheduleConfig", "Agendas", "Code", "Name", "BookId:NUMERO", "Help1Id:NUMERO", "Help2Id:NUMERO",
+                                                             "Help3Id:NUMERO", "EsAvanzada:LOGICO", "SeguimientoAlTerminar:LOGICO", "Notificar:LOGICO", "IsPublic:LOGICO")
+
+        ''' <summary>
+        ''' The system agenda's code; its agenda (on book Agenda_Sistema) is made the first time it is asked for.
+        ''' </summary>
+        Private Const SystemAgenda As String = "iAgendaSistema"
 
         ''' <summary>
         ''' The agenda with that id, Nothing when there is none.
@@ -79,7 +85,12 @@ Namespace eBook.BusinessLayer.InternalBooks
         End Function
 
         Public Function GetScheduleConfig(ByVal Code As String) As CLS_ScheduleConfigInfo
-            Return Book.Find(Of CLS_ScheduleConfigInfo)("Code = @Code", "@Code", Code).FirstOrDefault()
+            Dim info As CLS_ScheduleConfigInfo = Book.Find(Of CLS_ScheduleConfigInfo)("Code = @Code", "@Code", Code).FirstOrDefault()
+            If info Is Nothing AndAlso Code = SystemAgenda Then
+                Book.Save(New With {.Code = SystemAgenda, .Name = "Agenda del sistema", .BookId = CLS_ScheduleAppointmentDAL.SystemBook.Book().Id}, 0)
+                Return GetScheduleConfig(Code)
+            End If
+            Return info
         End Function
 
     End Class
