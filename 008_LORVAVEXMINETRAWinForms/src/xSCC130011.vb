@@ -254,7 +254,7 @@ Partial Public Class xSCC130011 : Inherits eBookGeneralRibbonForm
                     appointmentInfo.ReprogDate = Now()
                 End If
 
-                If appointmentInfo.StatusId = CLS_ScheduleAppointmentInfo.eStatus.EndDate Then
+                If appointmentInfo.StatusId = CLS_ScheduleAppointmentInfo.eStatus.CancelationDate Then
                     appointmentInfo.CancelationDate = Now()
                 End If
 
@@ -269,9 +269,9 @@ Partial Public Class xSCC130011 : Inherits eBookGeneralRibbonForm
                 End If
 
                 Dim resource As DevExpress.XtraScheduler.Resource = DirectCast(storage, DevExpress.XtraScheduler.SchedulerStorageBase).Resources.GetResourceById(obj.ResourceId)
-                ' Only resources with a Decimal Id are real agendas. Any other Id type means no
-                ' resource, and the default schedule and its book are used.
-                Dim sinResource As Boolean = resource.Id.GetType() IsNot GetType(Decimal)
+                ' Only resources with a numeric Id (an agenda's NUM_DOC) are real agendas. Any other Id
+                ' means no resource, and the default schedule and its book are used.
+                Dim sinResource As Boolean = Not IsNumeric(resource.Id)
                 Dim scheduleConfigId As Integer = Me.DefaultScheduleInfo.Id
                 If Not sinResource Then
                     scheduleConfigId = CInt(resource.Id)

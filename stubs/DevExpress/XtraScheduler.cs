@@ -496,8 +496,10 @@ namespace DevExpress.XtraScheduler
 
         void ListAppointments()
         {
+            var selected = list.SelectedItem;
             list.Items.Clear();
             foreach (Appointment a in Storage.Appointments) list.Items.Add(a);
+            if (selected != null && list.Items.Contains(selected)) list.SelectedItem = selected;
         }
 
         void ISupportInitialize.BeginInit() { }

@@ -5,6 +5,7 @@
 ''' </summary>
 Namespace MinetraToolService
 
+    <System.Web.Services.WebServiceBindingAttribute(Name:="Service1Soap", [Namespace]:="http://tempuri.org/")>
     Public Class Service1
         Inherits System.Web.Services.Protocols.SoapHttpClientProtocol
     End Class
