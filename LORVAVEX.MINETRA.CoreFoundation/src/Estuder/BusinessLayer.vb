@@ -124,14 +124,15 @@ Namespace Estuder.BusinessLayer
     End Class
 
     ''' <summary>
-    ''' The variables a process can pass for each kind of element (table dbModuleVariables).
+    ''' The variables a process can pass for each kind of element (table dbModuleVariables), as the
+    ''' parameter builder (008 xEBC760010) lists them: the kind as MODULE_NAME, the name as VAR_NAME.
     ''' </summary>
     Public Class CLS_ModuleVariablesBAL
 
         Public Property ConnectionString As String
 
         Public Function GetSimpleHelpTable(ByVal Kind As String) As DataTable
-            Return CLS_Db.Table(If(ConnectionString, CLS_MENU.Estuder()), "SELECT Name, Description FROM dbModuleVariables WHERE Kind = @Kind ORDER BY Name", "@Kind", Kind)
+            Return CLS_Db.Table(If(ConnectionString, CLS_MENU.Estuder()), "SELECT Kind AS MODULE_NAME, Name AS VAR_NAME, Description FROM dbModuleVariables WHERE Kind = @Kind ORDER BY Name", "@Kind", Kind)
         End Function
 
     End Class

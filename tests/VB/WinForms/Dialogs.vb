@@ -30,6 +30,25 @@ Friend Module Dialogs
     End Function
 
     ''' <summary>
+    ''' Shows a screen and activates it as the window manager does (Xvfb has none, so a window shown
+    ''' modeless is not activated by itself).
+    ''' </summary>
+    Friend Sub ShowActive(ByVal screen As Form)
+        screen.Show()
+        Activate(screen)
+        Application.DoEvents()
+    End Sub
+
+    Friend Function ShowDialogActive(ByVal screen As Form) As DialogResult
+        AddHandler screen.Shown, Sub() Activate(screen)
+        Return screen.ShowDialog()
+    End Function
+
+    Private Sub Activate(ByVal screen As Form)
+        GetType(Form).GetMethod("OnActivated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(screen, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>
     ''' The text of a message box (Mono's message window keeps it in a field).
     ''' </summary>
     Friend Function MessageText(ByVal dialog As Form) As String

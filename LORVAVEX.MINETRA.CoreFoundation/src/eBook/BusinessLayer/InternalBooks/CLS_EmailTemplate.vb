@@ -13,6 +13,12 @@ Namespace eBook.BusinessLayer.InternalBooks
         Private ReadOnly m_Book As New CLS_InternalBook(TemplatesBook, "Plantillas de correo", "Name", "DisplayName", "EmailSender", "Subject:MEMO", "Body:MEMO",
                                                         "ProgramSec", "IdSec:NUMERO", "SendViaMinetraWebService:LOGICO")
 
+        ''' <summary>
+        ''' The reports attached to each template (ReportId, MailTemplateId), which the mail screens read
+        ''' and write by the book's key; made with the templates' book.
+        ''' </summary>
+        Private Shared ReadOnly ReportsBook As New CLS_InternalBook("MailReportRelationBAL", "Reportes de las plantillas de correo", "ReportId:NUMERO", "MailTemplateId:NUMERO")
+
         Public Property ConnectionString As String
             Get
                 Return m_Book.ConnectionString
@@ -39,17 +45,18 @@ Namespace eBook.BusinessLayer.InternalBooks
         ''' The templates of the criteria's ProgramSec and IdSec (those set).
         ''' </summary>
         Public Function FindBy(ByVal Criteria As CLS_EmailTemplateInfo) As List(Of CLS_EmailTemplateInfo)
+            ReportsBook.Book()
             Return m_Book.Find(Of CLS_EmailTemplateInfo)("(@ProgramSec = '' OR ProgramSec = @ProgramSec) AND (@IdSec = 0 OR IdSec = @IdSec)",
                                                          "@ProgramSec", If(Criteria.ProgramSec, ""), "@IdSec", Criteria.IdSec)
         End Function
 
         ''' <summary>
-        ''' Stores the template (new when Id is 0); a negative Id deletes template -Id. Returns its id.
+        ''' Stores the template (new when Id is 0) and returns its id; a negative Id deletes template -Id and gives 0.
         ''' </summary>
         Public Function Save(ByVal Info As CLS_EmailTemplateInfo) As Integer
             If Info.Id < 0 Then
                 m_Book.Delete(-Info.Id)
-                Return Info.Id
+                Return 0
             End If
             Info.Id = m_Book.Save(Info, Info.Id)
             Return Info.Id
