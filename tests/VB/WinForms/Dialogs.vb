@@ -49,6 +49,13 @@ Friend Module Dialogs
     End Sub
 
     ''' <summary>
+    ''' Raises a control's event as the user's input does (OnClick, OnKeyUp...).
+    ''' </summary>
+    Friend Sub Raise(ByVal target As Control, ByVal method As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {e})
+    End Sub
+
+    ''' <summary>
     ''' The text of a message box (Mono's message window keeps it in a field).
     ''' </summary>
     Friend Function MessageText(ByVal dialog As Form) As String
