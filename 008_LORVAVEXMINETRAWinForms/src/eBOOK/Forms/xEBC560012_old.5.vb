@@ -255,7 +255,7 @@ Partial Public Class xEBC560012_old
                             Using oForm As New xEBD440010
                                 With oForm
                                     .MatriculaInfo = oMat
-                                    .dtPendienteXFirmar = Me.SubSetGridView.DataSource
+                                    .dtPendienteXFirmar = CType(Me.SubSetGridView.DataSource, DataView).ToTable()
                                     .CicloFirmasInfo = m_CicloFirmasInfo
                                     .GF = gf
                                     .ShowDialog()
@@ -526,7 +526,7 @@ Partial Public Class xEBC560012_old
                 ' UpdateAfterExecution. It always reloads when no processes are configured.
                 If Not SubsetWinForms.HasFilterQuestions Then
                     SetProgramMessage("Cargando los datos del subconjunto...")
-                    If Not m_Subset.Processes Is Nothing And m_Subset.Processes.Count > 0 Then
+                    If Not m_Subset.Processes Is Nothing AndAlso m_Subset.Processes.Count > 0 Then
                         For Each iProcess As CLS_SubsetProcessInfo In m_Subset.Processes
                             If iProcess.ProcessName = oButtonInfo.Prompt And iProcess.UpdateAfterExecution Then
                                 SubsetWinForms.LoadDataSource()
