@@ -130,6 +130,18 @@ Public Class SubsetViewerTests
         Return New CLS_CicloDeFirmasBAL().GetEntityObject(id)
     End Function
 
+    ''' <summary>
+    ''' A terminal procedure for the cycles: it marks the customer given by its parameter @Clave as ended.
+    ''' </summary>
+    Private Function TerminalProcedure() As Integer
+        SqlHelper.ExecuteNonQuery(String.Format("CREATE PROCEDURE usp_Termina{0} @Clave nvarchar(100) AS UPDATE {0}ENC SET Email = 'terminado' WHERE Clave = @Clave", Key), [GLOBAL].CONFIG.SystemConnectionString)
+        Call New CLS_ProceduresDbBAL().GetEntityObjects(0)
+        Call New CLS_ProgramParametersBAL().GetEntityObjectsList(0)
+        Dim procedure As Integer = Functions.InsertinBook("iProceduresDb", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Name", "Termina" & Key)}, Nothing)
+        Functions.InsertinBook("iProgramParameters", New List(Of CLS_FieldValues) From {New CLS_FieldValues("ProcedureId", procedure), New CLS_FieldValues("Name", "@Clave")}, Nothing)
+        Return procedure
+    End Function
+
     Private Function OpenOnCycle(ByVal cycle As CLS_CicloDeFirmasInfo, Optional ByVal grupo As Integer = 0) As GridView
         Return Open(New CLS_SubsetInfo With {.MultiSelect = True, .IdCicloDeFirmas = cycle.Id},
                     Sub(v)
@@ -312,18 +324,24 @@ Public Class SubsetViewerTests
     ''' </summary>
     <Fact>
     Public Sub TerminarRunsTheTerminalProcedureOnValidatedDocuments()
-        SqlHelper.ExecuteNonQuery(String.Format("CREATE PROCEDURE usp_Termina{0} @Clave nvarchar(100) AS UPDATE {0}ENC SET Email = 'terminado' WHERE Clave = @Clave", Key), [GLOBAL].CONFIG.SystemConnectionString)
-        Call New CLS_ProceduresDbBAL().GetEntityObjects(0)
-        Call New CLS_ProgramParametersBAL().GetEntityObjectsList(0)
-        Dim procedure As Integer = Functions.InsertinBook("iProceduresDb", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Name", "Termina" & Key)}, Nothing)
-        Functions.InsertinBook("iProgramParameters", New List(Of CLS_FieldValues) From {New CLS_FieldValues("ProcedureId", procedure), New CLS_FieldValues("Name", "@Clave")}, Nothing)
-        Dim view As GridView = OpenOnCycle(NewCycle(CLS_CicloDeFirmasInfo.eTipoDeCiclo.Autorizador, {New Object() {"AUT", 1, "UP"}}, procedure))
-
+        Dim view As GridView = OpenOnCycle(NewCycle(CLS_CicloDeFirmasInfo.eTipoDeCiclo.Autorizador, {New Object() {"AUT", 1, "UP"}}, TerminalProcedure()))
         Check(view, "uno", "tres")
         Assert.Equal({"Se seleccionó al menos un documento que no ha sido validado"}, Click("TerminarCicloBarButtonItem"))
         Assert.Equal("uno@cliente.example", Stored("uno")("Email"))
         Check(view, "uno", "dos")
         Assert.Equal({"Proceso terminado correctamente."}, Click("TerminarCicloBarButtonItem"))
+        Assert.Equal({"terminado", "terminado", "tres@cliente.example"}, {"uno", "dos", "tres"}.Select(Function(c) CStr(Stored(c)("Email"))))
+    End Sub
+
+    ''' <summary>
+    ''' A cycle that ends by itself (AutoFinalizaProceso) runs its terminal procedure on every validated
+    ''' document as soon as the viewer opens.
+    ''' </summary>
+    <Fact>
+    Public Sub AutoEndingCycleRunsTheTerminalProcedureOnOpening()
+        Dim cycle As CLS_CicloDeFirmasInfo = NewCycle(CLS_CicloDeFirmasInfo.eTipoDeCiclo.Autorizador, {New Object() {"AUT", 1, "UP"}}, TerminalProcedure())
+        cycle.AutoFinalizaProceso = True
+        OpenOnCycle(cycle)
         Assert.Equal({"terminado", "terminado", "tres@cliente.example"}, {"uno", "dos", "tres"}.Select(Function(c) CStr(Stored(c)("Email"))))
     End Sub
 
