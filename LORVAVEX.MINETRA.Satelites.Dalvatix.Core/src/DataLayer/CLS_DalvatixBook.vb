@@ -9,31 +9,24 @@ Namespace DataLayer
     ''' <summary>
     ''' Parameterised SQL of the Dalvatix layers: each call opens its own connection; arguments go in
     ''' pairs of parameter name and value (Nothing goes as NULL). Without a connection string the
-    ''' system ("book") database of GLOBAL.CONFIG is used.
+    ''' system ("book") database of GLOBAL.CONFIG is used. It hands on to CoreFoundation's CLS_Db.
     ''' </summary>
     Friend NotInheritable Class CLS_Sql
 
         Friend Shared Function Connection(ByVal ConnectionString As String) As String
-            If String.IsNullOrEmpty(ConnectionString) Then Return LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString
-            Return ConnectionString
+            Return CLS_Db.Connection(ConnectionString)
         End Function
 
         Friend Shared Function Table(ByVal ConnectionString As String, ByVal Sql As String, ByVal ParamArray Args() As Object) As DataTable
-            Return Run(ConnectionString, Sql, Args, Function(cmd)
-                                                        Dim dt As New DataTable
-                                                        Using adapter As New SqlDataAdapter(cmd)
-                                                            adapter.Fill(dt)
-                                                        End Using
-                                                        Return dt
-                                                    End Function)
+            Return CLS_Db.Table(ConnectionString, Sql, Args)
         End Function
 
         Friend Shared Function Scalar(ByVal ConnectionString As String, ByVal Sql As String, ByVal ParamArray Args() As Object) As Object
-            Return Run(ConnectionString, Sql, Args, Function(cmd) cmd.ExecuteScalar())
+            Return CLS_Db.Scalar(ConnectionString, Sql, Args)
         End Function
 
         Friend Shared Function Execute(ByVal ConnectionString As String, ByVal Sql As String, ByVal ParamArray Args() As Object) As Integer
-            Return Run(ConnectionString, Sql, Args, Function(cmd) cmd.ExecuteNonQuery())
+            Return CLS_Db.Execute(ConnectionString, Sql, Args)
         End Function
 
         Friend Shared Function TableExists(ByVal ConnectionString As String, ByVal Name As String) As Boolean
@@ -45,16 +38,6 @@ Namespace DataLayer
                 cmd.Parameters.AddWithValue(CStr(Args(i)), If(Args(i + 1), DBNull.Value))
             Next
         End Sub
-
-        Private Shared Function Run(Of T)(ByVal ConnectionString As String, ByVal Sql As String, ByVal Args() As Object, ByVal Work As Func(Of SqlCommand, T)) As T
-            Using cn As New SqlConnection(Connection(ConnectionString))
-                cn.Open()
-                Using cmd As New SqlCommand(Sql, cn)
-                    AddParameters(cmd, Args)
-                    Return Work(cmd)
-                End Using
-            End Using
-        End Function
 
     End Class
 
