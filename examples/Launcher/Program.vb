@@ -14,7 +14,8 @@ Module Program
         Return New List(Of CLS_AssemblyStructure) From {
             New LORVAVEX.MINETRA.Satelites.ComprasCore.BusinessLayer.CLS_ChkCompras(),
             New LORVAVEX.MINETRA.Satelites.KioskoCore.BusinessLayer.CLS_KioskoNet(),
-            New LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer.CLS_ReciboNet()
+            New LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer.CLS_ReciboNet(),
+            New LORVAVEX.ESPIRIT.Layers.BAL.CLS_CHKEspiritBAL()
         }
     End Function
 
