@@ -127,6 +127,14 @@ take_ports() {
   done
 }
 
+# Waits (20 s at the most) until a service listens on the port of this machine.
+wait_port() {
+  for _ in $(seq 1 100); do
+    (exec 3<>"/dev/tcp/127.0.0.1/$1") 2>/dev/null && return 0
+    sleep 0.2
+  done
+}
+
 start_services() {
   mkdir -p "$RUN"
   stop_services
@@ -135,29 +143,19 @@ start_services() {
   load_databases
   dotnet "$STANDIN" serve "$SQL_PORT" "$(mariadb_socket)" >"$RUN/sqlserver.log" 2>&1 &
   echo $! >"$RUN/sqlserver.pid"
-  for _ in $(seq 1 100); do
-    (exec 3<>"/dev/tcp/127.0.0.1/$SQL_PORT") 2>/dev/null && break
-    sleep 0.2
-  done
+  wait_port "$SQL_PORT"
   write_sql_env
   set -a; source "$SQL_ENV"; set +a
   dotnet "$LICENSE_STANDIN" "$LICENSE_PORT" >"$RUN/licenseservice.log" 2>&1 &
   echo $! >"$RUN/licenseservice.pid"
-  for _ in $(seq 1 100); do
-    (exec 3<>"/dev/tcp/127.0.0.1/$LICENSE_PORT") 2>/dev/null && break
-    sleep 0.2
-  done
+  wait_port "$LICENSE_PORT"
   mkdir -p "$SAT_FTP_DIR/$SAT_FTP_PATH" "$SAT_FTP_DIR/catalogos" "$SMTP_MAILDIR"/{tmp,new,cur}
   /usr/bin/python3 -c "$FTP_SERVER" "$FTP_PORT" "$SAT_FTP_DIR" >"$RUN/ftp.log" 2>&1 &
   echo $! >"$RUN/ftp.pid"
   /usr/bin/python3 -m aiosmtpd -n -l "127.0.0.1:$SMTP_PORT" -c aiosmtpd.handlers.Mailbox "$SMTP_MAILDIR" >"$RUN/smtp.log" 2>&1 &
   echo $! >"$RUN/smtp.pid"
-  for port in "$FTP_PORT" "$SMTP_PORT"; do
-    for _ in $(seq 1 100); do
-      (exec 3<>"/dev/tcp/127.0.0.1/$port") 2>/dev/null && break
-      sleep 0.2
-    done
-  done
+  wait_port "$FTP_PORT"
+  wait_port "$SMTP_PORT"
   start_cups
   write_program_settings
 }
