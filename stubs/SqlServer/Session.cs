@@ -545,8 +545,8 @@ namespace SqlServerStandIn
             }
             string retVar = null; int i = 0;
             if (t[0].T == TT.Var && t.Count > 2 && t[1].IsOp("=")) { retVar = t[0].S; i = 2; }
-            var name = new StringBuilder();
-            while (i < t.Count && (t[i].IsName || t[i].IsOp(".")) && !(name.Length > 0 && t[i].IsName && !t[i - 1].IsOp("."))) { name.Append(t[i].S); i++; }
+            int nameAt = i; i = NameEnd(t, i);
+            string name = string.Concat(t.GetRange(nameAt, i - nameAt).Select(x => x.S));
             var args = new List<Arg>();
             foreach (var a in SplitTop(t.GetRange(i, t.Count - i)))
             {
@@ -561,7 +561,7 @@ namespace SqlServerStandIn
                 if (arg.Expr.Count == 1 && arg.Expr[0].Is("DEFAULT")) continue;
                 args.Add(arg);
             }
-            string pname = TSql.ObjectName(name.ToString());
+            string pname = TSql.ObjectName(name);
             // values in the caller's scope
             var vals = Eval(args.Select(a => a.Expr).ToList());
             for (int k = 0; k < args.Count; k++) { args[k].Value = vals[k]; args[k].HasValue = true; args[k].IsString = vals[k] is string; }
@@ -636,8 +636,7 @@ namespace SqlServerStandIn
             var proc = new Proc { Name = name };
             int i = 0;
             while (i < t.Count && !(t[i].Is("PROC") || t[i].Is("PROCEDURE"))) i++;
-            int nm = ++i;
-            while (i < t.Count && (t[i].IsName || t[i].IsOp(".")) && !(i > nm && t[i].IsName && !t[i - 1].IsOp("."))) i++;
+            i = NameEnd(t, i + 1);
             if (i < t.Count && t[i].T == TT.Semi) i += 2;
             int asAt = i, d = 0;
             for (; asAt < t.Count; asAt++)
@@ -671,8 +670,7 @@ namespace SqlServerStandIn
             int i = 1; bool alter = t[0].Is("ALTER");
             if (t[i].Is("OR")) { alter = true; i += 2; }
             string kind = t[i].U; i++;
-            int st = i;
-            while (i < t.Count && (t[i].IsName || t[i].IsOp("."))) { if (t[i].IsName && i > st && !t[i - 1].IsOp(".")) break; i++; }
+            i = NameEnd(t, i);
             string n = LastName(t, i);
             string type = kind.StartsWith("PROC") ? "P" : kind == "FUNCTION" ? "FN" : "TR";
             using (var chk = new MySqlCommand("SELECT COUNT(*) FROM tsql.routines WHERE db = DATABASE() AND name = @n", conn))
@@ -688,6 +686,14 @@ namespace SqlServerStandIn
                 cmd.ExecuteNonQuery();
             }
             System.Threading.Interlocked.Increment(ref ddlVersion);
+        }
+
+        /// <summary>Where the (dotted) object name that starts at start ends: the index after its last token.</summary>
+        static int NameEnd(List<Tok> t, int start)
+        {
+            int i = start;
+            while (i < t.Count && (t[i].IsName || t[i].IsOp(".")) && !(i > start && t[i].IsName && !t[i - 1].IsOp("."))) i++;
+            return i;
         }
 
         static string LastName(List<Tok> t, int end)
@@ -866,9 +872,7 @@ namespace SqlServerStandIn
         /// the table's identity column from first to first + count - 1 in the temporary table inserted.</summary>
         void FireInsertTriggers(List<Tok> t, long first, long count)
         {
-            int i = t.Count > 1 && t[1].Is("INTO") ? 2 : 1, st = i;
-            while (i < t.Count && (t[i].IsName || t[i].IsOp(".")) && !(i > st && t[i].IsName && !t[i - 1].IsOp("."))) i++;
-            string table = TSql.ObjectName(LastName(t, i));
+            string table = TSql.ObjectName(LastName(t, NameEnd(t, t.Count > 1 && t[1].Is("INTO") ? 2 : 1)));
             var bodies = new List<List<Stmt>>();
             var defs = new List<string>();
             using (var cmd = new MySqlCommand("SELECT definition FROM tsql.routines WHERE db = DATABASE() AND type = 'TR'", conn))
@@ -876,8 +880,7 @@ namespace SqlServerStandIn
             foreach (var def in defs)
             {
                 var d = TSql.Lex(def);
-                int on = d.FindIndex(x => x.Is("ON")), k = on + 1, asAt = d.FindIndex(x => x.Is("AS"));
-                while (k < d.Count && (d[k].IsName || d[k].IsOp(".")) && !(k > on + 1 && d[k].IsName && !d[k - 1].IsOp("."))) k++;
+                int on = d.FindIndex(x => x.Is("ON")), k = NameEnd(d, on + 1), asAt = d.FindIndex(x => x.Is("AS"));
                 if (on < 0 || asAt < k || !TSql.ObjectName(LastName(d, k)).Equals(table, StringComparison.OrdinalIgnoreCase)) continue;
                 if (d[k].Is("INSTEAD") || !d.GetRange(k, asAt - k).Any(x => x.Is("INSERT"))) continue;
                 bodies.Add(Parser.ParseAll(d.GetRange(asAt + 1, d.Count - asAt - 1)));
