@@ -131,7 +131,7 @@ namespace DevExpress.XtraScheduler
         internal AppointmentStorage Storage;
 
         /// <summary>Starts a change; EndUpdate hands it to the storage (which may refuse it), CancelUpdate undoes it.</summary>
-        public void BeginUpdate() { saved = (Appointment)MemberwiseClone(); saved.CustomFields = CustomFields.Copy(); }
+        public void BeginUpdate() => saved = Copy();
 
         public void EndUpdate()
         {
