@@ -49,7 +49,7 @@ need_packages() {
     apt-get update -qq
     DEBIAN_FRONTEND=noninteractive apt-get install -y -qq "${missing[@]}" >/dev/null
   fi
-  if ! command -v cupsd >/dev/null && [ ! -x /usr/sbin/cupsd ]; then
+  if ! command -v cupsd >/dev/null; then
     apt-get update -qq
     DEBIAN_FRONTEND=noninteractive apt-get install -y -qq --no-install-recommends cups-daemon >/dev/null
   fi
