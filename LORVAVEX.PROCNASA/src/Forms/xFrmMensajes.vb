@@ -3,8 +3,8 @@ Imports System.Data.SqlClient
 Namespace Forms
 
     ''' <summary>
-    ''' The messages addressed to one user (table dbMensajes of the Estuder database), newest
-    ''' first; the selected message's text shows below the list.
+    ''' The messages addressed to one user (table dbABCPMensajes of the Estuder database, where
+    ''' CLS_Message writes them), newest first; the selected message's text shows below the list.
     ''' </summary>
     Public Class xFrmMensajes
         Inherits Form
@@ -20,7 +20,7 @@ Namespace Forms
             Try
                 Dim table As New DataTable
                 Using cn As New SqlConnection([GLOBAL].CONFIG.EstuderConnectionString),
-                      cmd As New SqlCommand("SELECT InitialDate AS Fecha, SenderName AS De, Asunto, HTMLField FROM dbMensajes WHERE DestinationId = @Id ORDER BY InitialDate DESC", cn),
+                      cmd As New SqlCommand("SELECT InitialDate AS Fecha, SenderName AS De, Asunto, HTMLField FROM dbABCPMensajes WHERE DestinationId = @Id ORDER BY InitialDate DESC", cn),
                       adapter As New SqlDataAdapter(cmd)
                     cmd.Parameters.AddWithValue("@Id", usuario.ID)
                     adapter.Fill(table)

@@ -153,7 +153,7 @@ Public Class ToolScreensTests
     <Fact>
     Public Sub ToolBarOpensMessagesCalculatorAndCalendar()
         SignedInUser()
-        DataAccess.SqlHelper.ExecuteNonQuery(String.Format("INSERT INTO dbMensajes (SenderId, SenderName, DestinationId, InitialDate, Asunto, HTMLField) VALUES (1, 'Sistema', {0}, '20140510', 'Aviso {1}', 'Texto')",
+        DataAccess.SqlHelper.ExecuteNonQuery(String.Format("INSERT INTO dbABCPMensajes (SenderId, SenderName, DestinationId, InitialDate, Asunto, HTMLField) VALUES (1, 'Sistema', {0}, '20140510', 'Aviso {1}', 'Texto')",
                                                            [GLOBAL].gUsuario.ID, Tag), [GLOBAL].CONFIG.EstuderConnectionString)
         Using host As New Form
             Dim bar As XtraMinetraToolBar = ToolBar(host)
