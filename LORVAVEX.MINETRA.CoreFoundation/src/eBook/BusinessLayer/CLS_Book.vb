@@ -130,8 +130,7 @@ Namespace eBook.BusinessLayer
         Private Sub CheckTable(ByVal table As String, ByVal ownColumns As String, ByVal ownNames As String(), ByVal allFields As IEnumerable(Of CLS_Template_Fields))
             Dim fields As IEnumerable(Of CLS_Template_Fields) = allFields.Where(Function(f) Not ownNames.Contains(f.FieldName, StringComparer.OrdinalIgnoreCase)).
                 GroupBy(Function(f) f.FieldName.ToUpperInvariant()).Select(Function(g) g.First())
-            Dim exists As Boolean = CInt(CLS_Db.Scalar(ConnectionString, "SELECT COUNT(*) FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_NAME = @t", "@t", table)) > 0
-            If Not exists Then
+            If Not Common.BusinessLayer.CLS_SQL.TableExists(table, ConnectionString) Then
                 Dim columns As New List(Of String) From {ownColumns}
                 columns.AddRange(fields.Select(Function(f) String.Format("[{0}] {1} NULL", f.FieldName, f.SqlType())))
                 CLS_Db.Execute(ConnectionString, String.Format("CREATE TABLE [{0}] ({1})", table, String.Join(", ", columns)))
