@@ -13,7 +13,7 @@ Namespace Common.Classes
         Public Shared Sub ExportAndOpenExcelFile(ByVal Grid As GridControl)
             Dim fileName As String = IO.Path.Combine(IO.Path.GetTempPath(), String.Format("{0}_{1:yyyyMMddHHmmss}.xlsx", If(Grid.Name, "Datos"), Now))
             Grid.ExportToXlsx(fileName, New DevExpress.XtraPrinting.XlsxExportOptions(DevExpress.XtraPrinting.TextExportMode.Value))
-            Process.Start(fileName)
+            LORVAVEX.PROCNASA.BusinessLayer.CLS_Excel.OpenExcelFile(fileName)
         End Sub
 
         ''' <summary>
