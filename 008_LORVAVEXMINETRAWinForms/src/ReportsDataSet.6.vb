@@ -1,7 +1,7 @@
 ''' <summary>
 ''' The pieces of the typed DataSet ReportsDataSet that the first commit's generated files lack: the
 ''' BuildFilterXtraUserControl table, the rest of the BookFieldsXtraUserControl and FieldsXtraUserControl
-''' tables, and the row-change events of the six tables.
+''' tables, and the row-change events that the generated files name.
 ''' </summary>
 Partial Public Class ReportsDataSet
 
@@ -49,15 +49,6 @@ Partial Public Class ReportsDataSet
     Public Class BookFieldsXtraUserControlRowChangeEvent
         Inherits RowChangeEvent(Of BookFieldsXtraUserControlRow)
         Public Sub New(ByVal row As BookFieldsXtraUserControlRow, ByVal action As Global.System.Data.DataRowAction)
-            MyBase.New(row, action)
-        End Sub
-    End Class
-
-    Public Delegate Sub BuildFilterXtraUserControlRowChangeEventHandler(ByVal sender As Object, ByVal e As BuildFilterXtraUserControlRowChangeEvent)
-
-    Public Class BuildFilterXtraUserControlRowChangeEvent
-        Inherits RowChangeEvent(Of BuildFilterXtraUserControlRow)
-        Public Sub New(ByVal row As BuildFilterXtraUserControlRow, ByVal action As Global.System.Data.DataRowAction)
             MyBase.New(row, action)
         End Sub
     End Class
