@@ -235,26 +235,19 @@ Namespace BusinessLayer
         ''' The subset of all the documents of the book; Nothing when the book is not registered.
         ''' </summary>
         Public Function GetOrCreateDefaultSubset() As CLS_SubsetInfo
-            Dim subsetBLL As New CLS_SubSet
-            Dim subsetInfo As CLS_SubsetInfo = subsetBLL.GetSubSetConfiguration(SubSetName)
-            If subsetInfo IsNot Nothing Then Return subsetInfo
-            Dim bookId As Integer = New CLS_Book().GetId(BookName)
-            If bookId <= 0 Then Return Nothing
-            subsetInfo = New CLS_SubsetInfo With {.Code = SubSetName, .Title = "Documentos de Compras", .SourceType = CLS_SubsetInfo.eSubSetSourceType.Book,
-                .SourceId = bookId, .AllowNew = True, .AllowEdit = True, .DisplayExcelButton = True, .DisplayPreviewButton = True}
-            subsetInfo.Id = subsetBLL.Save(subsetInfo)
-            Return subsetInfo
+            Return New Documentos().GetOrCreateDefaultSubset()
         End Function
 #End Region
 
 #Region "Private"
         ''' <summary>
-        ''' The documents of the book seen as a catalogue, for the helps of their folios.
+        ''' The documents of the book seen as a catalogue, for the helps of their folios and the
+        ''' subset of all the documents.
         ''' </summary>
         Private Class Documentos
             Inherits InventCore.BusinessLayer.CLS_CatalogoBAL
             Public Sub New()
-                MyBase.New(BookName, "", "Documentos de Compras")
+                MyBase.New(BookName, SubSetName, "Documentos de Compras")
                 Fields = {"num_doc", "FechaDocumento"}
             End Sub
             Public Function Help(ByVal Suffix As String) As Integer
