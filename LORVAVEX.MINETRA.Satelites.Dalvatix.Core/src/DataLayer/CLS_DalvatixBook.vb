@@ -1,4 +1,3 @@
-Imports System.Data.SqlClient
 Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
@@ -32,12 +31,6 @@ Namespace DataLayer
         Friend Shared Function TableExists(ByVal ConnectionString As String, ByVal Name As String) As Boolean
             Return CInt(Scalar(ConnectionString, "SELECT COUNT(*) FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_NAME = @t", "@t", Name)) > 0
         End Function
-
-        Friend Shared Sub AddParameters(ByVal cmd As SqlCommand, ByVal Args() As Object)
-            For i As Integer = 0 To If(Args Is Nothing, -1, Args.Length - 2) Step 2
-                cmd.Parameters.AddWithValue(CStr(Args(i)), If(Args(i + 1), DBNull.Value))
-            Next
-        End Sub
 
     End Class
 

@@ -1,6 +1,7 @@
 Imports System.Data.SqlClient
 Imports System.Reflection
 Imports System.Xml.Serialization
+Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
 Imports LORVAVEX.MINETRA.Satelites.Dalvatix.DataLayer
 Imports LORVAVEX.MINETRA.Satelites.Dalvatix.DataLayer.Interfaces
 Imports LORVAVEX.MINETRA.Satelites.Dalvatix.EntityObjects
@@ -80,11 +81,11 @@ Namespace DataLayer.Interfaces
         ''' </summary>
         Public Function Insert(ByVal Operacion As CLS_InterfaseGenericOperationInfo) As Integer
             Try
-                Return InTransaction(Function(cmd)
+                Return InTransaction(Function(tx)
                                          If Operacion.FechaFactura = Date.MinValue Then Operacion.FechaFactura = Now
-                                         Operacion.Id = InsertRow(cmd, HeaderTable, HeaderValues(Operacion))
+                                         Operacion.Id = InsertRow(tx, HeaderTable, HeaderValues(Operacion))
                                          For Each line As CLS_OperacionDetalleInfo In Operacion.Detalle
-                                             InsertRow(cmd, DetailTable, RowValues(line, "IDENCABEZADO", Operacion.Id))
+                                             InsertRow(tx, DetailTable, RowValues(line, "IDENCABEZADO", Operacion.Id))
                                          Next
                                          Return Operacion.Id
                                      End Function)
@@ -99,13 +100,9 @@ Namespace DataLayer.Interfaces
         ''' </summary>
         Public Function UpdateFeedBackInfo(ByVal Operacion As CLS_InterfaseGenericOperationInfo) As Integer
             Try
-                Return InTransaction(Function(cmd)
-                                         Dim values As List(Of KeyValuePair(Of String, Object)) = HeaderValues(Operacion)
-                                         cmd.CommandText = "UPDATE " & HeaderTable & " SET " & String.Join(", ", values.Select(Function(v, i) v.Key & " = @p" & i)) & " WHERE ID = @Id"
-                                         cmd.Parameters.Clear()
-                                         CLS_Sql.AddParameters(cmd, values.SelectMany(Function(v, i) New Object() {"@p" & i, v.Value}).Concat({"@Id", Operacion.Id}).ToArray())
-                                         Return cmd.ExecuteNonQuery()
-                                     End Function)
+                Dim values As List(Of KeyValuePair(Of String, Object)) = HeaderValues(Operacion)
+                Return CLS_Sql.Execute(ConnectionString, "UPDATE " & HeaderTable & " SET " & String.Join(", ", values.Select(Function(v, i) v.Key & " = @p" & i)) & " WHERE ID = @Id",
+                                       Parameters(values).Concat({"@Id", Operacion.Id}).ToArray())
             Catch ex As Exception
                 Throw New Exception("CLS_GenericSQLInterfaseDAO.UpdateFeedBackInfo: " & ex.Message)
             End Try
@@ -116,11 +113,11 @@ Namespace DataLayer.Interfaces
         ''' </summary>
         Public Sub InsertPago(ByVal Pagos As List(Of CLS_InterphasePago))
             Try
-                InTransaction(Function(cmd)
+                InTransaction(Function(tx)
                                   For Each pago As CLS_InterphasePago In Pagos
-                                      Dim id As Integer = InsertRow(cmd, PaymentTable, RowValues(pago, Nothing, Nothing))
+                                      Dim id As Integer = InsertRow(tx, PaymentTable, RowValues(pago, Nothing, Nothing))
                                       For Each docto As CLS_InterphaseDoctoRelacionado In If(pago.Documentos, New List(Of CLS_InterphaseDoctoRelacionado))
-                                          InsertRow(cmd, PaidDocumentsTable, RowValues(docto, "IDPAGO", id))
+                                          InsertRow(tx, PaidDocumentsTable, RowValues(docto, "IDPAGO", id))
                                       Next
                                   Next
                                   Return 0
@@ -256,19 +253,25 @@ Namespace DataLayer.Interfaces
 #End Region
 
 #Region "SQL"
-        Private Shared Function InsertRow(ByVal cmd As SqlCommand, ByVal Table As String, ByVal Values As List(Of KeyValuePair(Of String, Object))) As Integer
-            cmd.CommandText = String.Format("INSERT INTO {0} ({1}) VALUES ({2}); SELECT CAST(SCOPE_IDENTITY() AS int)", Table,
-                                            String.Join(", ", Values.Select(Function(v) v.Key)), String.Join(", ", Values.Select(Function(v, i) "@p" & i)))
-            cmd.Parameters.Clear()
-            CLS_Sql.AddParameters(cmd, Values.SelectMany(Function(v, i) New Object() {"@p" & i, v.Value}).ToArray())
-            Return CInt(cmd.ExecuteScalar())
+        ''' <summary>
+        ''' The values as parameters @p0, @p1 … in their order.
+        ''' </summary>
+        Private Shared Function Parameters(ByVal Values As List(Of KeyValuePair(Of String, Object))) As Object()
+            Return Values.SelectMany(Function(v, i) New Object() {"@p" & i, v.Value}).ToArray()
         End Function
 
-        Private Function InTransaction(ByVal Work As Func(Of SqlCommand, Integer)) As Integer
+        Private Shared Function InsertRow(ByVal tx As SqlTransaction, ByVal Table As String, ByVal Values As List(Of KeyValuePair(Of String, Object))) As Integer
+            Using cmd As SqlCommand = CLS_Db.Command(tx.Connection, tx, String.Format("INSERT INTO {0} ({1}) VALUES ({2}); SELECT CAST(SCOPE_IDENTITY() AS int)", Table,
+                                                     String.Join(", ", Values.Select(Function(v) v.Key)), String.Join(", ", Values.Select(Function(v, i) "@p" & i))), Parameters(Values))
+                Return CInt(cmd.ExecuteScalar())
+            End Using
+        End Function
+
+        Private Function InTransaction(ByVal Work As Func(Of SqlTransaction, Integer)) As Integer
             Using cn As New SqlConnection(CLS_Sql.Connection(ConnectionString))
                 cn.Open()
-                Using tx As SqlTransaction = cn.BeginTransaction(), cmd As New SqlCommand("", cn, tx)
-                    Dim result As Integer = Work(cmd)
+                Using tx As SqlTransaction = cn.BeginTransaction()
+                    Dim result As Integer = Work(tx)
                     tx.Commit()
                     Return result
                 End Using

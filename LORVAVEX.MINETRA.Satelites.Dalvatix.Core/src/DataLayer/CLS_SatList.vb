@@ -1,4 +1,5 @@
 Imports System.Data.SqlClient
+Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
 
 Namespace DataLayer
 
@@ -31,10 +32,7 @@ Namespace DataLayer
                             values = Nothing
                         End Try
                         If values Is Nothing Then Continue For
-                        Using cmd As New SqlCommand(insert, cn, tr)
-                            For i As Integer = 0 To Names.Length - 1
-                                cmd.Parameters.AddWithValue("@" & Names(i), If(values(i), DBNull.Value))
-                            Next
+                        Using cmd As SqlCommand = CLS_Db.Command(cn, tr, insert, Names.SelectMany(Function(n, i) New Object() {"@" & n, values(i)}).ToArray())
                             cmd.ExecuteNonQuery()
                         End Using
                         count += 1
