@@ -74,8 +74,7 @@ Namespace Business
                 LORVAVEX.EVRERA.BusinessLayer.CLS_FTP.DownLoadFile(MOD_Funciones.RequiredSetting("SatCatalogosUrl"), file, "", "")
                 For Each sheet As DataTable In LORVAVEX.PROCNASA.BusinessLayer.CLS_Excel.GetExcelData(file).Tables
                     If sheet.Columns.Count < 2 Then Continue For
-                    Dim key As String = "SAT_" & New String(sheet.TableName.Where(Function(c) Char.IsLetterOrDigit(c) OrElse c = "_"c).ToArray())
-                    Dim book As New CLS_DalvatixBook(key, "Catálogo SAT " & sheet.TableName, "Clave", "Descripcion:MEMO") With {.HeaderTableName = key, .DetailTableName = key & "DET"}
+                    Dim book As CLS_DalvatixBook = CLS_SATCatalogoBAL.CatalogBook(sheet.TableName)
                     CLS_DalvatixBook.Clear(book.Book(), Nothing)
                     For Each row As DataRow In sheet.Rows
                         If IsDBNull(row(0)) Then Continue For

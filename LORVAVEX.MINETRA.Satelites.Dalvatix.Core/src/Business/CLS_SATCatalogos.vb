@@ -13,8 +13,17 @@ Namespace Business
         Private ReadOnly m_Book As CLS_DalvatixBook
 
         Protected Sub New(ByVal Sheet As String)
-            m_Book = New CLS_DalvatixBook("SAT_" & Sheet, "Catálogo SAT " & Sheet, "Clave", "Descripcion:MEMO") With {.HeaderTableName = "SAT_" & Sheet, .DetailTableName = "SAT_" & Sheet & "DET"}
+            m_Book = CatalogBook(Sheet)
         End Sub
+
+        ''' <summary>
+        ''' The book of the workbook's sheet: SAT_ and the sheet's name without the characters a
+        ''' table name cannot hold, its tables of that name.
+        ''' </summary>
+        Friend Shared Function CatalogBook(ByVal Sheet As String) As CLS_DalvatixBook
+            Dim key As String = "SAT_" & New String(Sheet.Where(Function(c) Char.IsLetterOrDigit(c) OrElse c = "_"c).ToArray())
+            Return New CLS_DalvatixBook(key, "Catálogo SAT " & Sheet, "Clave", "Descripcion:MEMO") With {.HeaderTableName = key, .DetailTableName = key & "DET"}
+        End Function
 
         Public Function GetBookStructure(ByVal AssemblyName As String) As CLS_BookStructure
             Return m_Book.GetBookStructure(AssemblyName)
