@@ -80,6 +80,13 @@ Namespace BusinessLayer
             Return result
         End Function
 
+        ''' <summary>
+        ''' The book of the voucher: book Info.ComprobanteBookId, the default issued book when 0.
+        ''' </summary>
+        Private Function VoucherBook(ByVal Info As CLS_ComprobanteInfo) As CLS_BookInfo
+            Return If(Info.ComprobanteBookId > 0, m_Issued.BookBal().GetBook(Info.ComprobanteBookId), m_Issued.Book())
+        End Function
+
         Private Shared Function ToInfo(ByVal Row As DataRow) As CLS_ComprobanteInfo
             Dim info As CLS_ComprobanteInfo = CLS_DalvatixBook.ToEntity(Of CLS_ComprobanteInfo)(Row)
             info.ComprobanteBookId = CInt(Row("CVE_BLOQ"))
@@ -98,7 +105,7 @@ Namespace BusinessLayer
         ''' Nothing when there is none.
         ''' </summary>
         Public Function GetComprobante(ByVal Info As CLS_ComprobanteInfo) As CLS_ComprobanteInfo
-            Dim book As CLS_BookInfo = If(Info.ComprobanteBookId > 0, m_Issued.BookBal().GetBook(Info.ComprobanteBookId), m_Issued.Book())
+            Dim book As CLS_BookInfo = VoucherBook(Info)
             If book Is Nothing Then Return Nothing
             Return First(CLS_Sql.Table(ConnectionString, String.Format("SELECT * FROM [{0}] WHERE NUM_DOC = @Id", book.HeaderTableName), "@Id", Info.Id))
         End Function
@@ -191,7 +198,7 @@ Namespace BusinessLayer
         ''' </summary>
         Public Function GetReportDataSource(ByVal Info As CLS_ComprobanteInfo, ByVal Serie As CLS_SerieInfo) As DataSet
             Dim data As New DataSet
-            Dim book As CLS_BookInfo = If(Info.ComprobanteBookId > 0, m_Issued.BookBal().GetBook(Info.ComprobanteBookId), m_Issued.Book())
+            Dim book As CLS_BookInfo = VoucherBook(Info)
             Dim cfd As DataTable = CLS_Sql.Table(ConnectionString, String.Format("SELECT * FROM [{0}] WHERE NUM_DOC = @Id", book.HeaderTableName), "@Id", Info.Id)
             cfd.TableName = "CFD"
             data.Tables.Add(cfd)
@@ -240,7 +247,7 @@ Namespace BusinessLayer
         End Function
 
         Private Function UpdateFields(ByVal Info As CLS_ComprobanteInfo, ByVal ParamArray Values() As CLS_FieldValues) As Integer
-            Dim book As CLS_BookInfo = If(Info.ComprobanteBookId > 0, m_Issued.BookBal().GetBook(Info.ComprobanteBookId), m_Issued.Book())
+            Dim book As CLS_BookInfo = VoucherBook(Info)
             If book Is Nothing Then Return 0
             Return CoreFoundation.eBOOK.DataLayer.Functions.UpdateinBook(book.Name, Values.ToList(), Nothing, Info.Id, CLS_Sql.Connection(ConnectionString))
         End Function
