@@ -44,7 +44,7 @@ Public Class CLS_CertificadoBAL
     ''' Adds to the certificates' book the fields it lacks.
     ''' </summary>
     Public Sub AlterTableCertificateTable()
-        If CheckIfBookExists() Then CheckFields() Else CreateBook()
+        m_Book.Verify()
     End Sub
 
     Public Function GetCertificateBookStructure(ByVal AssemblyName As String) As CLS_BookStructure

@@ -44,9 +44,8 @@ Namespace BusinessLayer
         ''' Creates the issued and received books when missing, else adds the fields they lack.
         ''' </summary>
         Public Sub VerifyComprobanteBook()
-            For Each b As CLS_DalvatixBook In {m_Issued, m_Received}
-                If b.Exists() Then b.CheckFields(MOD_Funciones.AssemblyName) Else b.Create(MOD_Funciones.AssemblyName)
-            Next
+            m_Issued.Verify()
+            m_Received.Verify()
         End Sub
 
         ''' <summary>

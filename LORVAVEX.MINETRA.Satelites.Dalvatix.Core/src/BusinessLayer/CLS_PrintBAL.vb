@@ -18,7 +18,7 @@ Public Class CLS_PrintTemplateBAL
     ''' Adds to the book the fields it lacks (the layout, Report).
     ''' </summary>
     Public Sub AlterTableFieldTemplate()
-        If m_Book.Exists() Then m_Book.CheckFields(MOD_Funciones.AssemblyName) Else m_Book.Create(MOD_Funciones.AssemblyName)
+        m_Book.Verify()
     End Sub
 
     ''' <summary>

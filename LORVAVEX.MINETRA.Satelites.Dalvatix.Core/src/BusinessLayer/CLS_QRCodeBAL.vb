@@ -37,8 +37,7 @@ Namespace BusinessLayer
         ''' Adds the fields it lacks to the QR codes' book.
         ''' </summary>
         Public Shared Sub AlterTableFieldQRCode()
-            Dim b As CLS_DalvatixBook = Book()
-            If b.Exists() Then b.CheckFields(MOD_Funciones.AssemblyName) Else b.Create(MOD_Funciones.AssemblyName)
+            Book().Verify()
         End Sub
 
         ''' <summary>

@@ -53,8 +53,7 @@ Namespace BusinessLayer.Interfaces
         ''' Creates the control book (and its table) when missing, else adds the fields it lacks.
         ''' </summary>
         Public Shared Sub CreateInvoiceControlTable()
-            Dim book As New CLS_DalvatixBook("eFact_InvoiceControl", "Control de facturas de interfases", "NoControl", "FolioSeries", "FolioNumber:NUMERO", "UUID", "Estatus")
-            If book.Exists() Then book.CheckFields(MOD_Funciones.AssemblyName) Else book.Create(MOD_Funciones.AssemblyName)
+            Call New CLS_DalvatixBook("eFact_InvoiceControl", "Control de facturas de interfases", "NoControl", "FolioSeries", "FolioNumber:NUMERO", "UUID", "Estatus").Verify()
         End Sub
 
     End Class

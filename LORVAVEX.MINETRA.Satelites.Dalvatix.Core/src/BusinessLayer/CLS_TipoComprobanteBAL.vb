@@ -39,7 +39,7 @@ Public Class CLS_TipoComprobanteBAL
     ''' Adds to the book the report field (the print format of each type) when it lacks it.
     ''' </summary>
     Public Sub AlterTableFieldReport()
-        If CheckIfBookExists() Then CheckFields() Else CreateBook()
+        m_Book.Verify()
     End Sub
 
     Public Function GetTipoOperacionBookStructure() As CLS_BookStructure

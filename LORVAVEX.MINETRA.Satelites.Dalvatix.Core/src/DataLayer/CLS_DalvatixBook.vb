@@ -98,6 +98,15 @@ Namespace DataLayer
         End Sub
 
         ''' <summary>
+        ''' Creates the book when it is missing, else adds the fields it lacks (CLS_Book.VerifyBookStruct).
+        ''' </summary>
+        Friend Sub Verify()
+            Dim result As Boolean
+            BookBal().VerifyBookStruct(GetBookStructure(MOD_Funciones.AssemblyName), result)
+            MarkVerified()
+        End Sub
+
+        ''' <summary>
         ''' The book, created or completed the first time this process uses it on this database.
         ''' </summary>
         Friend Function Book() As CLS_BookInfo

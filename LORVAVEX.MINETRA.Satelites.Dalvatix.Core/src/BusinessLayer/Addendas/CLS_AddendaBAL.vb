@@ -40,7 +40,7 @@ Namespace BusinessLayer
         ''' Adds the fields it lacks to the addendas' book.
         ''' </summary>
         Public Sub AlterTableFieldAddenda()
-            If m_Book.Exists() Then m_Book.CheckFields(MOD_Funciones.AssemblyName) Else m_Book.Create(MOD_Funciones.AssemblyName)
+            m_Book.Verify()
         End Sub
 
         ''' <summary>
@@ -69,8 +69,7 @@ Namespace BusinessLayer
         ''' Creates the book when missing, else adds the fields it lacks.
         ''' </summary>
         Public Shared Sub VerifyData()
-            Dim b As CLS_DalvatixBook = Book()
-            If b.Exists() Then b.CheckFields(MOD_Funciones.AssemblyName) Else b.Create(MOD_Funciones.AssemblyName)
+            Book().Verify()
         End Sub
 
         ''' <summary>
