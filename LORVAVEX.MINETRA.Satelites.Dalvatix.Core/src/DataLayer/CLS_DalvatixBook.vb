@@ -1,4 +1,3 @@
-Imports System.Data.SqlClient
 Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
@@ -32,12 +31,6 @@ Namespace DataLayer
         Friend Shared Function TableExists(ByVal ConnectionString As String, ByVal Name As String) As Boolean
             Return CInt(Scalar(ConnectionString, "SELECT COUNT(*) FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_NAME = @t", "@t", Name)) > 0
         End Function
-
-        Friend Shared Sub AddParameters(ByVal cmd As SqlCommand, ByVal Args() As Object)
-            For i As Integer = 0 To If(Args Is Nothing, -1, Args.Length - 2) Step 2
-                cmd.Parameters.AddWithValue(CStr(Args(i)), If(Args(i + 1), DBNull.Value))
-            Next
-        End Sub
 
     End Class
 
@@ -101,6 +94,15 @@ Namespace DataLayer
 
         Friend Sub CheckFields(ByVal AssemblyName As String)
             BookBal().CheckFields(GetBookStructure(AssemblyName))
+            MarkVerified()
+        End Sub
+
+        ''' <summary>
+        ''' Creates the book when it is missing, else adds the fields it lacks (CLS_Book.VerifyBookStruct).
+        ''' </summary>
+        Friend Sub Verify()
+            Dim result As Boolean
+            BookBal().VerifyBookStruct(GetBookStructure(MOD_Funciones.AssemblyName), result)
             MarkVerified()
         End Sub
 
