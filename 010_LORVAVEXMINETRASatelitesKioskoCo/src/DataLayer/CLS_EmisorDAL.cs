@@ -57,13 +57,13 @@ namespace LORVAVEX.MINETRA.Satelites.KioskoCore.DataLayer
 
         public int Delete(int Id)
         {
-            return CLS_KioskoSql.Execute(this.ConnectionString, "UPDATE " + CLS_EmisorBAL.BookName + " SET NUM_DOC = NUM_DOC * (-1) WHERE NUM_DOC = @Id AND NUM_DOC > 0", "@Id", Id);
+            return CLS_Db.Execute(this.ConnectionString, "UPDATE " + CLS_EmisorBAL.BookName + " SET NUM_DOC = NUM_DOC * (-1) WHERE NUM_DOC = @Id AND NUM_DOC > 0", "@Id", Id);
         }
 
         private List<CLS_EmisorInfo> Select(string Condition, params object[] Args)
         {
             List<CLS_EmisorInfo> list = new List<CLS_EmisorInfo>();
-            foreach (DataRow Row in CLS_KioskoSql.Table(this.ConnectionString, "SELECT * FROM " + CLS_EmisorBAL.BookName + " WHERE NUM_DOC > 0 AND " + Condition + " ORDER BY NUM_DOC", Args).Rows)
+            foreach (DataRow Row in CLS_Db.Table(this.ConnectionString, "SELECT * FROM " + CLS_EmisorBAL.BookName + " WHERE NUM_DOC > 0 AND " + Condition + " ORDER BY NUM_DOC", Args).Rows)
             {
                 list.Add(new CLS_EmisorInfo
                 {

@@ -1,5 +1,6 @@
 using System;
 using System.Data;
+using LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer;
 
 namespace LORVAVEX.MINETRA.Satelites.KioskoCore.DataLayer
 {
@@ -16,7 +17,7 @@ namespace LORVAVEX.MINETRA.Satelites.KioskoCore.DataLayer
         /// </summary>
         public DataTable GetNonProcessedTicketsTable(DateTime FechaInicial, DateTime FechaFinal)
         {
-            return CLS_KioskoSql.Table(ConnectionString,
+            return CLS_Db.Table(ConnectionString,
                 "SELECT ID, FECHA, NODECONTROL, RFC, SERIE, METODOPAGO, RECEPTORRAZONSOCIAL, RECEPTORCLAVECLIENTE, TOTALFACTURA FROM FacturaEncabezado " +
                 "WHERE ISNULL(UUID, '') = '' AND FECHA >= @Desde AND FECHA < @Hasta ORDER BY FECHA DESC",
                 "@Desde", FechaInicial.Date, "@Hasta", FechaFinal.Date.AddDays(1));
@@ -27,8 +28,8 @@ namespace LORVAVEX.MINETRA.Satelites.KioskoCore.DataLayer
         /// </summary>
         public int DeleteTicket(int TicketId)
         {
-            CLS_KioskoSql.Execute(ConnectionString, "DELETE FROM FacturaDetalle WHERE IDENCABEZADO = @Id", "@Id", TicketId);
-            return CLS_KioskoSql.Execute(ConnectionString, "DELETE FROM FacturaEncabezado WHERE ID = @Id", "@Id", TicketId);
+            CLS_Db.Execute(ConnectionString, "DELETE FROM FacturaDetalle WHERE IDENCABEZADO = @Id", "@Id", TicketId);
+            return CLS_Db.Execute(ConnectionString, "DELETE FROM FacturaEncabezado WHERE ID = @Id", "@Id", TicketId);
         }
     }
 }

@@ -6,5 +6,6 @@ Imports System.Runtime.InteropServices
 <Assembly: AssemblyProduct("LORVAVEX.MINETRA.CoreFoundation")>
 <Assembly: ComVisible(False)>
 <Assembly: InternalsVisibleTo("LORVAVEX.MINETRA.Satelites.Dalvatix.Core")>
+<Assembly: InternalsVisibleTo("LORVAVEX.MINETRA.Satelites.KioskoCore")>
 <Assembly: AssemblyVersion("1.0.0.0")>
 <Assembly: AssemblyFileVersion("1.0.0.0")>

@@ -1,5 +1,6 @@
 using System;
 using System.Data;
+using LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer;
 using LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer;
 using LORVAVEX.MINETRA.Satelites.KioskoCore.EntityObjects.Digitalizador;
 
@@ -28,7 +29,7 @@ namespace LORVAVEX.MINETRA.Satelites.KioskoCore.DataLayer.Digitalizador
             string TableName = new CLS_MAESTRA { ConnectionString = this.ConnectionString }.GetHeaderTableName(BookName);
             if (string.IsNullOrEmpty(TableName))
                 throw new Exception(string.Format("CLS_DigitalConfigDAL.GetEntityObject: No encontré la tabla de encabezado del book {0}", BookName));
-            DataTable Dt = CLS_KioskoSql.Table(this.ConnectionString, "SELECT TOP 1 * FROM " + TableName + " WHERE NUM_DOC > 0 ORDER BY NUM_DOC");
+            DataTable Dt = CLS_Db.Table(this.ConnectionString, "SELECT TOP 1 * FROM " + TableName + " WHERE NUM_DOC > 0 ORDER BY NUM_DOC");
             if (Dt.Rows.Count == 0)
                 return null;
             return new CLS_DigitalConfigInfo

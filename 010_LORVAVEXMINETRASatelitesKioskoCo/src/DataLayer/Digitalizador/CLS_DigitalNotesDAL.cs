@@ -29,7 +29,7 @@ namespace LORVAVEX.MINETRA.Satelites.KioskoCore.DataLayer.Digitalizador
         public DataTable GetDocumentNotesTable(CLS_DigitalDocumentsInfo DigitalDocumentInfo)
         {
             string TableName = new CLS_MAESTRA { ConnectionString = this.ConnectionString }.GetHeaderTableName(BookName);
-            return CLS_KioskoSql.Table(this.ConnectionString, "SELECT NUM_DOC, FHA_ALTA, USUARIO, DocumentoId, Observaciones FROM " + TableName +
+            return CLS_Db.Table(this.ConnectionString, "SELECT NUM_DOC, FHA_ALTA, USUARIO, DocumentoId, Observaciones FROM " + TableName +
                 " WHERE NUM_DOC > 0 AND DocumentoId = @Id ORDER BY NUM_DOC", "@Id", DigitalDocumentInfo.Id);
         }
 
