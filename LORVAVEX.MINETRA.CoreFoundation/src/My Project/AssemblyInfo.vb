@@ -7,5 +7,6 @@ Imports System.Runtime.InteropServices
 <Assembly: ComVisible(False)>
 <Assembly: InternalsVisibleTo("LORVAVEX.MINETRA.Satelites.Dalvatix.Core")>
 <Assembly: InternalsVisibleTo("LORVAVEX.MINETRA.Satelites.KioskoCore")>
+<Assembly: InternalsVisibleTo("LORVAVEX.MINETRA.Satelites.AuditaNET")>
 <Assembly: AssemblyVersion("1.0.0.0")>
 <Assembly: AssemblyFileVersion("1.0.0.0")>

@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
 using System.Data;
-using System.Data.SqlClient;
 using System.Linq;
 using LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer;
 using LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer;
@@ -81,16 +80,7 @@ namespace LORVAVEX.MINETRA.Satelites.AuditaNET.Core.DataLayer
         /// </summary>
         public DataTable Rows(string Condition, params object[] Args)
         {
-            using (SqlConnection cn = new SqlConnection(ConnectionString))
-            using (SqlCommand cmd = new SqlCommand(string.Format("SELECT * FROM [{0}] WHERE NUM_DOC > 0 AND ({1}) ORDER BY NUM_DOC", HeaderTableName(), Condition), cn))
-            {
-                for (int i = 0; i + 1 < Args.Length; i += 2)
-                    cmd.Parameters.AddWithValue((string)Args[i], Args[i + 1] ?? DBNull.Value);
-                DataTable table = new DataTable();
-                using (SqlDataAdapter adapter = new SqlDataAdapter(cmd))
-                    adapter.Fill(table);
-                return table;
-            }
+            return CLS_Db.Table(ConnectionString, string.Format("SELECT * FROM [{0}] WHERE NUM_DOC > 0 AND ({1}) ORDER BY NUM_DOC", HeaderTableName(), Condition), Args);
         }
     }
 }
