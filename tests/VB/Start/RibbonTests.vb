@@ -18,38 +18,18 @@ Imports LORVAVEX.PROCNASA
 
 ''' <summary>
 ''' The handlers of the main form's ribbon and application menu, one test per group of jobs, each
-''' reaching the first-commit screens of its group. Behind the licence check: the test sets CONFIG
-''' and gUsuario itself and shows the main form with its Load skipped (Load signs in and checks the
-''' licence, whose refusal ends the process).
+''' reaching the first-commit screens of its group. Behind the licence check, as ScreenTest shows the
+''' main form (Load signs in and checks the licence, whose refusal ends the process).
 ''' </summary>
 <Collection("GUI")>
 Public Class RibbonTests
-    Implements IDisposable
-
-    Private ReadOnly Main As xFEM100011
-
-    Public Sub New()
-        [GLOBAL].CONFIG = New BusinessLayer.CLS_Config99("Lorvavex")
-        [GLOBAL].CONFIG.Read()
-        [GLOBAL].gUsuario = New Classes.CLS_USUARIO With {.ID = 1, .Login = "prueba", .Nombre = "Usuario de prueba"}
-        Call New CLS_eFacturacion().ExecuteAssemblyBookStructure()
-        Main = New xFEM100011
-        ' Load returns at once while bEnableEvents is False; its Finally sets it back to True.
-        GetType(xFEM100011).GetField("bEnableEvents", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Main, False)
-        Main.Show()
-        Application.DoEvents()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Main.Close()
-        Main.Dispose()
-    End Sub
+    Inherits ScreenTest
 
     ''' <summary>
     ''' A series for the menus that need one configured (ValidaSeries).
     ''' </summary>
-    Private Shared Sub NewSerie()
-        DalvatixTests.NewSerie(Guid.NewGuid().ToString("N").Substring(0, 6).ToUpperInvariant(), New CLS_Book().GetId("eFact_Operaciones"))
+    Private Sub NewSerie()
+        DalvatixTests.NewSerie(Tag, New CLS_Book().GetId("eFact_Operaciones"))
     End Sub
 
     ''' <summary>
@@ -57,9 +37,8 @@ Public Class RibbonTests
     ''' form, a window of its own or a dialog; Look sees it before it is closed. Any other dialog on
     ''' the way is handed to Answer (closed when none is given), its caption kept for the message.
     ''' </summary>
-    Private Function Click(Of T As Form)(ByVal itemName As String, Optional ByVal answer As Action(Of Form) = Nothing, Optional ByVal look As Action(Of T) = Nothing) As T
-        Dim item As BarItem = CType(GetType(xFEM100011).GetProperty(itemName, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(Main), BarItem)
-        Return Opens(Of T)(itemName, AddressOf item.PerformClick, answer, look)
+    Private Overloads Function Click(Of T As Form)(ByVal itemName As String, Optional ByVal answer As Action(Of Form) = Nothing, Optional ByVal look As Action(Of T) = Nothing) As T
+        Return Opens(Of T)(itemName, AddressOf Member(Of BarItem)(Main, itemName).PerformClick, answer, look)
     End Function
 
     Private Shared Function Opens(Of T As Form)(ByVal what As String, ByVal act As Action, Optional ByVal answer As Action(Of Form) = Nothing, Optional ByVal look As Action(Of T) = Nothing) As T
@@ -226,8 +205,7 @@ Public Class RibbonTests
         sheet.Columns.Add("Descripcion")
         sheet.Rows.Add("MXN", "Peso Mexicano")
         BusinessLayer.CLS_Excel.Save2ExcelFile(sheet, IO.Path.Combine(Environment.GetEnvironmentVariable("SAT_FTP_DIR"), "catalogos", "catCFDI.xlsx"))
-        Dim item As BarItem = CType(GetType(xFEM100011).GetProperty("BarButtonItem3", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Main), BarItem)
-        item.PerformClick()
+        Member(Of BarItem)(Main, "BarButtonItem3").PerformClick()
         Assert.Equal("Peso Mexicano", DataAccess.SqlHelper.ExecuteScalar("SELECT Descripcion FROM SAT_c_Moneda WHERE Clave = 'MXN'", [GLOBAL].CONFIG.SystemConnectionString).ToString())
     End Sub
 

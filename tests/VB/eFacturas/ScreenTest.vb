@@ -9,7 +9,7 @@ Imports LORVAVEX.PROCNASA
 
 ''' <summary>
 ''' What a user does on 007's screens, for their tests: the main form shown behind the licence check
-''' (as RibbonTests does), the screens' items clicked and their editors set, and the dialogs they
+''' (its Load skipped), the screens' items clicked and their editors set, and the dialogs they
 ''' open answered: a file dialog gets the next file of the test, a folder dialog the test's folder,
 ''' a question Yes, a message OK; any other window is handed to the test and closed.
 ''' </summary>
