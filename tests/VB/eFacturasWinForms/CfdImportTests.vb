@@ -12,42 +12,16 @@ Imports LORVAVEX.PROCNASA
 ''' <summary>
 ''' 004's CFD import screen (xFEC610010) as the main form's "Importación de CFDs" opens it: files picked
 ''' in the file dialog, checked against the default schema (the embedded Amece.xsd) and the checked
-''' ones imported into the vouchers of the direction chosen. Behind the licence check, as RibbonTests.
+''' ones imported into the vouchers of the direction chosen. Behind the licence check, as ScreenTest.
 ''' </summary>
 <Collection("GUI")>
 Public Class CfdImportTests
-    Implements IDisposable
-
-    Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
-    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "Cfds" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly Main As xFEM100011
-
-    Public Sub New()
-        [GLOBAL].CONFIG = New BusinessLayer.CLS_Config99("Lorvavex")
-        [GLOBAL].CONFIG.Read()
-        [GLOBAL].gUsuario = New Classes.CLS_USUARIO With {.ID = 1, .Login = "prueba", .Nombre = "Usuario de prueba"}
-        Call New CLS_eFacturacion().ExecuteAssemblyBookStructure()
-        Directory.CreateDirectory(Folder)
-        Main = New xFEM100011
-        GetType(xFEM100011).GetField("bEnableEvents", Flags).SetValue(Main, False)
-        Main.Show()
-        Application.DoEvents()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Main.Close()
-        Main.Dispose()
-        Directory.Delete(Folder, True)
-    End Sub
-
-    Private Shared Function Item(ByVal Form As Form, ByVal Name As String) As BarItem
-        Return CType(Form.GetType().GetProperty(Name, Flags).GetValue(Form), BarItem)
-    End Function
+    Inherits ScreenTest
 
     ''' <summary>
     ''' Runs the action; each modal window it opens is handed to Answer, which must close it.
     ''' </summary>
-    Private Shared Sub Answering(ByVal Act As Action, ByVal Answer As Action(Of Form))
+    Private Overloads Shared Sub Answering(ByVal Act As Action, ByVal Answer As Action(Of Form))
         Using timer As New Timer With {.Interval = 100}
             AddHandler timer.Tick, Sub()
                                        For Each dialog As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToArray()
@@ -60,12 +34,8 @@ Public Class CfdImportTests
         End Using
     End Sub
 
-    Private Shared Function Controls(ByVal Parent As Control) As IEnumerable(Of Control)
-        Return Parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(Controls(c)))
-    End Function
-
     Private Shared Sub Press(ByVal Dialog As Form, ByVal Text As String)
-        Controls(Dialog).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = Text).PerformClick()
+        Descendants(Dialog).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = Text).PerformClick()
     End Sub
 
     Private Function Cfdi(ByVal Name As String, ByVal Uuid As String, ByVal Status As String) As String
@@ -86,23 +56,23 @@ Public Class CfdImportTests
     <Fact>
     Public Sub CheckedValidCfdIsImportedAsAReceivedVoucher()
         Dim uuid As String = Guid.NewGuid().ToString().ToUpperInvariant()
-        Answering(AddressOf Item(Main, "ImportCFDBarButtonItem").PerformClick,
+        Answering(AddressOf Member(Of BarItem)(Main, "ImportCFDBarButtonItem").PerformClick,
                   Sub(selector)
                       CType(selector, Forms.Generic.xFrmSimpleComboSelector).ComboBoxEdit.SelectedIndex = 1
                       selector.DialogResult = DialogResult.OK
                   End Sub)
         Dim screen As xFEC610010 = Application.OpenForms.OfType(Of xFEC610010)().Single()
         For Each file As String In {Cfdi("valido.xml", uuid, "ORIGINAL"), Cfdi("invalido.xml", Guid.NewGuid().ToString(), "NUEVO")}
-            Answering(AddressOf Item(screen, "bbtnFile").PerformClick,
+            Answering(AddressOf Member(Of BarItem)(screen, "bbtnFile").PerformClick,
                       Sub(dialog)
-                          Controls(dialog).OfType(Of ComboBox)().First(Function(c) c.Text = "").Text = file
+                          Descendants(dialog).OfType(Of ComboBox)().First(Function(c) c.Text = "").Text = file
                           Press(dialog, "Open")
                       End Sub)
         Next
-        Dim view As GridView = CType(GetType(xFEC610010).GetProperty("GridView1", Flags).GetValue(screen), GridView)
+        Dim view As GridView = Member(Of GridView)(screen, "GridView1")
         Assert.Equal(2, view.RowCount)
 
-        Answering(AddressOf Item(screen, "bbtnValidate").PerformClick, Sub(dialog) dialog.Close())
+        Answering(AddressOf Member(Of BarItem)(screen, "bbtnValidate").PerformClick, Sub(dialog) dialog.Close())
 
         Dim valid As Integer = Enumerable.Range(0, 2).Single(Function(h) view.GetRowCellValue(h, "CfdFileName").ToString().EndsWith("valido.xml") AndAlso Not view.GetRowCellValue(h, "CfdFileName").ToString().EndsWith("invalido.xml"))
         Assert.True(CBool(view.GetRowCellValue(valid, "IsValid")))
@@ -112,10 +82,10 @@ Public Class CfdImportTests
 
         view.SetRowCellValue(valid, view.Columns("CheckMarkSelection"), True)
         Dim said As New List(Of String)
-        Answering(AddressOf Item(screen, "bbtnSave").PerformClick,
+        Answering(AddressOf Member(Of BarItem)(screen, "bbtnSave").PerformClick,
                   Sub(dialog)
-                      said.Add(CStr(dialog.GetType().GetField("msgbox_text", Flags).GetValue(dialog)))
-                      If Controls(dialog).OfType(Of Button)().Any(Function(b) b.Text.Replace("&", "") = "Yes") Then Press(dialog, "Yes") Else dialog.Close()
+                      said.Add(CStr(dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog)))
+                      If Descendants(dialog).OfType(Of Button)().Any(Function(b) b.Text.Replace("&", "") = "Yes") Then Press(dialog, "Yes") Else dialog.Close()
                   End Sub)
         screen.Close()
 
