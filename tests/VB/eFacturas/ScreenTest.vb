@@ -47,15 +47,6 @@ Public MustInherit Class ScreenTest
     End Sub
 
     ''' <summary>
-    ''' A member of a screen (its designer's controls and items, its fields).
-    ''' </summary>
-    Protected Shared Function Member(Of T)(ByVal owner As Object, ByVal name As String) As T
-        Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
-        Dim p As PropertyInfo = owner.GetType().GetProperty(name, flags)
-        Return CType(If(p IsNot Nothing, p.GetValue(owner), owner.GetType().GetField(name, flags).GetValue(owner)), T)
-    End Function
-
-    ''' <summary>
     ''' Clicks the bar or ribbon item of the screen (or of the main form); gives the dialogs it opened.
     ''' </summary>
     Protected Function Click(ByVal owner As Object, ByVal item As String, ParamArray files() As String) As List(Of String)
