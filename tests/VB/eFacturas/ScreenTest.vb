@@ -97,7 +97,7 @@ Public MustInherit Class ScreenTest
         Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
         Dim all As List(Of Control) = Descendants(dialog)
         If dialog.GetType().Name = "MessageBoxForm" Then
-            seen.Add(dialog.Text & ": " & CStr(dialog.GetType().GetField("msgbox_text", flags).GetValue(dialog)))
+            seen.Add(dialog.Text & ": " & MessageText(dialog))
             Dim buttons As Button() = CType(dialog.GetType().GetField("buttons", flags).GetValue(dialog), Button())
             Dim answer As Button = buttons.FirstOrDefault(Function(b) b IsNot Nothing AndAlso b.DialogResult = DialogResult.Yes)
             Call If(answer, buttons.First(Function(b) b IsNot Nothing)).PerformClick()

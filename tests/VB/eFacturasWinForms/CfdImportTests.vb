@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports System.Windows.Forms
 Imports DevExpress.XtraBars
 Imports DevExpress.XtraGrid.Views.Grid
@@ -84,7 +83,7 @@ Public Class CfdImportTests
         Dim said As New List(Of String)
         Answering(AddressOf Member(Of BarItem)(screen, "bbtnSave").PerformClick,
                   Sub(dialog)
-                      said.Add(CStr(dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog)))
+                      said.Add(MessageText(dialog))
                       If Descendants(dialog).OfType(Of Button)().Any(Function(b) b.Text.Replace("&", "") = "Yes") Then Press(dialog, "Yes") Else dialog.Close()
                   End Sub)
         screen.Close()
