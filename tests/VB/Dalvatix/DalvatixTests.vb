@@ -175,10 +175,7 @@ Public Class DalvatixTests
 
     <Fact>
     Public Sub ComprobanteIsMailedWithItsXmlAndMarkedSent()
-        Dim estuder As String = [GLOBAL].CONFIG.EstuderConnectionString
-        SqlHelper.ExecuteNonQuery("DELETE FROM dbClientConfiguration", estuder)
-        SqlHelper.ExecuteNonQuery("INSERT INTO dbClientConfiguration (ClientName, SmtpServer, SmtpPort, SmtpLogin, SmtpSSL) VALUES ('Pruebas', '127.0.0.1', " &
-                                  Environment.GetEnvironmentVariable("SMTP_PORT") & ", 'facturas@example.com', 0)", estuder)
+        ScreenTest.MailServer()
         Dim bal As New CLS_ComprobanteBAL
         Dim info As CLS_ComprobanteInfo = Comprobante(Tag, 9)
         info.Email = "cliente@example.com"
@@ -186,8 +183,7 @@ Public Class DalvatixTests
 
         bal.SendByMail(info, Nothing)
 
-        Dim mail As String = IO.Directory.GetFiles(IO.Path.Combine(Environment.GetEnvironmentVariable("SMTP_MAILDIR"), "new")).
-            Select(Function(f) IO.File.ReadAllText(f)).Last(Function(t) t.Contains(Tag & "9.xml"))
+        Dim mail As String = ScreenTest.Mails(Tag & "9.xml").Last()
         Assert.Contains("cliente@example.com", mail)
         Assert.True(bal.GetComprobanteBySerieFolio(Tag, 9).IsSent)
 

@@ -183,7 +183,7 @@ Public MustInherit Class ScreenTest
     ''' <summary>
     ''' The mails the SMTP sink received that mention the text.
     ''' </summary>
-    Protected Shared Function Mails(ByVal text As String) As List(Of String)
+    Friend Shared Function Mails(ByVal text As String) As List(Of String)
         Return IO.Directory.GetFiles(IO.Path.Combine(Environment.GetEnvironmentVariable("SMTP_MAILDIR"), "new")).Select(Function(f) IO.File.ReadAllText(f)).
             Where(Function(m) m.Contains(text)).ToList()
     End Function
@@ -191,7 +191,7 @@ Public MustInherit Class ScreenTest
     ''' <summary>
     ''' The client's mail server: the SMTP sink of the test run.
     ''' </summary>
-    Protected Shared Sub MailServer()
+    Friend Shared Sub MailServer()
         Dim estuder As String = [GLOBAL].CONFIG.EstuderConnectionString
         DataAccess.SqlHelper.ExecuteNonQuery("DELETE FROM dbClientConfiguration", estuder)
         DataAccess.SqlHelper.ExecuteNonQuery("INSERT INTO dbClientConfiguration (ClientName, SmtpServer, SmtpPort, SmtpLogin, SmtpSSL) VALUES ('Pruebas', '127.0.0.1', " &
