@@ -3,8 +3,6 @@ Imports System.Xml.Linq
 Imports DevExpress.XtraBars
 Imports DevExpress.XtraGrid
 Imports DevExpress.XtraGrid.Views.Grid
-Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
-Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
 Imports LORVAVEX.MINETRA.Satelites.Dalvatix
@@ -41,16 +39,6 @@ Public Class ImportScreensTests
             book.Write(stream)
         End Using
         Return file
-    End Function
-
-    ''' <summary>
-    ''' The pre-invoices of an operation book whose receptor has that RFC: their header rows and lines.
-    ''' </summary>
-    Private Shared Function PreInvoices(ByVal bookId As Integer, ByVal rfc As String) As List(Of CLS_OperacionInfo)
-        Dim serie As New CLS_SerieInfo With {.BookId = bookId}
-        Dim header As String = New CLS_Book().GetBook(bookId).HeaderTableName
-        Return DataAccess.SqlHelper.ExecuteDatatable(String.Format("SELECT NUM_DOC FROM {0} WHERE Rfc = '{1}' ORDER BY NUM_DOC", header, rfc), [GLOBAL].CONFIG.SystemConnectionString).
-            Rows.Cast(Of DataRow)().Select(Function(r) New LORVAVEX.MINETRA.Satelites.Dalvatix.CLS_OperacionBAL().GetOperacion(serie, CInt(r(0)))).ToList()
     End Function
 
     ''' <summary>
@@ -166,7 +154,7 @@ Public Class ImportScreensTests
     ''' </summary>
     <Fact>
     Public Sub ExcelLayoutRowsAreShownAndSavedAsPreInvoicesOfSeriesOne()
-        If New CLS_SerieBAL().GetSerie(1) Is Nothing Then DalvatixTests.NewSerie("S" & Tag, New CLS_Book().GetId("eFact_Operaciones"))
+        Dim serie As CLS_SerieInfo = SeriesOne()
         Dim rfc As String = "COM" & Tag & "B2"
         Dim rows As New List(Of Object())
         For folio As Integer = 1 To 2
@@ -188,7 +176,7 @@ Public Class ImportScreensTests
 
         Assert.Equal({"116", "232"}, shown)
         Assert.Contains("Presione el botón para continuar: Informacion se guardo de forma correcta.", said)
-        Dim saved As List(Of CLS_OperacionInfo) = PreInvoices(New CLS_SerieBAL().GetSerie(1).BookId, rfc)
+        Dim saved As List(Of CLS_OperacionInfo) = PreInvoices(serie.BookId, rfc)
         Assert.Equal({"1", "2"}, saved.Select(Function(o) o.NumeroControl))
         Assert.Equal({1, 1}, saved.Select(Function(o) o.Detalle.Count))
         Assert.Equal(2D, saved(1).Detalle(0).Cantidad)
@@ -215,19 +203,6 @@ Public Class ImportScreensTests
 
         Assert.Equal({": SaveDataToPrefacturaMinetra : Cannot find column 60."}, said.Skip(1))
     End Sub
-
-    ''' <summary>
-    ''' A customer of the catalogue and a branch, for the interface sheets (xFEC640013).
-    ''' </summary>
-    Private Function Customer(ByVal rfc As String) As Integer
-        Call New CLS_ClienteDAO().GetClienteByRfc(rfc)
-        Return Functions.InsertinBook("eClient", New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", rfc), New CLS_FieldValues("NombreComercial", "Interfase " & Tag)}, Nothing)
-    End Function
-
-    Private Function Branch() As Integer
-        Call New LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer.CLS_SucursalBAL().GetSucursal(1)
-        Return Functions.InsertinBook("eFact_Sucursales", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Nombre", "Matriz " & Tag)}, Nothing)
-    End Function
 
     ''' <summary>
     ''' A line of the interface sheet: folio, series, branch, customer number and RFC, header amounts and

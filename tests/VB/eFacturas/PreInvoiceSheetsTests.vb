@@ -42,23 +42,6 @@ Public Class PreInvoiceSheetsTests
     End Function
 
     ''' <summary>
-    ''' The pre-invoices of the operation book whose receptor has that RFC, in the order saved.
-    ''' </summary>
-    Private Shared Function Saved(ByVal bookId As Integer, ByVal rfc As String) As List(Of CLS_OperacionInfo)
-        Dim header As String = New CLS_Book().GetBook(bookId).HeaderTableName
-        Dim ids As DataTable = DataAccess.SqlHelper.ExecuteDatatable(String.Format("SELECT NUM_DOC FROM {0} WHERE Rfc = '{1}' ORDER BY NUM_DOC", header, rfc), [GLOBAL].CONFIG.SystemConnectionString)
-        Return (From r As DataRow In ids.Rows Select New LORVAVEX.MINETRA.Satelites.Dalvatix.CLS_OperacionBAL().GetOperacion(New CLS_SerieInfo With {.BookId = bookId}, CInt(r(0)))).ToList()
-    End Function
-
-    ''' <summary>
-    ''' Series 1, where the one-row-per-invoice sheets save their pre-invoices.
-    ''' </summary>
-    Private Function SeriesOne() As CLS_SerieInfo
-        If New CLS_SerieBAL().GetSerie(1) Is Nothing Then DalvatixTests.NewSerie("S" & Tag, New CLS_Book().GetId("eFact_Operaciones"))
-        Return New CLS_SerieBAL().GetSerie(1)
-    End Function
-
-    ''' <summary>
     ''' Opens the menu item's sheet screen, imports the file into its grid and saves it; gives the
     ''' grid's column and what the screen said.
     ''' </summary>
@@ -94,7 +77,7 @@ Public Class PreInvoiceSheetsTests
 
         Assert.Equal({rfc, rfc}, shown)
         Assert.Contains("Presione el botón para continuar: Informacion se guardo de forma correcta.", said)
-        Dim ops As List(Of CLS_OperacionInfo) = Saved(serie.BookId, rfc)
+        Dim ops As List(Of CLS_OperacionInfo) = PreInvoices(serie.BookId, rfc)
         Assert.Equal({"1", "2"}, ops.Select(Function(o) o.NumeroControl))
         Assert.Equal({1, 2}, ops.Select(Function(o) o.Detalle.Count))
         Assert.Equal({"Anuncio", "Spot"}, ops(1).Detalle.Select(Function(d) d.Descripcion))
@@ -120,7 +103,7 @@ Public Class PreInvoiceSheetsTests
         ImportAndSave("ImportArchivosExcelBellaLiaBButtonItm", Sheet("ejemplo.xls", 47, row), "Total", shown)
 
         Assert.Equal({"174"}, shown)
-        Dim op As CLS_OperacionInfo = Assert.Single(Saved(serie.BookId, rfc))
+        Dim op As CLS_OperacionInfo = Assert.Single(PreInvoices(serie.BookId, rfc))
         Assert.Equal("7", op.NumeroControl)
         Assert.Equal("1234", op.NumCtaPago)
         Assert.Equal({3D, 1D}, op.Detalle.Select(Function(d) d.Cantidad))
@@ -128,19 +111,6 @@ Public Class PreInvoiceSheetsTests
         Assert.Equal({120D, 30D}, op.Detalle.Select(Function(d) d.Importe))
         Assert.Equal(150D, op.Subtotal)
     End Sub
-
-    ''' <summary>
-    ''' A customer of the catalogue (its number is the one the interface sheets carry) and a branch.
-    ''' </summary>
-    Private Function Customer(ByVal rfc As String) As Integer
-        Call New CLS_ClienteDAO().GetClienteByRfc(rfc)
-        Return Functions.InsertinBook("eClient", New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", rfc), New CLS_FieldValues("NombreComercial", "Cliente " & Tag)}, Nothing)
-    End Function
-
-    Private Function Branch() As Integer
-        Call New LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer.CLS_SucursalBAL().GetSucursal(1)
-        Return Functions.InsertinBook("eFact_Sucursales", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Nombre", "Sucursal " & Tag)}, Nothing)
-    End Function
 
     ''' <summary>
     ''' A line of an interface sheet: folio, series (this test's), branch, customer number and RFC, the
@@ -183,7 +153,7 @@ Public Class PreInvoiceSheetsTests
         Assert.Equal({"Producto A", "Producto B", "Producto C"}, shown.OrderBy(Function(d) d))
         Assert.Contains("Presione el botón para continuar: Información grabada correctamente como Pre-Facturas.", said)
         Assert.False(enabled)
-        Dim ops As List(Of CLS_OperacionInfo) = Saved(serie.BookId, rfc)
+        Dim ops As List(Of CLS_OperacionInfo) = PreInvoices(serie.BookId, rfc)
         Assert.Equal({"A", "B"}, ops(0).Detalle.Select(Function(d) d.Identificacion))
         Assert.Equal({3D}, ops(1).Detalle.Select(Function(d) d.Cantidad))
         Assert.Equal(sucursal, ops(0).Sucursal.Id)
@@ -239,7 +209,7 @@ Public Class PreInvoiceSheetsTests
                       Member(Of BarItem)(screen, "SaveBarButtonItem").PerformClick()
                   End Sub)
 
-        Dim op As CLS_OperacionInfo = Assert.Single(Saved(serie.BookId, rfc))
+        Dim op As CLS_OperacionInfo = Assert.Single(PreInvoices(serie.BookId, rfc))
         Assert.Equal({"G03", "PPD", "99"}, {op.UsoCFDI, op.MetodoPago, op.FormaPago})
         Dim detail As CLS_OperacionDetalleInfo = Assert.Single(op.Detalle)
         Assert.Equal({"43232400", "H87", "Software", "Pieza", "CP-1"}, {detail.ClaveProdServ, detail.ClaveUnidad, detail.DescripcionLarga, detail.Observaciones, detail.CuentaPredial})

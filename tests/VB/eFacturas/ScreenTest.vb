@@ -2,6 +2,9 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports DevExpress.XtraBars
 Imports DevExpress.XtraGrid.Views.Grid
+Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
 Imports LORVAVEX.MINETRA.Satelites.Dalvatix
 Imports LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer
 Imports LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer.AssemblyStructures
@@ -197,5 +200,36 @@ Public MustInherit Class ScreenTest
         DataAccess.SqlHelper.ExecuteNonQuery("INSERT INTO dbClientConfiguration (ClientName, SmtpServer, SmtpPort, SmtpLogin, SmtpSSL) VALUES ('Pruebas', '127.0.0.1', " &
                                              Environment.GetEnvironmentVariable("SMTP_PORT") & ", 'facturas@example.com', 0)", estuder)
     End Sub
+
+    ''' <summary>
+    ''' Series 1, where the one-row-per-invoice sheets save their pre-invoices.
+    ''' </summary>
+    Protected Function SeriesOne() As CLS_SerieInfo
+        If New CLS_SerieBAL().GetSerie(1) Is Nothing Then DalvatixTests.NewSerie("S" & Tag, New CLS_Book().GetId("eFact_Operaciones"))
+        Return New CLS_SerieBAL().GetSerie(1)
+    End Function
+
+    ''' <summary>
+    ''' The pre-invoices of an operation book whose receptor has that RFC, in the order saved: their header rows and lines.
+    ''' </summary>
+    Protected Shared Function PreInvoices(ByVal bookId As Integer, ByVal rfc As String) As List(Of CLS_OperacionInfo)
+        Dim serie As New CLS_SerieInfo With {.BookId = bookId}
+        Dim header As String = New CLS_Book().GetBook(bookId).HeaderTableName
+        Return DataAccess.SqlHelper.ExecuteDatatable(String.Format("SELECT NUM_DOC FROM {0} WHERE Rfc = '{1}' ORDER BY NUM_DOC", header, rfc), [GLOBAL].CONFIG.SystemConnectionString).
+            Rows.Cast(Of DataRow)().Select(Function(r) New LORVAVEX.MINETRA.Satelites.Dalvatix.CLS_OperacionBAL().GetOperacion(serie, CInt(r(0)))).ToList()
+    End Function
+
+    ''' <summary>
+    ''' A customer of the catalogue (its number is the one the interface sheets carry) and a branch.
+    ''' </summary>
+    Protected Function Customer(ByVal rfc As String) As Integer
+        Call New CLS_ClienteDAO().GetClienteByRfc(rfc)
+        Return Functions.InsertinBook("eClient", New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", rfc), New CLS_FieldValues("NombreComercial", "Interfase " & Tag)}, Nothing)
+    End Function
+
+    Protected Function Branch() As Integer
+        Call New LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer.CLS_SucursalBAL().GetSucursal(1)
+        Return Functions.InsertinBook("eFact_Sucursales", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Nombre", "Matriz " & Tag)}, Nothing)
+    End Function
 
 End Class
