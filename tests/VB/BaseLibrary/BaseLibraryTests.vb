@@ -11,11 +11,6 @@ Imports LORVAVEX.PROCNASA.DataAccess
 <Collection("GUI")>
 Public Class BaseLibraryTests
 
-    Private Shared Sub ReadSettings()
-        [GLOBAL].CONFIG = New BusinessLayer.CLS_Config99("Lorvavex")
-        [GLOBAL].CONFIG.Read()
-    End Sub
-
     Private Shared Function Find(Of T As Control)(ByVal form As Form, ByVal name As String) As T
         Return DirectCast(form.Controls.Find(name, True)(0), T)
     End Function
@@ -26,7 +21,7 @@ Public Class BaseLibraryTests
     ''' </summary>
     <Fact>
     Public Sub SignInRefusesAWrongPasswordThenAcceptsTheSampleUser()
-        ReadSettings()
+        BookFrameworkTests.ReadSettings()
         [GLOBAL].gUsuario = New Classes.CLS_USUARIO
         Dim refusal As String = Nothing
         Dim ticks As Integer = 0
@@ -56,7 +51,7 @@ Public Class BaseLibraryTests
     ''' </summary>
     <Fact>
     Public Sub SqlHelperInsertsWithParametersAndReadsTheRowBack()
-        ReadSettings()
+        BookFrameworkTests.ReadSettings()
         Dim cs As String = [GLOBAL].CONFIG.SystemConnectionString
         SqlHelper.ExecuteNonQuery("IF OBJECT_ID('usp_PruebaSqlHelper') IS NOT NULL DROP PROCEDURE usp_PruebaSqlHelper", cs)
         SqlHelper.ExecuteNonQuery("IF OBJECT_ID('PruebaSqlHelper') IS NOT NULL DROP TABLE PruebaSqlHelper", cs)
@@ -78,7 +73,7 @@ Public Class BaseLibraryTests
     ''' </summary>
     <Fact>
     Public Sub LicenceCheckIsRefusedByTheLicenceService()
-        ReadSettings()
+        BookFrameworkTests.ReadSettings()
         CLS_LicenseServiceProxy.ServiceFactory = Function() New LORVAVEX.MINETRA.Satelites.Dalvatix.mx.com.minetra.www.Service()
 
         Assert.False(New CLS_SatelliteBAL().VerifyProductExpiration("eFacturas"))
