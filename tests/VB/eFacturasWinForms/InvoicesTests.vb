@@ -31,10 +31,8 @@ Public Class InvoicesTests
     ''' </summary>
     <Fact>
     Public Sub PaymentIsCancelledOnceAndOnlyAnUnstampedOneIsDeleted()
-        ' Read before it is shared: the other test classes read their settings at the same time.
-        Dim settings As New BusinessLayer.CLS_Config99("Lorvavex")
-        settings.Read()
-        [GLOBAL].CONFIG = settings
+        [GLOBAL].CONFIG = New BusinessLayer.CLS_Config99("Lorvavex")
+        [GLOBAL].CONFIG.Read()
         [GLOBAL].gUsuario = New Classes.CLS_USUARIO With {.Login = "prueba"}
         MOD_Funciones.VerifyDataBase()
         Dim bal As New CLS_ComprobanteBAL
