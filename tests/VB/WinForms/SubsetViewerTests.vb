@@ -250,8 +250,7 @@ Public Class SubsetViewerTests
                                             If TypeOf dialog Is frmProgress Then dialog.DialogResult = DialogResult.OK
                                         End Sub)
 
-        Dim mails As String() = Directory.GetFiles(Path.Combine(Environment.GetEnvironmentVariable("SMTP_MAILDIR"), "new")).Select(Function(f) File.ReadAllText(f)).
-            Where(Function(t) t.Contains(subject)).ToArray()
+        Dim mails As String() = ScreenTest.Mails(subject).ToArray()
         Assert.Equal(2, mails.Length)
         Assert.Contains(mails, Function(m) m.Contains("uno@cliente.example"))
         Assert.Contains(mails, Function(m) m.Contains("tres@cliente.example"))
