@@ -40,19 +40,7 @@ Public Class ComprasTests
     ''' Runs the job and gives the texts of the message boxes it showed (each one closed).
     ''' </summary>
     Private Shared Function Messages(ByVal job As Action) As List(Of String)
-        Dim texts As New List(Of String)
-        Using timer As New Timer With {.Interval = 100}
-            AddHandler timer.Tick,
-                Sub()
-                    For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToArray()
-                        texts.Add(MessageText(box))
-                        box.Close()
-                    Next
-                End Sub
-            timer.Start()
-            job()
-        End Using
-        Return texts
+        Return WithDialogs(job, Sub(box) box.Close())
     End Function
 
     Private Shared Function Linea(ByVal codigo As String, Optional ByVal precio As Double = 0, Optional ByVal autorizar As Double = 0, Optional ByVal folioProveedor As Integer = 0) As CLS_DocumentoGeneralDETInfo
