@@ -17,22 +17,6 @@ Imports LORVAVEX.PROCNASA
 Public Class CfdImportTests
     Inherits ScreenTest
 
-    ''' <summary>
-    ''' Runs the action; each modal window it opens is handed to Answer, which must close it.
-    ''' </summary>
-    Private Overloads Shared Sub Answering(ByVal Act As Action, ByVal Answer As Action(Of Form))
-        Using timer As New Timer With {.Interval = 100}
-            AddHandler timer.Tick, Sub()
-                                       For Each dialog As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToArray()
-                                           Answer(dialog)
-                                       Next
-                                   End Sub
-            timer.Start()
-            Act()
-            Application.DoEvents()
-        End Using
-    End Sub
-
     Private Shared Sub Press(ByVal Dialog As Form, ByVal Text As String)
         Descendants(Dialog).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = Text).PerformClick()
     End Sub
@@ -55,14 +39,14 @@ Public Class CfdImportTests
     <Fact>
     Public Sub CheckedValidCfdIsImportedAsAReceivedVoucher()
         Dim uuid As String = Guid.NewGuid().ToString().ToUpperInvariant()
-        Answering(AddressOf Member(Of BarItem)(Main, "ImportCFDBarButtonItem").PerformClick,
+        WithDialogs(AddressOf Member(Of BarItem)(Main, "ImportCFDBarButtonItem").PerformClick,
                   Sub(selector)
                       CType(selector, Forms.Generic.xFrmSimpleComboSelector).ComboBoxEdit.SelectedIndex = 1
                       selector.DialogResult = DialogResult.OK
                   End Sub)
         Dim screen As xFEC610010 = Application.OpenForms.OfType(Of xFEC610010)().Single()
         For Each file As String In {Cfdi("valido.xml", uuid, "ORIGINAL"), Cfdi("invalido.xml", Guid.NewGuid().ToString(), "NUEVO")}
-            Answering(AddressOf Member(Of BarItem)(screen, "bbtnFile").PerformClick,
+            WithDialogs(AddressOf Member(Of BarItem)(screen, "bbtnFile").PerformClick,
                       Sub(dialog)
                           Descendants(dialog).OfType(Of ComboBox)().First(Function(c) c.Text = "").Text = file
                           Press(dialog, "Open")
@@ -71,7 +55,7 @@ Public Class CfdImportTests
         Dim view As GridView = Member(Of GridView)(screen, "GridView1")
         Assert.Equal(2, view.RowCount)
 
-        Answering(AddressOf Member(Of BarItem)(screen, "bbtnValidate").PerformClick, Sub(dialog) dialog.Close())
+        WithDialogs(AddressOf Member(Of BarItem)(screen, "bbtnValidate").PerformClick, Sub(dialog) dialog.Close())
 
         Dim valid As Integer = Enumerable.Range(0, 2).Single(Function(h) view.GetRowCellValue(h, "CfdFileName").ToString().EndsWith("valido.xml") AndAlso Not view.GetRowCellValue(h, "CfdFileName").ToString().EndsWith("invalido.xml"))
         Assert.True(CBool(view.GetRowCellValue(valid, "IsValid")))
@@ -81,7 +65,7 @@ Public Class CfdImportTests
 
         view.SetRowCellValue(valid, view.Columns("CheckMarkSelection"), True)
         Dim said As New List(Of String)
-        Answering(AddressOf Member(Of BarItem)(screen, "bbtnSave").PerformClick,
+        WithDialogs(AddressOf Member(Of BarItem)(screen, "bbtnSave").PerformClick,
                   Sub(dialog)
                       said.Add(MessageText(dialog))
                       If Descendants(dialog).OfType(Of Button)().Any(Function(b) b.Text.Replace("&", "") = "Yes") Then Press(dialog, "Yes") Else dialog.Close()
