@@ -2,6 +2,9 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports DevExpress.XtraBars
 Imports DevExpress.XtraGrid.Views.Grid
+Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
 Imports LORVAVEX.MINETRA.Satelites.Dalvatix
 Imports LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer
 Imports LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer.AssemblyStructures
@@ -9,7 +12,7 @@ Imports LORVAVEX.PROCNASA
 
 ''' <summary>
 ''' What a user does on 007's screens, for their tests: the main form shown behind the licence check
-''' (as RibbonTests does), the screens' items clicked and their editors set, and the dialogs they
+''' (its Load skipped), the screens' items clicked and their editors set, and the dialogs they
 ''' open answered: a file dialog gets the next file of the test, a folder dialog the test's folder,
 ''' a question Yes, a message OK; any other window is handed to the test and closed.
 ''' </summary>
@@ -45,15 +48,6 @@ Public MustInherit Class ScreenTest
         Main.Dispose()
         IO.Directory.Delete(Folder, True)
     End Sub
-
-    ''' <summary>
-    ''' A member of a screen (its designer's controls and items, its fields).
-    ''' </summary>
-    Protected Shared Function Member(Of T)(ByVal owner As Object, ByVal name As String) As T
-        Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
-        Dim p As PropertyInfo = owner.GetType().GetProperty(name, flags)
-        Return CType(If(p IsNot Nothing, p.GetValue(owner), owner.GetType().GetField(name, flags).GetValue(owner)), T)
-    End Function
 
     ''' <summary>
     ''' Clicks the bar or ribbon item of the screen (or of the main form); gives the dialogs it opened.
@@ -106,7 +100,7 @@ Public MustInherit Class ScreenTest
         Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
         Dim all As List(Of Control) = Descendants(dialog)
         If dialog.GetType().Name = "MessageBoxForm" Then
-            seen.Add(dialog.Text & ": " & CStr(dialog.GetType().GetField("msgbox_text", flags).GetValue(dialog)))
+            seen.Add(dialog.Text & ": " & MessageText(dialog))
             Dim buttons As Button() = CType(dialog.GetType().GetField("buttons", flags).GetValue(dialog), Button())
             Dim answer As Button = buttons.FirstOrDefault(Function(b) b IsNot Nothing AndAlso b.DialogResult = DialogResult.Yes)
             Call If(answer, buttons.First(Function(b) b IsNot Nothing)).PerformClick()
@@ -192,7 +186,7 @@ Public MustInherit Class ScreenTest
     ''' <summary>
     ''' The mails the SMTP sink received that mention the text.
     ''' </summary>
-    Protected Shared Function Mails(ByVal text As String) As List(Of String)
+    Friend Shared Function Mails(ByVal text As String) As List(Of String)
         Return IO.Directory.GetFiles(IO.Path.Combine(Environment.GetEnvironmentVariable("SMTP_MAILDIR"), "new")).Select(Function(f) IO.File.ReadAllText(f)).
             Where(Function(m) m.Contains(text)).ToList()
     End Function
@@ -200,11 +194,42 @@ Public MustInherit Class ScreenTest
     ''' <summary>
     ''' The client's mail server: the SMTP sink of the test run.
     ''' </summary>
-    Protected Shared Sub MailServer()
+    Friend Shared Sub MailServer()
         Dim estuder As String = [GLOBAL].CONFIG.EstuderConnectionString
         DataAccess.SqlHelper.ExecuteNonQuery("DELETE FROM dbClientConfiguration", estuder)
         DataAccess.SqlHelper.ExecuteNonQuery("INSERT INTO dbClientConfiguration (ClientName, SmtpServer, SmtpPort, SmtpLogin, SmtpSSL) VALUES ('Pruebas', '127.0.0.1', " &
                                              Environment.GetEnvironmentVariable("SMTP_PORT") & ", 'facturas@example.com', 0)", estuder)
     End Sub
+
+    ''' <summary>
+    ''' Series 1, where the one-row-per-invoice sheets save their pre-invoices.
+    ''' </summary>
+    Protected Function SeriesOne() As CLS_SerieInfo
+        If New CLS_SerieBAL().GetSerie(1) Is Nothing Then DalvatixTests.NewSerie("S" & Tag, New CLS_Book().GetId("eFact_Operaciones"))
+        Return New CLS_SerieBAL().GetSerie(1)
+    End Function
+
+    ''' <summary>
+    ''' The pre-invoices of an operation book whose receptor has that RFC, in the order saved: their header rows and lines.
+    ''' </summary>
+    Protected Shared Function PreInvoices(ByVal bookId As Integer, ByVal rfc As String) As List(Of CLS_OperacionInfo)
+        Dim serie As New CLS_SerieInfo With {.BookId = bookId}
+        Dim header As String = New CLS_Book().GetBook(bookId).HeaderTableName
+        Return DataAccess.SqlHelper.ExecuteDatatable(String.Format("SELECT NUM_DOC FROM {0} WHERE Rfc = '{1}' ORDER BY NUM_DOC", header, rfc), [GLOBAL].CONFIG.SystemConnectionString).
+            Rows.Cast(Of DataRow)().Select(Function(r) New LORVAVEX.MINETRA.Satelites.Dalvatix.CLS_OperacionBAL().GetOperacion(serie, CInt(r(0)))).ToList()
+    End Function
+
+    ''' <summary>
+    ''' A customer of the catalogue (its number is the one the interface sheets carry) and a branch.
+    ''' </summary>
+    Protected Function Customer(ByVal rfc As String) As Integer
+        Call New CLS_ClienteDAO().GetClienteByRfc(rfc)
+        Return Functions.InsertinBook("eClient", New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", rfc), New CLS_FieldValues("NombreComercial", "Interfase " & Tag)}, Nothing)
+    End Function
+
+    Protected Function Branch() As Integer
+        Call New LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer.CLS_SucursalBAL().GetSucursal(1)
+        Return Functions.InsertinBook("eFact_Sucursales", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Nombre", "Matriz " & Tag)}, Nothing)
+    End Function
 
 End Class
