@@ -113,10 +113,10 @@ write_sql_env() {
   } >"$SQL_ENV"
 }
 
-# One set of services per machine at a time: the ports are fixed, so a second checkout waits here until the first
+# One set of services per set of ports at a time: a second checkout on the same ports waits here until the first
 # one's run has ended (the lock is held until the calling script exits) and its ports are free.
 take_ports() {
-  exec 9>/tmp/lorvavex-services.lock
+  exec 9>"/tmp/lorvavex-services-$SQL_PORT.lock"
   flock 9
   local port
   for port in "$SQL_PORT" "$LICENSE_PORT" "$FTP_PORT" "$SMTP_PORT"; do
