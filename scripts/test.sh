@@ -11,4 +11,4 @@ cd "$ROOT"
 export TMPDIR="$ROOT/run/tmp"
 rm -rf "$TMPDIR" && mkdir -p "$TMPDIR"
 # -m:1: the test assemblies share the databases, so they run one after the other
-xvfb-run -a dotnet test LORVAVEX.sln --no-build -nologo -m:1
+xvfb-run -a dotnet test LORVAVEX.sln --no-build -nologo -m:1 "$@"
