@@ -61,6 +61,53 @@ Public Class CLS_CertificadoBAL
             OrderByDescending(Function(c) c.ValidFrom).FirstOrDefault()
     End Function
 
+    ''' <summary>
+    ''' Loads a certificate of digital seal (.cer, DER) and its private key (.key, PKCS#8 DER encrypted
+    ''' with KeyPassword) as a certificate of the company in use: serial number, RFC and validity are
+    ''' read from the certificate; the key must open with the password and belong to the certificate.
+    ''' </summary>
+    Public Function LoadCertificate(ByVal CertificateFile As String, ByVal KeyFile As String, ByVal KeyPassword As String) As CLS_CertificadoInfo
+        Dim certificate As New Security.Cryptography.X509Certificates.X509Certificate2(CertificateFile)
+        Dim modulus As String = BitConverter.ToString(CType(certificate.PublicKey.Key, Security.Cryptography.RSA).ExportParameters(False).Modulus).Replace("-", "")
+        If Not Text.Encoding.ASCII.GetString(PrivateKeyModulus(KeyFile, KeyPassword)).ToUpperInvariant().Contains("MODULUS=" & modulus) Then
+            Throw New Exception("CLS_CertificadoBAL.LoadCertificate: La llave privada no corresponde al certificado.")
+        End If
+        Dim info As New CLS_CertificadoInfo With {.SerialNumber = SatSerialNumber(certificate.SerialNumber), .ValidFrom = certificate.NotBefore, .ValidTo = certificate.NotAfter,
+                                                  .IsActive = True, .CertificateFile = CertificateFile, .KeyFile = KeyFile, .KeyPassword = KeyPassword,
+                                                  .Rfc = Text.RegularExpressions.Regex.Match(certificate.Subject, "2\.5\.4\.45=""?\s*([A-ZÑ&0-9]{12,13})").Groups(1).Value}
+        info.ValidForSAT = CertificateIsValidForSAT(info.Rfc, info.SerialNumber, Now)
+        Save(info)
+        Return info
+    End Function
+
+    ''' <summary>
+    ''' The private key of the certificate (its .key opened with its password), as PEM.
+    ''' </summary>
+    Public Function PrivateKeyPem(ByVal Certificate As CLS_CertificadoInfo) As Byte()
+        Return BusinessLayer.AssemblyStructures.CLS_eFacturacion.RunOpenSSL("pkcs8 -inform DER -outform PEM -passin stdin -in """ & Certificate.KeyFile & """",
+                                                              Text.Encoding.UTF8.GetBytes(Certificate.KeyPassword & vbLf))
+    End Function
+
+    Private Function PrivateKeyModulus(ByVal KeyFile As String, ByVal KeyPassword As String) As Byte()
+        Try
+            Return BusinessLayer.AssemblyStructures.CLS_eFacturacion.RunOpenSSL("rsa -noout -modulus", PrivateKeyPem(New CLS_CertificadoInfo With {.KeyFile = KeyFile, .KeyPassword = KeyPassword}))
+        Catch ex As Exception
+            Throw New Exception("CLS_CertificadoBAL.LoadCertificate: No se pudo abrir la llave privada con la contraseña dada. " & ex.Message)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' The SAT's serial number of a certificate: its 20 digits are the characters of the X.509
+    ''' serial's bytes; another serial stays in hexadecimal.
+    ''' </summary>
+    Private Shared Function SatSerialNumber(ByVal Hex As String) As String
+        Dim chars As New Text.StringBuilder
+        For i As Integer = 0 To Hex.Length - 2 Step 2
+            chars.Append(ChrW(Convert.ToInt32(Hex.Substring(i, 2), 16)))
+        Next
+        Return If(Hex.Length Mod 2 = 0 AndAlso chars.ToString().All(AddressOf Char.IsDigit), chars.ToString(), Hex)
+    End Function
+
     Private Function Save(ByVal Info As CLS_CertificadoInfo) As Integer
         Info.Id = m_Book.Save(m_Book.Values(Info), Info.Id)
         Return Info.Id

@@ -73,6 +73,26 @@ Public Class DalvatixTests
     End Sub
 
     <Fact>
+    Public Sub CertificateIsLoadedFromItsFilesAndItsKeyMustOpen()
+        Dim folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "csd" & Tag)).FullName
+        Dim made As New TestCertificate(folder, "EPR" & Tag.Substring(0, 6) & "AB1")
+        Dim bal As New CLS_CertificadoBAL
+        ' A wrong password does not open the key: nothing is stored.
+        Assert.Contains("contraseña", Assert.Throws(Of Exception)(Function() bal.LoadCertificate(made.CertificateFile, made.KeyFile, "otra")).Message)
+        Assert.NotEqual(made.SerialNumber, bal.GetCertificadoActivo(Now)?.SerialNumber)
+
+        Dim loaded As CLS_CertificadoInfo = bal.LoadCertificate(made.CertificateFile, made.KeyFile, TestCertificate.Password)
+        Assert.Equal(made.SerialNumber, loaded.SerialNumber)
+        Assert.Equal("EPR" & Tag.Substring(0, 6) & "AB1", loaded.Rfc)
+        Assert.Equal(made.SerialNumber, bal.GetCertificadoActivo(Now).SerialNumber)
+        Assert.Contains("PRIVATE KEY", Text.Encoding.ASCII.GetString(bal.PrivateKeyPem(loaded)))
+        ' Another certificate's key does not belong to it.
+        Dim other As New TestCertificate(folder, "OTR010101AB1")
+        Assert.Contains("no corresponde", Assert.Throws(Of Exception)(Function() bal.LoadCertificate(made.CertificateFile, other.KeyFile, TestCertificate.Password)).Message)
+        IO.Directory.Delete(folder, True)
+    End Sub
+
+    <Fact>
     Public Sub ComprobanteIsSavedAndFoundBySerieFolio()
         Dim bal As New CLS_ComprobanteBAL
         Dim info As CLS_ComprobanteInfo = Comprobante(Tag, 41)

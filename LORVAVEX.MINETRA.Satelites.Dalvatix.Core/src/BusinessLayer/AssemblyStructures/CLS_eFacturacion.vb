@@ -54,6 +54,27 @@ Namespace BusinessLayer.AssemblyStructures
             Throw New Exception("CLS_eFacturacion.InstallOpenSSLLibrary: No se encuentra OpenSSL; instale el paquete openssl.")
         End Sub
 
+        ''' <summary>
+        ''' Runs the openssl program with the arguments (Input, when given, as its standard input) and
+        ''' gives what it wrote; its message when it fails.
+        ''' </summary>
+        Public Shared Function RunOpenSSL(ByVal Arguments As String, Optional ByVal Input As Byte() = Nothing) As Byte()
+            InstallOpenSSLLibrary()
+            Dim start As New Diagnostics.ProcessStartInfo("openssl", Arguments) With {.UseShellExecute = False, .RedirectStandardInput = True,
+                                                                          .RedirectStandardOutput = True, .RedirectStandardError = True}
+            Using p As Diagnostics.Process = Diagnostics.Process.Start(start)
+                Dim errors = p.StandardError.ReadToEndAsync()
+                If Input IsNot Nothing Then p.StandardInput.BaseStream.Write(Input, 0, Input.Length)
+                p.StandardInput.Close()
+                Using output As New IO.MemoryStream
+                    p.StandardOutput.BaseStream.CopyTo(output)
+                    p.WaitForExit()
+                    If p.ExitCode <> 0 Then Throw New Exception("OpenSSL: " & errors.Result.Trim())
+                    Return output.ToArray()
+                End Using
+            End Using
+        End Function
+
     End Class
 
     ''' <summary>
