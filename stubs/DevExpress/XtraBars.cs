@@ -61,7 +61,7 @@ namespace DevExpress.XtraBars
     /// <summary>One place where an item shows, with the caption, group start and width the link may set.</summary>
     public class BarItemLink
     {
-        internal BarItemLink(BarItem item) { Item = item; }
+        internal BarItemLink(BarItem item) { Item = item; item.Links.Add(this); }
         internal static BarItemLink For(BarItem item) => item is BarButtonItem ? new BarButtonItemLink(item) : new BarItemLink(item);
 
         public BarItem Item { get; }
@@ -69,7 +69,7 @@ namespace DevExpress.XtraBars
         internal bool BeginGroup;
         internal int Width;
         internal string OwnCaption;
-        internal string Caption => OwnCaption ?? Item.Caption;
+        public string Caption => OwnCaption ?? Item.Caption;
     }
 
     public class BarButtonItemLink : BarItemLink
@@ -134,6 +134,8 @@ namespace DevExpress.XtraBars
         public event ItemClickEventHandler ItemClick;
 
         public string Name { get; set; } = "";
+        /// <summary>The places where the item shows, each with its caption.</summary>
+        public BarItemLinkCollection Links { get; } = new BarItemLinkCollection(null);
         public int Id { get; set; }
         public Guid CategoryGuid { get; set; }
         public string Description { get; set; }

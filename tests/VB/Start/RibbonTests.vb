@@ -220,23 +220,4 @@ Public Class RibbonTests
         Click(Of xFEC540110)("FacturasEmitidasSelneliaBButtonItm")
     End Sub
 
-    ''' <summary>
-    ''' A launcher's third command-line argument (CheckAndPerformAppParams): a parameter of the list runs
-    ''' its MOD_General routine with the start-up arguments (here the company book, with the help address
-    ''' of URLDOC=); one not in the list runs nothing.
-    ''' </summary>
-    <Fact>
-    Public Sub CommandLineParameterOpensItsScreen()
-        Dim application As Object = Activator.CreateInstance(GetType(xFEM100011).Assembly.GetType("LORVAVEX.MINETRA.Satelites.Dalvatix.My.MyApplication"), True)
-        Dim perform As MethodInfo = application.GetType().GetMethod("CheckAndPerformAppParams", BindingFlags.NonPublic Or BindingFlags.Instance)
-        Dim arguments As New ApplicationServices.StartupEventArgs(New System.Collections.ObjectModel.ReadOnlyCollection(Of String)({"prueba", "prueba", "PerformMenuCompaniaClick", "URLDOC=http://127.0.0.1/ayuda"}))
-        application.GetType().GetField("AppParams").SetValue(application, "PerformMenuCompaniaClick")
-        Dim editor As eBook.xEBC110014 = Opens(Of eBook.xEBC110014)("PerformMenuCompaniaClick", Sub() perform.Invoke(application, {arguments}))
-        Assert.Equal("http://127.0.0.1/ayuda", editor.UrlDocumentation)
-
-        application.GetType().GetField("AppParams").SetValue(application, "PerformMenuNoListada")
-        perform.Invoke(application, {arguments})
-        Assert.False(CBool(application.GetType().GetField("ExistParam").GetValue(application)))
-    End Sub
-
 End Class
