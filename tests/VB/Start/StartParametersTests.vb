@@ -56,7 +56,7 @@ Public Class StartParametersTests
             Assert.IsType(Of xFEM100011)(main)
             Assert.Equal({GetType(xFEC510010)}, main.MdiChildren.Select(Function(f) f.GetType()))
         Finally
-            main.Dispose()
+            main?.Dispose()
         End Try
     End Sub
 
