@@ -91,10 +91,9 @@ Namespace DataLayer
         ''' Returns False when no voucher matches, including when the lookup returns Nothing.
         ''' </summary>
         Public Function CreateQrCodesxDates(ByVal FechaInicial As Date, ByVal FechaFinal As Date) As Boolean
-            ' The Date arguments reach a String parameter through Visual Basic's implicit
-            ' conversion, which follows the current culture's date format. That text is what the
-            ' query compares with fechapago.
-            Dim ComprobanteList As List(Of Dalvatix.CLS_ComprobanteInfo) = Me.GetComprobantesInfoList(FechaInicial, FechaFinal)
+            ' The dates reach the query as yyyyMMdd, which the server reads the same whatever its
+            ' language or the current culture.
+            Dim ComprobanteList As List(Of Dalvatix.CLS_ComprobanteInfo) = Me.GetComprobantesInfoList(FechaInicial.ToString("yyyyMMdd"), FechaFinal.ToString("yyyyMMdd"))
             If ComprobanteList IsNot Nothing AndAlso ComprobanteList.Count > 0 Then
                 For Each Comprobante As Dalvatix.CLS_ComprobanteInfo In ComprobanteList
                     Dim QrDal As New Dalvatix.BusinessLayer.CLS_QRCodeBAL
@@ -270,7 +269,7 @@ Namespace DataLayer
             Try
                 recibo = New EntityLayer.CLS_ReciboInfo
                 With recibo
-                    If Not IsDBNull(Row("Antiguedad")) AndAlso Me.IsValid2Continue("Antiguedad", Row) Then .Antiguedad = CType(Row("Antiguedad"), Integer)
+                    If Not IsDBNull(Row("Antiguedad")) AndAlso Me.IsValid2Continue("Antiguedad", Row) Then .Antiguedad = CType(Row("Antiguedad"), String)
                     If Not IsDBNull(Row("Banco")) AndAlso Me.IsValid2Continue("Banco", Row) Then .Banco = CType(Row("Banco"), String)
                     If Not IsDBNull(Row("Calle")) AndAlso Me.IsValid2Continue("Calle", Row) Then .Calle = CType(Row("Calle"), String)
                     If Not IsDBNull(Row("CLABE")) AndAlso Me.IsValid2Continue("CLABE", Row) Then .CLABE = CType(Row("CLABE"), String)
@@ -302,7 +301,7 @@ Namespace DataLayer
                     If Not IsDBNull(Row("Municipio")) AndAlso Me.IsValid2Continue("Municipio", Row) Then .Municipio = CType(Row("Municipio"), String)
                     If Not IsDBNull(Row("NoControl")) AndAlso Me.IsValid2Continue("NoControl", Row) Then .NoControl = CType(Row("NoControl"), Integer)
                     If Not IsDBNull(Row("NoExterior")) AndAlso Me.IsValid2Continue("NoExterior", Row) Then .NoExterior = CType(Row("NoExterior"), String)
-                    If Not IsDBNull(Row("NoInterior")) AndAlso Me.IsValid2Continue("NoInterior", Row) Then .NoInterior = CType(Row("NoInterior"), Integer)
+                    If Not IsDBNull(Row("NoInterior")) AndAlso Me.IsValid2Continue("NoInterior", Row) Then .NoInterior = CType(Row("NoInterior"), String)
                     If Not IsDBNull(Row("NumDiasPagados")) AndAlso Me.IsValid2Continue("NumDiasPagados", Row) Then .NumDiasPagados = CType(Row("NumDiasPagados"), Decimal)
                     If Not IsDBNull(Row("NumEmpleado")) AndAlso Me.IsValid2Continue("NumEmpleado", Row) Then .NumEmpleado = CType(Row("NumEmpleado"), String)
                     If Not IsDBNull(Row("NumSeguridadSocial")) AndAlso Me.IsValid2Continue("NumSeguridadSocial", Row) Then .NumSeguridadSocial = CType(Row("NumSeguridadSocial"), String)

@@ -6,12 +6,12 @@ Namespace EntityLayer
     ''' </summary>
     Public Class CLS_ReciboInfo
         Public Property Id As Integer
-        Public Property Antiguedad As Integer
+        Public Property Antiguedad As String
         Public Property DiasHorasExtra As Integer
         Public Property HorasExtra As Integer
         Public Property IVAImporte As Integer
         Public Property NoControl As Integer
-        Public Property NoInterior As Integer
+        Public Property NoInterior As String
         Public Property Sucursal As Integer
         Public Property TipodeCambio As Integer
         Public Property TipoIncapacidad As Integer

@@ -10,7 +10,7 @@ Namespace Interfaces
         Public Sub ImportDocument(ByVal ExcelPath As String, ByRef BookDataSet As CLS_BookDataset)
 
             Try
-                Dim DS As DataSet = CLS_Excel.GetExcelData(ExcelPath)
+                Dim DS As DataSet = CLS_Excel.GetExcelData(ExcelPath, AsText:=True)
 
                 Dim DT As DataTable = DS.Tables(0)
 

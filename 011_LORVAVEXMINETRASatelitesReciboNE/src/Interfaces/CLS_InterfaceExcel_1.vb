@@ -16,7 +16,7 @@ Namespace Interfaces
         Public Sub ImportDocument(ByVal ExcelPath As String, ByRef BookDataSet As CLS_BookDataset)
             Try
 
-                Dim Result As DataSet = CLS_Excel.GetExcelData(ExcelPath)
+                Dim Result As DataSet = CLS_Excel.GetExcelData(ExcelPath, AsText:=True)
                 Dim dt As DataTable = Result.Tables(0)
                 Dim NewColumn As System.Data.DataColumn
                 'Agrega Columnas para reporte

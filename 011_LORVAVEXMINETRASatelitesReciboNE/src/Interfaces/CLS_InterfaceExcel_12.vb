@@ -39,7 +39,7 @@ Namespace Interfaces
         ''' </summary>
         Public Sub ImportDocument(ByVal ExcelPath As String, ByRef BookDataSet As CLS_BookDataset)
             Try
-                Dim ds As DataSet = CLS_Excel.GetExcelData(ExcelPath)
+                Dim ds As DataSet = CLS_Excel.GetExcelData(ExcelPath, AsText:=True)
                 Dim dt As DataTable = ds.Tables(0)
 
                 'Crear columna ClaveNomina

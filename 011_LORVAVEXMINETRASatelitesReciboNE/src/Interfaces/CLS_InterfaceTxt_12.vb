@@ -449,7 +449,7 @@ Namespace Interfaces
 
                                 ' Only the 28-element layout carries extras: ten numeric ones at 8
                                 ' to 17 and ten observations at 18 to 27.
-                                If splitDash.Length > 8 Then
+                                If splitDash.Length = 28 Then
 
 
                                     If IsValid(splitDash(8)) Then HTManren.Add("DetExtraNumerico1", Val(splitDash(8)))

@@ -12,14 +12,17 @@ Namespace BusinessLayer
         ''' blank or repeated name becomes "Column" and the column's position from 0 (Column6 is the
         ''' seventh column). Cells keep their value: numbers as Double, dates as Date, text as
         ''' String, formulas as their last result, blanks as DBNull. Rows with no value are left out.
+        ''' With AsText every value is the text of the cell instead (columns of String): a number as
+        ''' it converts to text, a date in the current culture's short date (and its time, when it
+        ''' has one), as the importers that read their cells as text expect.
         ''' </summary>
-        Public Shared Function GetExcelData(ByVal fileName As String) As DataSet
+        Public Shared Function GetExcelData(ByVal fileName As String, Optional ByVal AsText As Boolean = False) As DataSet
             Try
                 Dim data As New DataSet
                 Using stream As New IO.FileStream(fileName, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
                     Dim book As IWorkbook = WorkbookFactory.Create(stream)
                     For s As Integer = 0 To book.NumberOfSheets - 1
-                        data.Tables.Add(ReadSheet(book.GetSheetAt(s)))
+                        data.Tables.Add(ReadSheet(book.GetSheetAt(s), AsText))
                     Next
                 End Using
                 Return data
@@ -81,7 +84,7 @@ Namespace BusinessLayer
             Process.Start(New ProcessStartInfo(fileName) With {.UseShellExecute = True})
         End Sub
 
-        Private Shared Function ReadSheet(ByVal sheet As ISheet) As DataTable
+        Private Shared Function ReadSheet(ByVal sheet As ISheet, ByVal AsText As Boolean) As DataTable
             Dim table As New DataTable(sheet.SheetName)
             Dim header As IRow = sheet.GetRow(sheet.FirstRowNum)
             If header Is Nothing Then Return table
@@ -92,7 +95,7 @@ Namespace BusinessLayer
             For c As Integer = 0 To width - 1
                 Dim name As String = If(CellValue(header.GetCell(c)), "").ToString().Trim()
                 If name = "" OrElse table.Columns.Contains(name) Then name = "Column" & c
-                table.Columns.Add(name, GetType(Object))
+                table.Columns.Add(name, If(AsText, GetType(String), GetType(Object)))
             Next
             For r As Integer = sheet.FirstRowNum + 1 To sheet.LastRowNum
                 Dim source As IRow = sheet.GetRow(r)
@@ -100,12 +103,19 @@ Namespace BusinessLayer
                 Dim values(width - 1) As Object
                 Dim hasValue As Boolean = False
                 For c As Integer = 0 To width - 1
-                    values(c) = If(CellValue(source.GetCell(c)), DBNull.Value)
+                    values(c) = If(If(AsText, CellText(source.GetCell(c)), CellValue(source.GetCell(c))), DBNull.Value)
                     hasValue = hasValue OrElse Not IsDBNull(values(c))
                 Next
                 If hasValue Then table.Rows.Add(values)
             Next
             Return table
+        End Function
+
+        Private Shared Function CellText(ByVal cell As ICell) As String
+            Dim value As Object = CellValue(cell)
+            If Not TypeOf value Is Date Then Return If(value Is Nothing, Nothing, Convert.ToString(value))
+            Dim time As String = If(CDate(value).TimeOfDay = TimeSpan.Zero, "", " HH:mm:ss")
+            Return CDate(value).ToString(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern & time)
         End Function
 
         Private Shared Function CellValue(ByVal cell As ICell) As Object

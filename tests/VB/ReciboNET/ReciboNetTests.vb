@@ -90,15 +90,16 @@ Public Class ReciboNetTests
         dh(28) = "1" : dh(29) = "01" : dh(30) = "2" : dh(31) = "150.00"
         Dim file As String = Path.Combine(Folder, "nomina.txt")
         IO.File.WriteAllLines(file, {
-            Linea(25, "FE", "A", "1", "MXN", "1", "1", "PUE", "Contado", "En una sola exhibicion", Rfc, "JUAN PEREZ PEREZ", "CALLE UNO", "10", "", "", "CENTRO", "",
+            Linea(25, "FE", "A", "1", "MXN", "1", "1", "PUE", "Contado", "En una sola exhibicion", Rfc, "JUAN PEREZ PEREZ", "CALLE UNO", "10", "B", "", "CENTRO", "",
                   "MONTERREY", "NUEVO LEON", "MEXICO", "64000", "juan@example.com", "1000.00", "0", "900.00"),
             Linea(2, "FD", "Pago de nomina quincenal"),
             Linea(6, "GR", "O", "15/01/2017", "01/01/2017", "15/01/2017", "15"),
             Linea(21, "DE"),
             Linea(6, "EM", "", "A1234567890"),
-            Linea(21, "RE", "PEPJ800101HNLRRN09", "12345678901", "01/01/2010", "P7Y", "01", "No", "01", "02", "15", "VENTAS", "VENDEDOR", "1", "04", "002",
+            Linea(21, "RE", "PEPJ800101HNLRRN09", "12345678901", "01/01/2010", "P5Y10M", "01", "No", "01", "02", "15", "VENTAS", "VENDEDOR", "1", "04", "002",
                   "1234567890", "300.00", "310.00", "NLE"),
-            Linea(28, "DP", "001", "001", "Sueldo", "900.00", "100.00"),
+            Linea(9, "DP", "001", "001", "Sueldo", "900.00", "100.00"),
+            Linea(28, "DP", "019", "019", "Horas extra", "100.00", "0", "", "", "5"),
             Linea(5, "DD", "002", "002", "ISR", "100.00"),
             String.Join("|", dh),
             Linea(5, "DI", "014", "2", "01", "200.00"),
@@ -206,15 +207,19 @@ Public Class ReciboNetTests
     Public Sub TxtFileBecomesOneReceiptRowPerMovementAndItsLogEntry()
         Dim id As Integer = ImportaTxt()
         Dim rows As DataRow() = Recibos(id)
-        Assert.Equal({"P", "D", "H", "I", "S", "J", "O"}, rows.Select(Function(r) r("TipoMovimiento").ToString()).ToArray())
+        Assert.Equal({"P", "P", "D", "H", "I", "S", "J", "O"}, rows.Select(Function(r) r("TipoMovimiento").ToString()).ToArray())
         Assert.All(rows, Sub(r) Assert.Equal("PEPJ800101AB1152017010120170115Pago de nomina quincenal", r("ClaveNomina").ToString()))
-        Assert.Equal("014", rows(3)("TipoPercepcion_Deduccion").ToString())
-        Assert.Equal(150.0, CDbl(rows(2)("ImportePagadoHorasExtra")))
+        Assert.Equal({0.0, 5.0}, rows.Take(2).Select(Function(r) Val(r("DetExtraNumerico1").ToString())).ToArray())
+        Assert.Equal("014", rows(4)("TipoPercepcion_Deduccion").ToString())
+        Assert.Equal(150.0, CDbl(rows(3)("ImportePagadoHorasExtra")))
         Assert.Equal(New Date(2017, 1, 15), CDate(rows(0)("FechaPago")))
         Dim log As CLS_BitacoraInfo = New CLS_BitacoraBAL().GetentityObject(id)
-        Assert.Equal(7, log.NumRegistros)
+        Assert.Equal(8, log.NumRegistros)
         Assert.Equal(1, log.NumRecibos)
         Assert.False(log.HasError)
+        ' What the importer wrote reads back: the seniority in its P form, a text interior number.
+        Dim read As CLS_ReciboInfo = New CLS_ReciboDAL().GetEntityObjects(id)(0)
+        Assert.Equal({"P5Y10M", "B"}, {read.Antiguedad, read.NoInterior})
     End Sub
 
     <Fact>
@@ -240,12 +245,14 @@ Public Class ReciboNetTests
                                    "NumDiasPagados", "ConceptoPago", "TipoNomina", "TipoContrato", "TipoRegimen", "CURP", "PeriodicidadPago", "ClaveEntFed",
                                    "RegistroPatronal", "Banco", "CuentaBancaria", "TipoMovimiento", "TipoPercepcion_Deduccion", "Clave", "Concepto",
                                    "ImporteGravado", "ImporteExento", "Subtotal", "Total"}
+        ' The employee number and the dates are typed cells, as in a workbook made by hand.
         For Each column As String In columns
-            sheet.Columns.Add(column)
+            sheet.Columns.Add(column, If(column = "NumEmpleado", GetType(Integer), If(column.StartsWith("Fecha"), GetType(Date), GetType(String))))
         Next
-        sheet.Rows.Add("PEPJ800101AB1", Tag, "JUAN PEREZ", "MXN", "99", "PUE", "15/01/2017", "01/01/2017", "15/01/2017", "15", "Quincena", "O", "1", "2",
+        Dim empleado As Integer = New Random().Next(100000, 999999)
+        sheet.Rows.Add("PEPJ800101AB1", empleado, "JUAN PEREZ", "MXN", "99", "PUE", "15/01/2017", "01/01/2017", "15/01/2017", "15", "Quincena", "O", "1", "2",
                        "PEPJ800101HNLRRN09", "4", "NLE", "A1234567890", "2", "002010077777777771", "P", "1", "1", "Sueldo", "900.00", "100.00", "1000.00", "900.00")
-        sheet.Rows.Add("PEPJ800101AB1", Tag, "JUAN PEREZ", "MXN", "99", "PUE", "15/01/2017", "01/01/2017", "15/01/2017", "15", "Quincena", "O", "01", "02",
+        sheet.Rows.Add("PEPJ800101AB1", empleado, "JUAN PEREZ", "MXN", "99", "PUE", "15/01/2017", "01/01/2017", "15/01/2017", "15", "Quincena", "O", "01", "02",
                        "", "04", "NLE", "A1234567890", "999", "002010077777777772", "D", "002", "002", "ISR", "100.00", "0", "1000.00", "900.00")
         Dim file As String = Path.Combine(Folder, "nomina.xlsx")
         BusinessLayer.CLS_Excel.Save2ExcelFile(sheet, file)
@@ -257,7 +264,7 @@ Public Class ReciboNetTests
 
         Dim rows As DataRow() = Recibos(CInt(data.HeaderTable.Rows(0)("IdBitacora")))
         Assert.Equal(2, rows.Length)
-        Assert.Equal("PEPJ800101AB1" & Tag & "2017010120170115Quincena", rows(0)("ClaveNomina").ToString())
+        Assert.Equal("PEPJ800101AB1" & empleado & "2017010120170115Quincena", rows(0)("ClaveNomina").ToString())
         Assert.Equal("002", rows(0)("Banco").ToString())
         Assert.Equal("001", rows(0)("TipoPercepcion_Deduccion").ToString())
         Assert.Equal("99", rows(0)("FormaPago").ToString())
@@ -304,6 +311,25 @@ Public Class ReciboNetTests
         Assert.Equal(41L, New LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer.CLS_SerieBAL().GetSeriesBySerie(Tag).NextFolio)
         ' The file is now in the database: its preview says so.
         Assert.Equal("Ya existe el comprobante en la base de datos.", New CLS_ImportXml2ReciboBAL().GetXmlFileInfo(VistaPrevia().NewRow(), file)("ResultMessage").ToString())
+    End Sub
+
+    ''' <summary>
+    ''' The vouchers of the stamped receipts paid in a range get their QR codes; a range without receipts finds none.
+    ''' </summary>
+    <Fact>
+    Public Sub QrCodesAreMadeForTheVouchersOfTheReceiptsPaidInARange()
+        Empresa()
+        DalvatixTests.NewSerie(Tag, New CLS_Book().GetId("eFact_Operaciones"))
+        Dim uuid As String = Guid.NewGuid().ToString().ToUpperInvariant()
+        Assert.Equal(0, New CLS_ImportXml2ReciboBAL().ImportXML(ArchivoXml(Tag, 41, uuid)))
+        Dim voucher As CLS_ComprobanteInfo = New ComprobanteBAL().GetComprobante(uuid)
+        Dim dal As New CLS_ReciboDAL
+
+        Assert.False(dal.CreateQrCodesxDates(New Date(2016, 1, 1), New Date(2016, 12, 31)))
+        Assert.True(dal.CreateQrCodesxDates(New Date(2017, 1, 1), New Date(2017, 1, 31)))
+
+        Assert.Equal(1, CInt(SqlHelper.ExecuteScalar(String.Format("SELECT COUNT(*) FROM eFact_QRCode WHERE NUM_DOC > 0 AND ComprobanteId = {0} AND ComprobanteBookId = {1}",
+                                                                   voucher.Id, voucher.ComprobanteBookId), [GLOBAL].CONFIG.SystemConnectionString)))
     End Sub
 
     <Fact>
