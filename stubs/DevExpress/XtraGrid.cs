@@ -84,8 +84,8 @@ namespace DevExpress.XtraGrid
             var source = dataSource is DataSet ds ? (ds.Tables.Count > 0 ? ds.Tables[0] : null) : dataSource;
             if (Binding.DataSource != source)
             {
-                // A BindingSource puts its own Filter (none) on the DataView it is given: the view keeps its RowFilter.
-                var filter = (source as DataView)?.RowFilter;
+                // A BindingSource puts its own Filter (none) on the DataView it is given (a table's DefaultView): the view keeps its RowFilter.
+                var filter = (source as DataView ?? (source as DataTable)?.DefaultView)?.RowFilter;
                 // The DataGridView holds its current row in edit: end it, so values written to that row stay when the source changes.
                 if (Binding.Count > 0 && Binding.Position >= 0) Binding.EndEdit();
                 Binding.DataSource = source ?? new List<object>();

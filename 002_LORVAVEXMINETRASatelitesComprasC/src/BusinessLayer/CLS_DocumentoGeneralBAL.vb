@@ -215,17 +215,24 @@ Namespace BusinessLayer
 
         ''' <summary>
         ''' The subset over a view, coded "SubSet-&lt;view&gt;&lt;clave&gt;-ACTIVOS" or "-HISTORICOS" as the menus
-        ''' look it up; Nothing when the view does not exist.
+        ''' look it up; Nothing when the view does not exist. It lists the documents of the view's
+        ''' document type (and department), still open (active) or made definitive by the day close
+        ''' (historic).
         ''' </summary>
         Public Function GetOrCreateSubset(ByVal ViewName As String, ByVal DeptClave As String, ByVal Active As Boolean) As CLS_SubsetInfo
             Dim subsetBLL As New CLS_SubSet
             Dim code As String = String.Format("SubSet-{0}{1}-{2}", ViewName, DeptClave, If(Active, "ACTIVOS", "HISTORICOS"))
             Dim subsetInfo As CLS_SubsetInfo = subsetBLL.GetSubSetConfiguration(code)
             If subsetInfo IsNot Nothing Then Return subsetInfo
-            Dim viewId As Integer = New CLS_Template(ViewName & DeptClave).Id
-            If viewId <= 0 Then Return Nothing
+            Dim view As New CLS_Template(ViewName & DeptClave)
+            If view.Id <= 0 Then Return Nothing
+            Dim filter As New List(Of String) From {If(Active, "ISNULL([Definitiva], False) = False", "[Definitiva] = True")}
+            For Each name As String In {"TipodeDocumento", "ClaveDepartamen"}
+                Dim value As String = view.Fields.GetField(name, "E"c).DefaultValue
+                If value <> "" Then filter.Add(String.Format("[{0}] = '{1}'", name, value.Replace("'", "''")))
+            Next
             subsetInfo = New CLS_SubsetInfo With {.Code = code, .Title = String.Format("{0}{1} - {2}", ViewName, DeptClave, If(Active, "Activos", "Históricos")),
-                .SourceType = CLS_SubsetInfo.eSubSetSourceType.View, .SourceId = viewId, .AllowNew = Active, .AllowEdit = Active, .ReadOnly = Not Active,
+                .SourceType = CLS_SubsetInfo.eSubSetSourceType.View, .SourceId = view.Id, .Filter = String.Join(" AND ", filter), .AllowNew = Active, .AllowEdit = Active, .ReadOnly = Not Active,
                 .DisplayEmailButton = False, .DisplayExcelButton = True, .DisplayPreviewButton = True}
             subsetInfo.Id = subsetBLL.Save(subsetInfo)
             Return subsetInfo

@@ -330,7 +330,7 @@ Public Class CLS_BasicReportDAL
             Dim ConfigBal As New BusinessLayer.CLS_ConfigGeneralBAL
             Dim ConfigInfo As New EntityObjects.CLS_ConfigGeneralInfo
             Dim ConfigINVBAL As New InventCore.BusinessLayer.CLS_ConfigGeneralBAL
-            Dim ConfigINVInfo As New InventCore.EntityObjects.CLS_ConfigGeneralInfo
+            Dim ConfigINVInfo As InventCore.EntityObjects.CLS_ConfigGeneralInfo = Nothing
 
             Dim mensajeInfo As String = ""
             Dim numDocInventarios As Integer = 0

@@ -8,7 +8,7 @@ Namespace Common
 
     ''' <summary>
     ''' Shows a subset in a grid view: the documents (NUM_DOC &gt; 0) of its book, with the columns of the
-    ''' book's template (or of the view it names), filtered by FilterParameters (column = value). Rows
+    ''' book's template (or of the view it names), filtered by its Filter and FilterParameters (column = value). Rows
     ''' edited on the grid are written back by SaveData; new and edited documents go through the book
     ''' editor (xEBC110014).
     ''' </summary>
@@ -70,10 +70,11 @@ Namespace Common
         End Sub
 
         ''' <summary>
-        ''' The fixed filter of the subset, from FilterParameters (column = value).
+        ''' The fixed filter of the subset: its own (Filter) and FilterParameters (column = value).
         ''' </summary>
         Public Sub LoadStaticFilters()
             Dim conditions As New List(Of String)
+            If Subset.Filter <> "" Then conditions.Add("(" & Subset.Filter & ")")
             If FilterParameters IsNot Nothing Then
                 For Each entry As DictionaryEntry In FilterParameters
                     conditions.Add(String.Format("[{0}] = '{1}'", CStr(entry.Key).TrimStart("@"c), CStr(entry.Value).Replace("'", "''")))
@@ -141,9 +142,13 @@ Namespace Common
                     Let address = r(f.FieldName).ToString().Trim() Where address <> "" Select address).ToList()
         End Function
 
+        ''' <summary>
+        ''' The book editor on the document, with the fields and rules of the subset's view (or template).
+        ''' </summary>
         Private Sub ShowEditor(ByVal DocumentNumber As Integer)
             LoadSource()
-            Using editor As New eBook.xEBC110014 With {.BookId = m_Book.Id}
+            Dim view As Boolean = Subset.SourceType = CLS_SubsetInfo.eSubSetSourceType.Template OrElse Subset.SourceType = CLS_SubsetInfo.eSubSetSourceType.View
+            Using editor As New eBook.xEBC110014 With {.BookId = m_Book.Id, .TemplateId = If(view, Subset.SourceId, 0)}
                 If DocumentNumber > 0 Then editor.DocumentNumber = DocumentNumber
                 editor.ShowDialog()
             End Using

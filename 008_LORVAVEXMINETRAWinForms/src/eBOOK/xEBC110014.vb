@@ -34,6 +34,10 @@ Namespace eBook
         Private m_Ready As Boolean
 
         Public Property BookId As Integer
+        ''' <summary>
+        ''' The template whose fields and rules the editor shows (a view of the book); the book's own when 0.
+        ''' </summary>
+        Public Property TemplateId As Integer
         Public Property DocumentNumber As Integer
         Public Property OnlyOneDocument As Boolean
         Public Property UrlDocumentation As String = ""
@@ -67,7 +71,7 @@ Namespace eBook
                 VersionBarStaticItem.Caption = Application.ProductVersion
                 If LORVAVEX.PROCNASA.GLOBAL.gUsuario IsNot Nothing Then UserNameBarStaticItem.Caption = LORVAVEX.PROCNASA.GLOBAL.gUsuario.Nombre
                 HelpBarButtonItem.Visibility = If(String.IsNullOrEmpty(UrlDocumentation), BarItemVisibility.Never, BarItemVisibility.Always)
-                m_Fields = New CLS_Template With {.Id = m_Book.TemplateId}.Fields.
+                m_Fields = New CLS_Template With {.Id = If(TemplateId > 0, TemplateId, m_Book.TemplateId)}.Fields.
                     Where(Function(f) Not f.Hide AndAlso Char.ToUpperInvariant(f.SectionType) <> "D"c).OrderBy(Function(f) f.TabIndex).ToList()
                 CreateEditors()
                 If OnlyOneDocument Then

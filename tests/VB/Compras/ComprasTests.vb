@@ -1,4 +1,7 @@
 Imports System.Windows.Forms
+Imports DevExpress.XtraBars
+Imports DevExpress.XtraGrid.Views.Grid
+Imports LORVAVEX.MINETRA.WinForms.eBook.Forms
 Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
@@ -292,9 +295,8 @@ Public Class ComprasTests
         If New InventCore.CLS_ConfigGeneralBAL().GetEntityObject("num_doc = 1") Is Nothing Then
             Functions.InsertinBook("INV_Config_General", New List(Of CLS_FieldValues) From {New CLS_FieldValues("ID_SC", "9"), New CLS_FieldValues("fhaSistema", New Date(2024, 3, 5))}, Nothing)
         End If
-        LibroInventario(InventCore.CLS_DocumentoGeneralBAL.BookName, "TipodeDocumento ClaveDepartamen NombreDepartame Estatus Factura FechaDocumento:FECHA " &
-            "Observaciones1 Observaciones2 TipodeIVA RFCCliente RSCliente TotalSubTotal TotalImpuestos IEPS TotalGeneral GranTotal Descuento RetFlete RetISR " &
-            "RetISRxArren RetIVA RetIVAxArren TipoDescuento TotalDescuentos | Codigo Descripcion Cantidad PrecioUnitario SubTotal PorcIVA ValorIVA PorcIEPS ValorIEPS")
+        Dim made As Boolean
+        Call New CLS_Book().VerifyBookStruct(New InventCore.CLS_DocumentoGeneralBAL().GetBookStructure("InventCore"), made)
         Functions.InsertinBook("eProduct", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Clave", "ART" & Tag), New CLS_FieldValues("Descripcion", "Papel"),
             New CLS_FieldValues("Exis_TeorU", 10), New CLS_FieldValues("Exis_TeorC", 1500), New CLS_FieldValues("CantidadMinima", 2),
             New CLS_FieldValues("CantidadMaxima", 20), New CLS_FieldValues("Impuesto", 16), New CLS_FieldValues("IEPS", 0)}, Nothing)
@@ -334,14 +336,21 @@ Public Class ComprasTests
     End Sub
 
     ''' <summary>
-    ''' Filling refuses a requisition whose article moved since it was written (nothing is saved) and
-    ''' one already filled.
+    ''' Filling refuses a requisition of a project without the inventory module's books, one whose
+    ''' article moved since it was written (nothing is saved) and one already filled.
     ''' </summary>
     <Fact>
     Public Sub FillingRefusesMovedStockAndFilledRequisitions()
         Dim articulo As String = ArticuloEnExistencia()
         Dim req As CLS_DocumentoGeneralInfo = Requisicion(articulo, 8)
         Dim dal As New CLS_BasicReportDAL
+        Dim libro As String = "UPDATE dbconf_bloq SET estatus = '{0}' WHERE des_bloq = '" & InventCore.CLS_ConfigGeneralBAL.BookName & "'"
+        DataAccess.SqlHelper.ExecuteNonQuery(String.Format(libro, "B"), [GLOBAL].CONFIG.SystemConnectionString)
+        Try
+            Assert.Equal({"Este proyecto no tiene InventariosNET"}, Messages(Sub() Call dal.ExecuteSurteRequisicion(req.Id)))
+        Finally
+            DataAccess.SqlHelper.ExecuteNonQuery(String.Format(libro, "A"), [GLOBAL].CONFIG.SystemConnectionString)
+        End Try
         Assert.StartsWith("El proceso no puede ejecutarse", Assert.Single(Messages(Sub() Call dal.ExecuteSurteRequisicion(req.Id))))
         Dim after As CLS_DocumentoGeneralInfo = New CLS_DocumentoGeneralBAL().GetEntityObject(req.Id)
         Assert.Equal({"PS", "0"}, {after.Estatus, CStr(after.DoctoRC)})
@@ -352,17 +361,24 @@ Public Class ComprasTests
     End Sub
 
     ''' <summary>
-    ''' Job 12: registering the reports recreates their procedures and rewrites a report marked for
-    ''' it (SQL, folio question with its help, design attached); the procedures give the document and
-    ''' the purchase orders of a period (final date first).
+    ''' Job 12: the installation registers the reports that the menu's report options open;
+    ''' registering them again recreates their procedures and rewrites each report (SQL, folio
+    ''' question with its help, design attached) but one marked to be kept; the procedures give the
+    ''' document and the purchase orders of a period (final date first).
     ''' </summary>
     <Fact>
     Public Sub ReportsAreRegisteredAndTheirProceduresRun()
         Dim rptBal As New CLS_ReportBAL
-        If rptBal.GetReport(CLS_BasicReportDAL.rptFormatoOC) Is Nothing Then
-            rptBal.Save(New CLS_ReportInfo With {.Name = CLS_BasicReportDAL.rptFormatoOC, .ActualizarPorChk = True}, Nothing)
-        End If
+        Dim ids As Integer() = {CLS_BasicReportDAL.rptReqEspeciales, CLS_BasicReportDAL.rptFormatoRC, CLS_BasicReportDAL.rptFormatoOC, CLS_BasicReportDAL.rptOCXFecha}.Select(Function(n) rptBal.GetId(n)).ToArray()
+        Assert.DoesNotContain(0, ids)
+        Assert.Equal(ids, DataAccess.SqlHelper.ExecuteDatatable("SELECT TargetId FROM dbMenu WHERE Kind = 'REPORTE' AND ProgramCode = 'ComprasNET' ORDER BY Id",
+                                                                [GLOBAL].CONFIG.EstuderConnectionString).Select().Select(Function(r) CInt(r("TargetId"))).ToArray())
+        Dim kept As CLS_ReportInfo = rptBal.GetReport(CLS_BasicReportDAL.rptConfigGeneral)
+        kept.SQLStatement = "EXEC SP_COM_ConfigGeneral -- propio"
+        kept.ActualizarPorChk = False
+        rptBal.Save(kept, Nothing)
         Call New CLS_BasicReportBAL().CreateBasicReports()
+        Assert.Equal(kept.SQLStatement, rptBal.GetReport(CLS_BasicReportDAL.rptConfigGeneral).SQLStatement)
         Dim report As CLS_ReportInfo = rptBal.GetReport(CLS_BasicReportDAL.rptFormatoOC)
         Assert.Equal("EXEC SP_COM_DocumentoGeneralID @NUM_DOC", report.SQLStatement)
         Assert.Equal(New CLS_DocumentoGeneralBAL().GetHelp_DocumentoGeneralRep("2"), Assert.Single(rptBal.GetReportVariables(report.Id)).HelpId)
@@ -391,6 +407,73 @@ Public Class ComprasTests
         Assert.True(dal.ExecuteCierreDiaCOM())
         Assert.Equal(New Date(2024, 3, 6), New CLS_ConfigGeneralBAL().GetEntityObject("num_doc = 1").fhaSistema.Date)
         Assert.True(New CLS_DocumentoGeneralBAL().GetEntityObject(oc.Id).Definitiva)
+    End Sub
+
+    ''' <summary>
+    ''' Runs the job on the subset viewer opened on the subset of that code, as the module's menu option opens it.
+    ''' </summary>
+    Private Shared Function Visor(Of T)(ByVal code As String, ByVal job As Func(Of xEBC560012_old, T)) As T
+        Using viewer As New xEBC560012_old(New CLS_SubSet().GetSubSetConfiguration(code).Id) With {.AllowEditLayout = False}
+            viewer.Show()
+            Application.DoEvents()
+            Return job(viewer)
+        End Using
+    End Function
+
+    Private Shared Function Numeros(ByVal viewer As xEBC560012_old) As Integer()
+        Dim view As GridView = Member(Of GridView)(viewer, "SubSetGridView")
+        Return Enumerable.Range(0, view.RowCount).Select(Function(h) CInt(view.GetRowCellValue(h, "NUM_DOC"))).ToArray()
+    End Function
+
+    ''' <summary>
+    ''' Adds through the viewer's Agregar; the book editor it opens is handed to fill (and closed), each
+    ''' message box closed. Gives the message boxes' texts.
+    ''' </summary>
+    Private Shared Function Agregar(ByVal viewer As xEBC560012_old, ByVal fill As Action(Of Form)) As List(Of String)
+        Return WithDialogs(Sub() Member(Of BarItem)(viewer, "AddBarButtonItem").PerformClick(),
+                           Sub(dialog)
+                               If TypeOf dialog Is LORVAVEX.MINETRA.WinForms.eBook.xEBC110014 Then fill(dialog)
+                               dialog.Close()
+                           End Sub)
+    End Function
+
+    ''' <summary>
+    ''' Job 14: the subsets made at installation list the documents of their view's type, the open ones
+    ''' (Activos) or those the day close made definitive (Históricos).
+    ''' </summary>
+    <Fact>
+    Public Sub DocumentSubsetsListTheirTypeOpenOrHistoric()
+        Dim dal As New CLS_BasicReportDAL
+        dal.ExecuteAperturaCOM(New Date(2024, 3, 5))
+        Dim cerrada As CLS_DocumentoGeneralInfo = Documento(2, "N")
+        dal.ExecuteCierreDiaCOM()
+        Dim mios As Integer() = {cerrada.Id, Documento(2, "N").Id, Documento(5, "N").Id}
+
+        Assert.Equal({mios(1)}, Visor("SubSet-ORDEN DE COMPRA-ACTIVOS", Function(v) Numeros(v).Intersect(mios).ToArray()))
+        Assert.Equal({cerrada.Id}, Visor("SubSet-ORDEN DE COMPRA-HISTORICOS", Function(v) Numeros(v).Intersect(mios).ToArray()))
+        Assert.Equal({mios(2)}, Visor("SubSet-REQUISICION DE COMPRA-ACTIVOS", Function(v) Numeros(v).Intersect(mios).ToArray()))
+    End Sub
+
+    ''' <summary>
+    ''' Job 15: adding through a subset opens the book editor on the subset's view: a purchase order
+    ''' starts with its document type, the article's currency is hidden and an article without its
+    ''' mandatory fields is not saved.
+    ''' </summary>
+    <Fact>
+    Public Sub AddingThroughASubsetFollowsItsViewsRules()
+        Dim tipo As String = Nothing
+        Visor("SubSet-ORDEN DE COMPRA-ACTIVOS", Function(v) Agregar(v, Sub(editor) tipo = editor.Controls.Find("TipodeDocumento", True).Single().Text))
+        Assert.Equal("2", tipo)
+
+        Dim moneda As Integer = -1
+        Dim texts As List(Of String) = Visor("SubSet-ARTICULOS", Function(v) Agregar(v, Sub(editor)
+                                                                                           moneda = editor.Controls.Find("IdMoneda", True).Length
+                                                                                           editor.Controls.Find("Clave", True).Single().Text = "ART" & Tag
+                                                                                           Member(Of BarItem)(editor, "SaveBarButtonItem").PerformClick()
+                                                                                       End Sub))
+        Assert.Equal(0, moneda)
+        Assert.Matches("^El campo \[.+\] es obligatorio\.$", Assert.Single(texts))
+        Assert.Empty(Sql(String.Format("SELECT NUM_DOC FROM eProduct WHERE Clave = 'ART{0}'", Tag)).Rows)
     End Sub
 
 End Class

@@ -15,9 +15,10 @@ Namespace eBook.EntityObjects
         Public Property SQLStatement As String = ""
         Public Property ReportType As eReportType
         ''' <summary>
-        ''' True when a module's verification may rewrite the stored report.
+        ''' True when a module's verification may rewrite the stored report; a new report is saved
+        ''' (and kept up to date) unless its module says otherwise.
         ''' </summary>
-        Public Property ActualizarPorChk As Boolean
+        Public Property ActualizarPorChk As Boolean = True
     End Class
 
     ''' <summary>

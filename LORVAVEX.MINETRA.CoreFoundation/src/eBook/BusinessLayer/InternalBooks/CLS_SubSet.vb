@@ -10,7 +10,7 @@ Namespace eBook.BusinessLayer.InternalBooks
     ''' </summary>
     Public Class CLS_SubSet
 
-        Friend Shared ReadOnly Book As New CLS_InternalBook("iSubSets", "Subconjuntos", "Code", "Title", "SourceType:NUMERO", "SourceId:NUMERO",
+        Friend Shared ReadOnly Book As New CLS_InternalBook("iSubSets", "Subconjuntos", "Code", "Title", "SourceType:NUMERO", "SourceId:NUMERO", "Filter:MEMO",
             "AllowNew:LOGICO", "AllowEdit:LOGICO", "AllowDelete:LOGICO", "AllowEditOnGrid:LOGICO", "ReadOnly:LOGICO", "MultiSelect:LOGICO",
             "DisplayEmailButton:LOGICO", "DisplayExcelButton:LOGICO", "DisplayPreviewButton:LOGICO", "IdCicloDeFirmas:NUMERO", "EmailTemplate:NUMERO",
             "ProcessName:TEXTO:D", "UpdateAfterExecution:LOGICO:D")

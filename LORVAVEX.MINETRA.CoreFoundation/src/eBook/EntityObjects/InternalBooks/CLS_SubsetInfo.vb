@@ -17,6 +17,11 @@ Namespace eBook.EntityObjects.InternalBooks
         Public Property Title As String = ""
         Public Property SourceType As eSubSetSourceType
         Public Property SourceId As Integer
+        ''' <summary>
+        ''' The rows of its source it lists, as a filter expression of a DataView (RowFilter) on the
+        ''' book's header columns; all of them when empty.
+        ''' </summary>
+        Public Property Filter As String = ""
         Public Property AllowNew As Boolean
         Public Property AllowEdit As Boolean
         Public Property AllowDelete As Boolean
