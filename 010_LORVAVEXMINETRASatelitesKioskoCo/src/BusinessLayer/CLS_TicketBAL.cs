@@ -170,16 +170,15 @@ namespace LORVAVEX.MINETRA.Satelites.KioskoCore.BusinessLayer
                             comm.CommandText = "usp_GOLDENINSERTTICKET";
                             comm.CommandType = CommandType.StoredProcedure;
                             comm.Connection = conn;
-                            // Every ticket is inserted with the same fixed RFC, and the same value
-                            // is written to DtTickets.
-                            comm.Parameters.AddWithValue("@RFC", "AAA010101AAA");
+                            // Each ticket is inserted under the issuer's RFC (its Code), the one
+                            // written to DtTickets too.
+                            comm.Parameters.AddWithValue("@RFC", Emisor.Code);
                             comm.Parameters.AddWithValue("@SERIE", Emisor.Serie);
                             comm.Parameters.AddWithValue("@TICKET", Rowitem["ticket"]);
                             comm.Parameters.AddWithValue("@IMPORTE", Rowitem["importe"]);
                             comm.Parameters.AddWithValue("@METODOPAGO", (Rowitem["tipo"].ToString().Trim() != string.Empty ? Rowitem["tipo"].ToString().Trim() : ""));
-                            // The date stored is the import time. The sheet's "fecha" column only
-                            // has to exist.
-                            comm.Parameters.AddWithValue("@FECHA", DateTime.Now);
+                            // The date stored is the ticket's, the sheet's "fecha" column.
+                            comm.Parameters.AddWithValue("@FECHA", Rowitem["fecha"]);
                             // Optional columns: when nombre or ClaveCliente is absent, an empty
                             // string is sent.
                             comm.Parameters.AddWithValue("@NOMBRE", (columns.Contains("nombre") ? Rowitem["nombre"].ToString().Trim() : String.Empty));
@@ -193,7 +192,7 @@ namespace LORVAVEX.MINETRA.Satelites.KioskoCore.BusinessLayer
 
                             //Solo agregamos a la lista de producios exitosos los clientes que tengan clave diferente de vacío.
                             if (columns.Contains("ClaveCliente") && Rowitem["ClaveCliente"].ToString().Trim() != string.Empty)
-                                DtTickets.Rows.Add("AAA010101AAA", Emisor.Serie, Rowitem["ticket"], Rowitem["ClaveCliente"]);                            
+                                DtTickets.Rows.Add(Emisor.Code, Emisor.Serie, Rowitem["ticket"], Rowitem["ClaveCliente"]);                            
                         }
                     }
                 }

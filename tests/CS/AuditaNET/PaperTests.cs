@@ -142,7 +142,8 @@ namespace LORVAVEX.Tests.AuditaNET
         /// <summary>
         /// The notification of a payment document with an escalation template goes to the supplier,
         /// with the contacts of its level in copy, the amount in words, the invoices paid and the
-        /// rejected ones; it is kept in the outbox and reported as sent.
+        /// rejected ones; it is kept in the outbox and reported as sent, and its rows are no longer
+        /// marked, so sending again mails nothing.
         /// </summary>
         [Fact]
         public void NotificationGoesToTheSupplierWithTheEscalationContactsInCopy()
@@ -177,6 +178,11 @@ namespace LORVAVEX.Tests.AuditaNET
             Assert.Contains("<TD>F9</TD>", mail);
             Assert.Contains("Factura F10", mail);
             Assert.Equal("comprador@example.com;gerente@example.com;", SqlHelper.ExecuteScalar("SELECT DestinatarioCC FROM ePaper_OutBox WHERE DoctoPago39 = '" + docto + "'", GLOBAL.CONFIG.SystemConnectionString));
+
+            Assert.False((bool)Of("F9")["Notificar"] || (bool)Of("F10")["Notificar"]);
+            Click("EnviarbarButtonItem");
+            Assert.Single(Settings.Mails(), m => m.Contains(docto));
+            Assert.Equal(1, Convert.ToInt32(SqlHelper.ExecuteScalar("SELECT COUNT(*) FROM ePaper_OutBox WHERE DoctoPago39 = '" + docto + "'", GLOBAL.CONFIG.SystemConnectionString)));
         }
 
         /// <summary>

@@ -183,8 +183,9 @@ namespace LORVAVEX.Tests.KioskoCore
             Assert.Throws<Exception>(() => bal.SendWelcomeUserTemplate(null, new CLS_EstuderConfigurationInfo()));
         }
         /// <summary>
-        /// Tickets imported from a spreadsheet wait as interface operations: the kiosk finds one by
-        /// its number, writes back its invoice, and only the others stay pending; one is deleted.
+        /// Tickets imported from a spreadsheet wait as interface operations under the issuer's RFC
+        /// and their date: the kiosk finds one by its number, writes back its invoice, and only the
+        /// others stay pending; one is deleted.
         /// </summary>
         [Fact]
         public void ImportedTicketsWaitAsInterfaceOperationsUntilInvoiced()
@@ -192,27 +193,29 @@ namespace LORVAVEX.Tests.KioskoCore
             string conCliente = KioskoModule.Unique("T"), sinCliente = KioskoModule.Unique("T");
             DataTable hoja = new DataTable("Tickets");
             foreach (string column in new[] { "tipo", "ticket", "importe", "fecha", "nombre", "ClaveCliente" })
-                hoja.Columns.Add(column);
-            hoja.Rows.Add("01", conCliente, "116.5", "2024-01-02", "Ana", "C1");
-            hoja.Rows.Add("03", sinCliente, "50", "2024-01-02", "", "");
-            hoja.Rows.Add("", " ", "", "", "", "");
+                hoja.Columns.Add(column, column == "fecha" ? typeof(DateTime) : typeof(string));
+            hoja.Rows.Add("01", conCliente, "116.5", new DateTime(2024, 1, 2), "Ana", "C1");
+            hoja.Rows.Add("03", sinCliente, "50", new DateTime(2024, 1, 3), "", "");
+            hoja.Rows.Add("", " ", "", null, "", "");
             string file = Path.Combine(Path.GetTempPath(), KioskoModule.Unique("tickets") + ".xlsx");
             LORVAVEX.PROCNASA.BusinessLayer.CLS_Excel.Save2ExcelFile(hoja, file);
             CLS_TicketBAL bal = new CLS_TicketBAL();
 
-            Assert.True(bal.ImportTicketsToKiosko(new CLS_EmisorInfo { Code = "AAA010101AAA", Serie = "K" }, file, out DataTable clientes));
+            Assert.True(bal.ImportTicketsToKiosko(new CLS_EmisorInfo { Code = "KIO010101AB1", Serie = "K" }, file, out DataTable clientes));
 
-            Assert.Equal(conCliente, clientes.Rows.Cast<DataRow>().Single()["Ticket"].ToString());
-            var operacion = bal.GetGenericOperationInfo(conCliente, "K", "AAA010101AAA");
+            DataRow cliente = clientes.Rows.Cast<DataRow>().Single();
+            Assert.Equal(new[] { "KIO010101AB1", conCliente }, new[] { cliente["RFC"].ToString(), cliente["Ticket"].ToString() });
+            var operacion = bal.GetGenericOperationInfo(conCliente, "K", "KIO010101AB1");
             Assert.Equal(116.5m, operacion.TotalImporte);
             Assert.Equal("C1", operacion.Receptor.ClaveCliente);
             operacion.UUID = Guid.NewGuid().ToString();
             operacion.Receptor.Rfc = "XAXX010101000";
             Assert.True(bal.UpdateDalvatixInfo(operacion));
             Assert.Equal("XAXX010101000", bal.GetGenericOperationInfo(conCliente).Receptor.Rfc);
-            List<string> pendientes = bal.GetNonProcessedTicketsTable(DateTime.Today, DateTime.Today).Rows.Cast<DataRow>().Select(r => r["NODECONTROL"].ToString()).ToList();
+            List<string> pendientes = bal.GetNonProcessedTicketsTable(new DateTime(2024, 1, 2), new DateTime(2024, 1, 3)).Rows.Cast<DataRow>().Select(r => r["NODECONTROL"].ToString()).ToList();
             Assert.Contains(sinCliente, pendientes);
             Assert.DoesNotContain(conCliente, pendientes);
+            Assert.DoesNotContain(sinCliente, bal.GetNonProcessedTicketsTable(new DateTime(2024, 1, 2), new DateTime(2024, 1, 2)).Rows.Cast<DataRow>().Select(r => r["NODECONTROL"].ToString()));
             Assert.Equal(1, bal.DeleteTicket(bal.GetGenericOperationInfo(sinCliente).Id));
             Assert.Null(bal.GetGenericOperationInfo(sinCliente));
         }

@@ -444,6 +444,8 @@ namespace AuditaNET.Forms.Paper
 
 							gcbOutboxPaper_BAL.Insert(brrOutBoxPaper_Info);
 
+							ActualizarEnvio(dr["DoctodePago39"].ToString());
+
                             // The outcome is logged after the message and outbox record are
                             // written. A partial outcome is logged as null, a full send as true.
                             if (ErrorNivel2 == true)
