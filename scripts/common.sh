@@ -15,7 +15,7 @@ SQL_USER=lorvavex SQL_PASSWORD=lorvavex
 SQL_ENV="$RUN/sqlserver.env"           # the values above and the connection strings, for the settings and the tests
 
 # Licence web service stand-in (stubs/LicenseService, always refuses) and the program's settings for this machine.
-LICENSE_PORT=${LICENSE_PORT:-14331}
+export LICENSE_PORT=${LICENSE_PORT:-14331}    # also read by the tests, which hand in their own licence client
 PROGRAM_DIR="$ROOT/007_LORVAVEXMINETRASatelitesDalvatix/src/bin/Debug"
 
 # The SAT's FTP lists (certificates CSD.txt, approved folios foliosCFD.txt) served from run/ftp by pyftpdlib, and an
@@ -176,7 +176,8 @@ start_cups() {
 }
 
 # The program's settings for this machine: Lorvavex.config.xml (CLS_Config99) and the licence-service address in
-# eFacturas.exe.config (My.Settings), both in the program's folder.
+# eFacturas.exe.config (My.Settings), both in the program's folder; the address also in the configuration of the
+# examples that hand in the program's licence client.
 write_program_settings() {
   local x="<Lorvavex>
   <SystemConnectionString>$SQL_SYSTEM_CONNECTION</SystemConnectionString>
@@ -194,8 +195,9 @@ write_program_settings() {
 </Lorvavex>"
   mkdir -p "$PROGRAM_DIR"
   echo "$x" >"$PROGRAM_DIR/Lorvavex.config.xml"
-  [ -f "$PROGRAM_DIR/eFacturas.exe.config" ] && sed -i \
-    "s#<value>http://[^<]*</value>#<value>http://127.0.0.1:$LICENSE_PORT/Service.asmx</value>#" "$PROGRAM_DIR/eFacturas.exe.config"
+  for f in "$PROGRAM_DIR/eFacturas.exe.config" "$ROOT"/examples/*/bin/Debug/*.exe.config; do
+    [ -f "$f" ] && sed -i "s#<value>http://[^<]*</value>#<value>http://127.0.0.1:$LICENSE_PORT/Service.asmx</value>#" "$f"
+  done
   return 0
 }
 

@@ -40,7 +40,9 @@ namespace LORVAVEX.Tests.AuditaNET
         [Fact]
         public void EspiritExportsStopAtTheLicenceServiceRefusal()
         {
-            CLS_LicenseServiceProxy.ServiceFactory = () => new LORVAVEX.MINETRA.Satelites.Dalvatix.mx.com.minetra.www.Service();
+            // The program's client on this machine's stand-in (a test host reads no program settings).
+            CLS_LicenseServiceProxy.ServiceFactory = () => new LORVAVEX.MINETRA.Satelites.Dalvatix.mx.com.minetra.www.Service {
+                Url = "http://127.0.0.1:" + Environment.GetEnvironmentVariable("LICENSE_PORT") + "/Service.asmx" };
             using (xANC110012 form = new xANC110012())
             {
                 form.CurrentSettings.IdEspirit = 7;

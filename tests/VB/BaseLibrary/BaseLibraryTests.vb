@@ -74,7 +74,9 @@ Public Class BaseLibraryTests
     <Fact>
     Public Sub LicenceCheckIsRefusedByTheLicenceService()
         BookFrameworkTests.ReadSettings()
-        CLS_LicenseServiceProxy.ServiceFactory = Function() New LORVAVEX.MINETRA.Satelites.Dalvatix.mx.com.minetra.www.Service()
+        ' The program's client on this machine's stand-in (a test host reads no program settings).
+        CLS_LicenseServiceProxy.ServiceFactory = Function() New LORVAVEX.MINETRA.Satelites.Dalvatix.mx.com.minetra.www.Service() With {
+            .Url = "http://127.0.0.1:" & Environment.GetEnvironmentVariable("LICENSE_PORT") & "/Service.asmx"}
 
         Assert.False(New CLS_SatelliteBAL().VerifyProductExpiration("eFacturas"))
 
