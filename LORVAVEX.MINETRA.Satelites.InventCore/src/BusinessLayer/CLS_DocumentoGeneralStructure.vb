@@ -14,7 +14,8 @@ Namespace BusinessLayer
             Dim fields As String() = {"TipodeDocumento:NUMERO", "ClaveDepartamen", "NombreDepartame", "Estatus", "Factura", "FechaDocumento:FECHA", "Observaciones2",
                 "TipodeIVA", "RFCCliente", "RSCliente", "TotalSubTotal:NUMERO", "TotalImpuestos:NUMERO", "IEPS:NUMERO", "TotalGeneral:NUMERO", "GranTotal:NUMERO",
                 "Descuento:NUMERO", "Observaciones1", "RetFlete:NUMERO", "RetISR:NUMERO", "RetISRxArren:NUMERO", "RetIVA:NUMERO", "RetIVAxArren:NUMERO",
-                "TipoDescuento", "TotalDescuentos:NUMERO", "Codigo::D", "Descripcion::D", "Cantidad:NUMERO:D", "PrecioUnitario:NUMERO:D", "SubTotal:NUMERO:D", "PorcIVA:NUMERO:D", "ValorIVA:NUMERO:D",
+                "TipoDescuento", "TotalDescuentos:NUMERO",
+                "Codigo::D", "Descripcion::D", "Cantidad:NUMERO:D", "PrecioUnitario:NUMERO:D", "SubTotal:NUMERO:D", "PorcIVA:NUMERO:D", "ValorIVA:NUMERO:D",
                 "PorcIEPS:NUMERO:D", "ValorIEPS:NUMERO:D"}
             For i As Integer = 0 To fields.Length - 1
                 Dim parts As String() = fields(i).Split(":"c)
