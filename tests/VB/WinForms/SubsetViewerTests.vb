@@ -230,21 +230,28 @@ Public Class SubsetViewerTests
     End Sub
 
     ''' <summary>
-    ''' Enviar Correo mails the subset's template to each checked customer, through the mail editor and
-    ''' the client's mail server, and shows the progress; without checked rows it asks for one.
+    ''' The client's mail server (the SMTP sink) and a mail template of that subject for the subset.
+    ''' </summary>
+    Private Function MailTemplate(ByVal subject As String) As Integer
+        ScreenTest.MailServer()
+        Return New CLS_EmailTemplate().Save(New CLS_EmailTemplateInfo With {.Name = subject, .EmailSender = "cobranza@lorvavex.example", .DisplayName = "Cobranza",
+                                                                           .Subject = subject, .Body = "<p>Su estado de cuenta</p>"})
+    End Function
+
+    ''' <summary>
+    ''' Enviar Correo mails the subset's template to each checked customer (whatever row has the focus,
+    ''' here one without an address), through the mail editor and the client's mail server, and shows the
+    ''' progress; without checked rows it asks for one.
     ''' </summary>
     <Fact>
     Public Sub SendMailMailsEachCheckedCustomer()
-        Dim estuder As String = [GLOBAL].CONFIG.EstuderConnectionString
-        SqlHelper.ExecuteNonQuery("DELETE FROM dbClientConfiguration", estuder)
-        SqlHelper.ExecuteNonQuery("INSERT INTO dbClientConfiguration (ClientName, SmtpServer, SmtpPort, SmtpSSL) VALUES ('Pruebas', '127.0.0.1', " & Environment.GetEnvironmentVariable("SMTP_PORT") & ", 0)", estuder)
+        Functions.InsertinBook(Key, New List(Of CLS_FieldValues) From {New CLS_FieldValues("Clave", "sin correo")}, Nothing)
         Dim subject As String = "Estado de cuenta " & Key
-        Dim template As Integer = New CLS_EmailTemplate().Save(New CLS_EmailTemplateInfo With {.Name = Key, .EmailSender = "cobranza@lorvavex.example", .DisplayName = "Cobranza",
-                                                                                                .Subject = subject, .Body = "<p>Su estado de cuenta</p>"})
-        Dim view As GridView = Open(New CLS_SubsetInfo With {.MultiSelect = True, .DisplayEmailButton = True, .EmailTemplate = template})
+        Dim view As GridView = Open(New CLS_SubsetInfo With {.MultiSelect = True, .DisplayEmailButton = True, .EmailTemplate = MailTemplate(subject)})
         Assert.Equal({"Debe seleccionar al menos un registro."}, Click("SendEmailBarButtonItem"))
 
         Check(view, "uno", "tres")
+        Focus(view, "sin correo")
         Click("SendEmailBarButtonItem", Sub(dialog)
                                             If TypeOf dialog Is xFrmMailTemplate Then Member(Of BarItem)(dialog, "SendBarButtonItem").PerformClick()
                                             If TypeOf dialog Is frmProgress Then dialog.DialogResult = DialogResult.OK
@@ -256,6 +263,20 @@ Public Class SubsetViewerTests
         Assert.Contains(mails, Function(m) m.Contains("tres@cliente.example"))
     End Sub
 
+    ''' <summary>
+    ''' On a single-select subset (no check marks) Enviar Correo mails the focused customer and says so.
+    ''' </summary>
+    <Fact>
+    Public Sub SendMailOnASingleSelectSubsetMailsTheFocusedCustomer()
+        Dim subject As String = "Aviso de pago " & Key
+        Dim view As GridView = Open(New CLS_SubsetInfo With {.DisplayEmailButton = True, .EmailTemplate = MailTemplate(subject)})
+        Focus(view, "dos")
+        Dim messages As List(Of String) = Click("SendEmailBarButtonItem", Sub(dialog)
+                                                                             If TypeOf dialog Is xFrmMailTemplate Then Member(Of BarItem)(dialog, "SendBarButtonItem").PerformClick() Else dialog.Close()
+                                                                         End Sub)
+        Assert.Equal({"Correo enviado correctamente."}, messages)
+        Assert.Contains("dos@cliente.example", ScreenTest.Mails(subject).Single())
+    End Sub
 
     ''' <summary>
     ''' A process button of the subset runs its stored procedure with the checked rows' values and

@@ -475,9 +475,10 @@ Namespace eBook.Forms
                 Try
                     bEnableEvents = False
                     Cursor = Cursors.WaitCursor
-                    ' Sending requires at least one checked row, even for single-select subsets.
-                    ' Otherwise only the warning is shown.
-                    If TempGridCheckMarksSelection IsNot Nothing AndAlso TempGridCheckMarksSelection.SelectedCount > 0 Then
+                    ' Sending requires at least one checked row on a multi-select subset (the one
+                    ' with check marks), a focused row on a single-select one. Otherwise only the
+                    ' warning is shown.
+                    If If(TempGridCheckMarksSelection IsNot Nothing, TempGridCheckMarksSelection.SelectedCount > 0, SubSetGridView.IsDataRow(SubSetGridView.FocusedRowHandle)) Then
                         If m_Subset IsNot Nothing Then
                             If m_Subset.DisplayEmailButton Then
                                 ' If there are no e-mail fields or no template, the handler ends

@@ -68,7 +68,21 @@ Partial Class xEBC560012_old
     ''' </summary>
     Friend WithEvents Timer As System.Windows.Forms.Timer
 
-    Dim TempGridCheckMarksSelection As GridCheckMarksSelection
+    Dim m_GridCheckMarksSelection As GridCheckMarksSelection
+
+    ''' <summary>
+    ''' The check marks of a multi-select subset, made once its grid has its columns (and again after
+    ''' each reload); each one is handed on to SubsetWinForms, which reads the checked rows from it.
+    ''' </summary>
+    Private Property TempGridCheckMarksSelection As GridCheckMarksSelection
+        Get
+            Return m_GridCheckMarksSelection
+        End Get
+        Set(value As GridCheckMarksSelection)
+            m_GridCheckMarksSelection = value
+            If SubsetWinForms IsNot Nothing Then SubsetWinForms.TempGridCheckMarksSelection = value
+        End Set
+    End Property
 
 
     ''' <summary>
