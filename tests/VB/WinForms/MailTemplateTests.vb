@@ -40,7 +40,8 @@ Public Class MailTemplateTests
 
     Private Function NewTemplate(ByVal name As String) As Integer
         Return New CLS_EmailTemplate().Save(New CLS_EmailTemplateInfo With {.Name = name, .ProgramSec = "UserCode", .IdSec = Sec, .EmailSender = "ventas@lorvavex.example",
-                                                                          .DisplayName = "Ventas", .Subject = "Asunto " & name, .Body = "<p>Cuerpo</p>"})
+                                                                          .DisplayName = "Ventas", .Subject = "Asunto " & name, .Body = "<p>Cuerpo</p>",
+                                                                          .Destinatarios = New List(Of String) From {"@Correo"}})
     End Function
 
     Private Function Templates() As List(Of CLS_EmailTemplateInfo)
@@ -65,7 +66,7 @@ Public Class MailTemplateTests
 
     ''' <summary>
     ''' Administration: lists its program's templates (not others'), and Crear Nueva saves the one written
-    ''' in the editor under the name given, with its attached file and report.
+    ''' in the editor under the name given, with its recipients, attached file and report.
     ''' </summary>
     <Fact>
     Public Sub AdminListsItsTemplatesAndSavesANewOneWithItsAttachments()
@@ -85,6 +86,7 @@ Public Class MailTemplateTests
                         Assert.Equal("prueba@lorvavex.example", editor.SenderEmailAddress)
                         editor.Subject = "Su pedido"
                         editor.EmailBody = "<p>Gracias por su pedido</p>"
+                        Member(Of DevExpress.XtraEditors.CheckedComboBoxEdit)(editor, "ComboBoxEdit1").Text = "@Correo"
                         Member(Of CTL_MailFilesAttached)(editor, "CtL_MailFilesAttached1").AddFiles(attachment)
                         Member(Of CTL_MailFilesAttached)(editor, "CtL_MailFilesAttached1").AddReport(report)
                         Member(Of BarItem)(editor, "SaveBarButtonItem").PerformClick()
@@ -101,6 +103,7 @@ Public Class MailTemplateTests
 
         Dim saved As CLS_EmailTemplateInfo = Templates().Single(Function(t) t.Name = "Pedido " & Sec)
         Assert.Equal("Su pedido", saved.Subject)
+        Assert.Equal({"@Correo"}, saved.Destinatarios)
         Assert.Equal("Usuario de prueba", saved.DisplayName)
         Dim files As List(Of CLS_FileAttachInfo) = New CLS_FileAttach().FindBy(New CLS_FileAttachInfo With {.ProgramSec = "MailAttach", .IdSec = saved.Id}, True)
         Assert.Equal("Condiciones de venta", Text.Encoding.UTF8.GetString(files.Single().FileData))
@@ -120,8 +123,8 @@ Public Class MailTemplateTests
     End Sub
 
     ''' <summary>
-    ''' Editar opens the focused template in the editor, with its stored attachment written back to a
-    ''' file, and saves what is changed there; Eliminar deletes it after the question.
+    ''' Editar opens the focused template in the editor, with its recipients and its stored attachment
+    ''' written back to a file, and saves what is changed there; Eliminar deletes it after the question.
     ''' </summary>
     <Fact>
     Public Sub AdminEditsAndDeletesTheFocusedTemplate()
@@ -129,11 +132,13 @@ Public Class MailTemplateTests
         Call New CLS_FileAttach().Save(New CLS_FileAttachInfo With {.ProgramSec = "MailAttach", .IdSec = id, .FileName = "lista" & Sec & ".txt", .FileData = Text.Encoding.UTF8.GetBytes("precios"), .AttachDate = Today, .ContentType = "TXT"})
         Using admin As xEBC570011 = OpenAdmin()
             Dim attached As List(Of String) = Nothing
+            Dim recipients As String = Nothing
             Dim messages As List(Of String) = WithDialogs(Sub() Member(Of BarItem)(admin, "EditBarButtonItem").PerformClick(),
                 Sub(dialog)
                     If TypeOf dialog Is xFrmMailTemplate Then
                         Dim editor As xFrmMailTemplate = CType(dialog, xFrmMailTemplate)
                         attached = Member(Of CTL_MailFilesAttached)(editor, "CtL_MailFilesAttached1").FilesPath
+                        recipients = Member(Of DevExpress.XtraEditors.CheckedComboBoxEdit)(editor, "ComboBoxEdit1").Text
                         editor.Subject = "Asunto cambiado"
                         Member(Of BarItem)(editor, "SaveBarButtonItem").PerformClick()
                     Else
@@ -142,7 +147,9 @@ Public Class MailTemplateTests
                 End Sub)
             Assert.Equal({"Plantilla de correo grabada correctamente."}, messages)
             Assert.Equal("precios", File.ReadAllText(attached.Single()))
+            Assert.Equal("@Correo", recipients)
             Assert.Equal("Asunto cambiado", Templates().Single(Function(t) t.Id = id).Subject)
+            Assert.Equal({"@Correo"}, Templates().Single(Function(t) t.Id = id).Destinatarios)
 
             WithDialogs(Sub() Member(Of BarItem)(admin, "DeleteBarButtonItem").PerformClick(), Sub(dialog) dialog.DialogResult = DialogResult.Yes)
             Assert.Empty(Templates())

@@ -1,3 +1,4 @@
+Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.DataAccessObjects.InternalBooks
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.InternalBooks
 Imports LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects
@@ -5,13 +6,13 @@ Imports LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects
 Namespace eBook.BusinessLayer.InternalBooks
 
     ''' <summary>
-    ''' The e-mail templates (internal book iEmailTemplates) and their sending.
+    ''' The e-mail templates (internal book iEmailTemplates; its lines are the recipients) and their sending.
     ''' </summary>
     Public Class CLS_EmailTemplate
 
         Friend Const TemplatesBook As String = "iEmailTemplates"
         Private ReadOnly m_Book As New CLS_InternalBook(TemplatesBook, "Plantillas de correo", "Name", "DisplayName", "EmailSender", "Subject:MEMO", "Body:MEMO",
-                                                        "ProgramSec", "IdSec:NUMERO", "SendViaMinetraWebService:LOGICO")
+                                                        "ProgramSec", "IdSec:NUMERO", "SendViaMinetraWebService:LOGICO", "Destinatario:TEXTO:D")
 
         ''' <summary>
         ''' The reports attached to each template (ReportId, MailTemplateId), which the mail screens read
@@ -38,7 +39,7 @@ Namespace eBook.BusinessLayer.InternalBooks
         ''' The template of that name, Nothing when there is none.
         ''' </summary>
         Public Function GetEmailTemplate(ByVal Name As String) As CLS_EmailTemplateInfo
-            Return m_Book.Find(Of CLS_EmailTemplateInfo)("Name = @Name", "@Name", Name).FirstOrDefault()
+            Return WithRecipients(m_Book.Find(Of CLS_EmailTemplateInfo)("Name = @Name", "@Name", Name)).FirstOrDefault()
         End Function
 
         ''' <summary>
@@ -46,8 +47,18 @@ Namespace eBook.BusinessLayer.InternalBooks
         ''' </summary>
         Public Function FindBy(ByVal Criteria As CLS_EmailTemplateInfo) As List(Of CLS_EmailTemplateInfo)
             ReportsBook.Book()
-            Return m_Book.Find(Of CLS_EmailTemplateInfo)("(@ProgramSec = '' OR ProgramSec = @ProgramSec) AND (@IdSec = 0 OR IdSec = @IdSec)",
-                                                         "@ProgramSec", If(Criteria.ProgramSec, ""), "@IdSec", Criteria.IdSec)
+            Return WithRecipients(m_Book.Find(Of CLS_EmailTemplateInfo)("(@ProgramSec = '' OR ProgramSec = @ProgramSec) AND (@IdSec = 0 OR IdSec = @IdSec)",
+                                                                        "@ProgramSec", If(Criteria.ProgramSec, ""), "@IdSec", Criteria.IdSec))
+        End Function
+
+        ''' <summary>
+        ''' The templates with their recipients (Destinatarios), read from their lines.
+        ''' </summary>
+        Private Function WithRecipients(ByVal Templates As List(Of CLS_EmailTemplateInfo)) As List(Of CLS_EmailTemplateInfo)
+            For Each template As CLS_EmailTemplateInfo In Templates
+                template.Destinatarios = (From r As DataRow In m_Book.Lines(template.Id).Rows Select CStr(r("Destinatario"))).ToList()
+            Next
+            Return Templates
         End Function
 
         ''' <summary>
@@ -58,7 +69,8 @@ Namespace eBook.BusinessLayer.InternalBooks
                 m_Book.Delete(-Info.Id)
                 Return 0
             End If
-            Info.Id = m_Book.Save(Info, Info.Id)
+            Info.Id = m_Book.Save(Info, Info.Id, If(Info.Destinatarios, New List(Of String)).Select(
+                Function(d) New List(Of CLS_FieldValues) From {New CLS_FieldValues("Destinatario", d)}).ToList())
             Return Info.Id
         End Function
 
