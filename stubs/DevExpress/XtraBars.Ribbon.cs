@@ -30,11 +30,14 @@ namespace DevExpress.XtraBars.Ribbon
     public class RibbonPageGroup : Component, IBarLinksOwner
     {
         bool visible = true;
+        string text = "";
 
         public RibbonPageGroup() { ItemLinks = new BarItemLinkCollection(this); }
 
         public string Name { get; set; } = "";
-        public string Text { get; set; } = "";
+        /// <summary>The caption; left empty, the group's own (DefaultText) is shown.</summary>
+        public string Text { get => text.Length > 0 ? text : DefaultText; set => text = value ?? ""; }
+        protected virtual string DefaultText => "";
         public BarItemLinkCollection ItemLinks { get; }
         public bool Visible { get => visible; set { visible = value; if (Strip != null) Strip.Visible = value; } }
         internal RibbonPage Page;

@@ -2,15 +2,19 @@
 // project's callers only. The storage keeps its appointments: they are read from Appointments.DataSource through the
 // mappings, new ones are added to the storage (and to its DataTable) with the inserting/inserted events, changes
 // (BeginUpdate/EndUpdate) and deletions raise the changing/changed and deleting events and reach the DataTable, and the
-// control lists them. Its list has no time cells: a double click edits an appointment, dragging one onto a day of a
-// DateNavigator (or DropAppointment) moves it there, and the ribbon items New, Open and Delete of a SchedulerBarController
-// work on the list's selection. Views, time rulers and the other scheduler ribbon items are accepted and do nothing.
+// control lists those of the days its view shows from Start (a day, a work week, a week, a month), under a line that
+// names those days, ordered by date or by resource as it is grouped. Its list has no time cells: a double click edits an
+// appointment, dragging one onto a day of a DateNavigator (or DropAppointment) moves it there, a day chosen on the
+// DateNavigator becomes Start. The ribbon items of a SchedulerBarController carry their captions; New, Open and Delete
+// work on the list's selection, the view, group, navigation (back, forward, today) and zoom items set ActiveViewType,
+// GroupType, Start and the day views' TimeScale. Time rulers and the other ribbon items are accepted and do nothing.
 using System;
 using System.Collections;
 using System.Collections.Generic;
 using System.ComponentModel;
 using System.Data;
 using System.Drawing;
+using System.Globalization;
 using System.Linq;
 using System.Windows.Forms;
 using DevExpress.XtraBars;
@@ -429,13 +433,20 @@ namespace DevExpress.XtraScheduler
     /// <summary>Lists the storage's appointments; a double click raises EditAppointmentFormShowing.</summary>
     public class SchedulerControl : Control, ISupportInitialize
     {
-        readonly ListBox list = new ListBox { Dock = DockStyle.Fill, IntegralHeight = false };
+        static readonly int[] Scales = { 5, 6, 10, 15, 20, 30, 60 };
+        readonly ListBox list = new ListBox { Dock = DockStyle.Fill, IntegralHeight = false, FormattingEnabled = true };
+        readonly Label header = new Label { Dock = DockStyle.Top, Height = 20, TextAlign = ContentAlignment.MiddleLeft };
         SchedulerStorage storage;
+        DateTime start = DateTime.Today;
+        SchedulerGroupType groupType;
+        SchedulerViewType activeViewType;
 
         public SchedulerControl()
         {
             Views = new SchedulerViewRepository(this);
             Controls.Add(list);
+            Controls.Add(header);
+            list.Format += (s, e) => { if (GroupType != SchedulerGroupType.None && e.ListItem is Appointment a) e.Value = ResourceCaption(a) + ":  " + a; };
             list.DoubleClick += (s, e) => { if (list.SelectedItem is Appointment a) ShowEditAppointmentForm(a); };
             list.MouseMove += (s, e) => { if (e.Button == MouseButtons.Left && list.SelectedItem is Appointment a) list.DoDragDrop(a, DragDropEffects.Move); };
         }
@@ -453,9 +464,9 @@ namespace DevExpress.XtraScheduler
                 if (storage != null) storage.ListChanged += OnListChanged;
             }
         }
-        public DateTime Start { get; set; } = DateTime.Today;
-        public SchedulerGroupType GroupType { get; set; }
-        public SchedulerViewType ActiveViewType { get; set; }
+        public DateTime Start { get => start; set { start = value; ListAppointments(); } }
+        public SchedulerGroupType GroupType { get => groupType; set { groupType = value; ListAppointments(); } }
+        public SchedulerViewType ActiveViewType { get => activeViewType; set { activeViewType = value; ListAppointments(); } }
         public SchedulerViewRepository Views { get; }
         public SchedulerViewBase ActiveView => Views.DayView;
         public object MenuManager { get; set; }
@@ -492,13 +503,69 @@ namespace DevExpress.XtraScheduler
 
         internal void Select(Appointment appointment) => list.SelectedItem = appointment;
 
+        /// <summary>The days the active view shows: Start's day, its work week (Monday to Friday), its week, its month,
+        /// or a week from it (timeline).</summary>
+        internal void GetVisibleDays(out DateTime from, out DateTime to)
+        {
+            var day = Start.Date;
+            switch (ActiveViewType)
+            {
+                case SchedulerViewType.WorkWeek:
+                case SchedulerViewType.Week:
+                case SchedulerViewType.FullWeek:
+                    var first = ActiveViewType == SchedulerViewType.WorkWeek ? DayOfWeek.Monday : CultureInfo.CurrentCulture.DateTimeFormat.FirstDayOfWeek;
+                    from = day.AddDays(-(((int)day.DayOfWeek - (int)first + 7) % 7));
+                    to = from.AddDays(ActiveViewType == SchedulerViewType.WorkWeek ? 5 : 7);
+                    break;
+                case SchedulerViewType.Month:
+                    from = day.AddDays(1 - day.Day);
+                    to = from.AddMonths(1);
+                    break;
+                default:
+                    from = day;
+                    to = day.AddDays(ActiveViewType == SchedulerViewType.Timeline ? 7 : 1);
+                    break;
+            }
+        }
+
+        /// <summary>Moves Start back (-1) or forward (1) by the active view's span: a day, a week or a month.</summary>
+        internal void Navigate(int direction)
+        {
+            GetVisibleDays(out var from, out var to);
+            Start = ActiveViewType == SchedulerViewType.Month ? Start.AddMonths(direction) : Start.AddDays(direction * (to - from).Days);
+        }
+
+        /// <summary>The day view shown (day or work week), else null.</summary>
+        DayView ActiveDayView => ActiveViewType == SchedulerViewType.Day ? Views.DayView : ActiveViewType == SchedulerViewType.WorkWeek ? Views.WorkWeekView : null;
+
+        /// <summary>Zooms the day view in (-1: the next finer time scale) or out (1: the next coarser one).</summary>
+        internal void Zoom(int direction)
+        {
+            var view = ActiveDayView;
+            if (view == null) return;
+            int i = Array.FindIndex(Scales, m => m >= view.TimeScale.TotalMinutes);
+            i = Math.Max(0, Math.Min(Scales.Length - 1, (i < 0 ? Scales.Length - 1 : i) + direction));
+            view.TimeScale = TimeSpan.FromMinutes(Scales[i]);
+            ListAppointments();
+        }
+
+        string ResourceCaption(Appointment a) => Storage.Resources.GetResourceById(a.ResourceId).Caption;
+
         void OnListChanged(object sender, EventArgs e) => ListAppointments();
 
         void ListAppointments()
         {
+            GetVisibleDays(out var from, out var to);
+            header.Text = to == from.AddDays(1) ? from.ToString("D") : from.ToString("d") + " - " + to.AddDays(-1).ToString("d");
+            if (ActiveDayView != null) header.Text += $"  ({ActiveDayView.TimeScale.TotalMinutes} min)";
+            if (Storage == null) return;
             var selected = list.SelectedItem;
             list.Items.Clear();
-            foreach (Appointment a in Storage.Appointments) list.Items.Add(a);
+            var shown = Storage.Appointments.Items.Where(a => a.Start < to && (a.End > from || a.Start >= from));
+            shown = GroupType == SchedulerGroupType.Resource ? shown.OrderBy(ResourceCaption).ThenBy(a => a.Start)
+                : GroupType == SchedulerGroupType.Date ? shown.OrderBy(a => a.Start.Date).ThenBy(ResourceCaption).ThenBy(a => a.Start)
+                : shown.OrderBy(a => a.Start);
+            foreach (var a in shown) list.Items.Add(a);
             if (selected != null && list.Items.Contains(selected)) list.SelectedItem = selected;
         }
 
@@ -512,6 +579,7 @@ namespace DevExpress.XtraScheduler
         public DateNavigator()
         {
             AllowDrop = true;
+            DateSelected += (s, e) => { if (SchedulerControl != null) SchedulerControl.Start = e.Start; };
             DragEnter += (s, e) => e.Effect = e.Data.GetDataPresent(typeof(Appointment)) ? DragDropEffects.Move : DragDropEffects.None;
             DragDrop += (s, e) =>
             {
@@ -549,9 +617,28 @@ namespace DevExpress.XtraScheduler.UI
     }
 
     /// <summary>Joins its items to the control: New adds an appointment through the edit form, Open edits the selected one,
-    /// Delete deletes it.</summary>
+    /// Delete deletes it; the view, group, navigation and zoom items set the control's view, grouping, start and time
+    /// scale (the Gantt item only while the Gantt view is enabled).</summary>
     public class SchedulerBarController : Component, ISupportInitialize
     {
+        static readonly Dictionary<Type, Action<SchedulerControl>> Commands = new Dictionary<Type, Action<SchedulerControl>>
+        {
+            [typeof(SwitchToDayViewItem)] = c => c.ActiveViewType = SchedulerViewType.Day,
+            [typeof(SwitchToWorkWeekViewItem)] = c => c.ActiveViewType = SchedulerViewType.WorkWeek,
+            [typeof(SwitchToWeekViewItem)] = c => c.ActiveViewType = SchedulerViewType.Week,
+            [typeof(SwitchToMonthViewItem)] = c => c.ActiveViewType = SchedulerViewType.Month,
+            [typeof(SwitchToTimelineViewItem)] = c => c.ActiveViewType = SchedulerViewType.Timeline,
+            [typeof(SwitchToGanttViewItem)] = c => c.ActiveViewType = SchedulerViewType.Gantt,
+            [typeof(GroupByNoneItem)] = c => c.GroupType = SchedulerGroupType.None,
+            [typeof(GroupByDateItem)] = c => c.GroupType = SchedulerGroupType.Date,
+            [typeof(GroupByResourceItem)] = c => c.GroupType = SchedulerGroupType.Resource,
+            [typeof(GotoTodayItem)] = c => c.Start = DateTime.Today,
+            [typeof(NavigateViewBackwardItem)] = c => c.Navigate(-1),
+            [typeof(NavigateViewForwardItem)] = c => c.Navigate(1),
+            [typeof(ViewZoomInItem)] = c => c.Zoom(-1),
+            [typeof(ViewZoomOutItem)] = c => c.Zoom(1),
+        };
+
         SchedulerControl control;
         public List<BarItem> BarItems { get; } = new List<BarItem>();
 
@@ -561,14 +648,19 @@ namespace DevExpress.XtraScheduler.UI
             set
             {
                 control = value;
-                foreach (var item in BarItems) item.ItemClick += OnItemClick;
+                foreach (var item in BarItems)
+                {
+                    item.ItemClick += OnItemClick;
+                    if (item is SwitchToGanttViewItem) item.Enabled = control.Views.GanttView.Enabled;
+                }
             }
         }
 
         void OnItemClick(object sender, ItemClickEventArgs e)
         {
             var selected = control?.SelectedAppointments.FirstOrDefault();
-            if (e.Item is NewAppointmentItem && control?.Storage != null)
+            if (control != null && Commands.TryGetValue(e.Item.GetType(), out var command)) command(control);
+            else if (e.Item is NewAppointmentItem && control?.Storage != null)
             {
                 var a = control.Storage.CreateAppointment(AppointmentType.Normal);
                 a.Start = control.Start.Date.AddHours(9);
@@ -588,58 +680,61 @@ namespace DevExpress.XtraScheduler.UI
         public bool ShowEmptyItem { get; set; }
     }
 
-    public class NewAppointmentItem : BarButtonItem { }
-    public class NewRecurringAppointmentItem : BarButtonItem { }
-    public class NavigateViewBackwardItem : BarButtonItem { }
-    public class NavigateViewForwardItem : BarButtonItem { }
-    public class GotoTodayItem : BarButtonItem { }
-    public class ViewZoomInItem : BarButtonItem { }
-    public class ViewZoomOutItem : BarButtonItem { }
-    public class SwitchToDayViewItem : BarButtonItem { }
-    public class SwitchToWorkWeekViewItem : BarButtonItem { }
-    public class SwitchToWeekViewItem : BarButtonItem { }
-    public class SwitchToMonthViewItem : BarButtonItem { }
-    public class SwitchToTimelineViewItem : BarButtonItem { }
-    public class SwitchToGanttViewItem : BarButtonItem { }
-    public class GroupByNoneItem : BarButtonItem { }
-    public class GroupByDateItem : BarButtonItem { }
-    public class GroupByResourceItem : BarButtonItem { }
-    public class SwitchTimeScalesItem : BarSubItem { }
+    // The items and pages with the captions they show.
+    public class NewAppointmentItem : BarButtonItem { public NewAppointmentItem() { Caption = "Nueva cita"; } }
+    public class NewRecurringAppointmentItem : BarButtonItem { public NewRecurringAppointmentItem() { Caption = "Nueva cita periódica"; } }
+    public class NavigateViewBackwardItem : BarButtonItem { public NavigateViewBackwardItem() { Caption = "Atrás"; } }
+    public class NavigateViewForwardItem : BarButtonItem { public NavigateViewForwardItem() { Caption = "Adelante"; } }
+    public class GotoTodayItem : BarButtonItem { public GotoTodayItem() { Caption = "Hoy"; } }
+    public class ViewZoomInItem : BarButtonItem { public ViewZoomInItem() { Caption = "Acercar"; } }
+    public class ViewZoomOutItem : BarButtonItem { public ViewZoomOutItem() { Caption = "Alejar"; } }
+    public class SwitchToDayViewItem : BarButtonItem { public SwitchToDayViewItem() { Caption = "Día"; } }
+    public class SwitchToWorkWeekViewItem : BarButtonItem { public SwitchToWorkWeekViewItem() { Caption = "Semana laboral"; } }
+    public class SwitchToWeekViewItem : BarButtonItem { public SwitchToWeekViewItem() { Caption = "Semana"; } }
+    public class SwitchToMonthViewItem : BarButtonItem { public SwitchToMonthViewItem() { Caption = "Mes"; } }
+    public class SwitchToTimelineViewItem : BarButtonItem { public SwitchToTimelineViewItem() { Caption = "Escala de tiempo"; } }
+    public class SwitchToGanttViewItem : BarButtonItem { public SwitchToGanttViewItem() { Caption = "Gantt"; } }
+    public class GroupByNoneItem : BarButtonItem { public GroupByNoneItem() { Caption = "Sin agrupar"; } }
+    public class GroupByDateItem : BarButtonItem { public GroupByDateItem() { Caption = "Por fecha"; } }
+    public class GroupByResourceItem : BarButtonItem { public GroupByResourceItem() { Caption = "Por recurso"; } }
+    public class SwitchTimeScalesItem : BarSubItem { public SwitchTimeScalesItem() { Caption = "Escalas de tiempo"; } }
     public class ChangeScaleWidthItem : BarEditItem
     {
+        public ChangeScaleWidthItem() { Caption = "Ancho de escala"; }
         public bool UseCommandCaption { get; set; }
     }
-    public class SwitchTimeScalesCaptionItem : BarSubItem { }
-    public class SwitchCompressWeekendItem : BarButtonItem { }
-    public class SwitchShowWorkTimeOnlyItem : BarButtonItem { }
-    public class SwitchCellsAutoHeightItem : BarButtonItem { }
-    public class ChangeSnapToCellsUIItem : BarButtonItem { }
-    public class EditAppointmentQueryItem : BarSubItem { }
-    public class EditOccurrenceUICommandItem : BarButtonItem { }
-    public class EditSeriesUICommandItem : BarButtonItem { }
-    public class DeleteAppointmentsItem : BarSubItem { }
-    public class DeleteOccurrenceItem : BarButtonItem { }
-    public class DeleteSeriesItem : BarButtonItem { }
-    public class SplitAppointmentItem : BarButtonItem { }
-    public class ChangeAppointmentStatusItem : BarSubItem { }
-    public class ChangeAppointmentLabelItem : BarSubItem { }
-    public class ToggleRecurrenceItem : BarButtonItem { }
-    public class ChangeAppointmentReminderItem : BarEditItem { }
+    public class SwitchTimeScalesCaptionItem : BarSubItem { public SwitchTimeScalesCaptionItem() { Caption = "Títulos de escala"; } }
+    public class SwitchCompressWeekendItem : BarButtonItem { public SwitchCompressWeekendItem() { Caption = "Comprimir fin de semana"; } }
+    public class SwitchShowWorkTimeOnlyItem : BarButtonItem { public SwitchShowWorkTimeOnlyItem() { Caption = "Horario laboral"; } }
+    public class SwitchCellsAutoHeightItem : BarButtonItem { public SwitchCellsAutoHeightItem() { Caption = "Alto automático"; } }
+    public class ChangeSnapToCellsUIItem : BarButtonItem { public ChangeSnapToCellsUIItem() { Caption = "Ajustar a celdas"; } }
+    public class EditAppointmentQueryItem : BarSubItem { public EditAppointmentQueryItem() { Caption = "Abrir"; } }
+    public class EditOccurrenceUICommandItem : BarButtonItem { public EditOccurrenceUICommandItem() { Caption = "Abrir esta repetición"; } }
+    public class EditSeriesUICommandItem : BarButtonItem { public EditSeriesUICommandItem() { Caption = "Abrir la serie"; } }
+    public class DeleteAppointmentsItem : BarSubItem { public DeleteAppointmentsItem() { Caption = "Eliminar"; } }
+    public class DeleteOccurrenceItem : BarButtonItem { public DeleteOccurrenceItem() { Caption = "Eliminar esta repetición"; } }
+    public class DeleteSeriesItem : BarButtonItem { public DeleteSeriesItem() { Caption = "Eliminar la serie"; } }
+    public class SplitAppointmentItem : BarButtonItem { public SplitAppointmentItem() { Caption = "Dividir"; } }
+    public class ChangeAppointmentStatusItem : BarSubItem { public ChangeAppointmentStatusItem() { Caption = "Estado"; } }
+    public class ChangeAppointmentLabelItem : BarSubItem { public ChangeAppointmentLabelItem() { Caption = "Etiqueta"; } }
+    public class ToggleRecurrenceItem : BarButtonItem { public ToggleRecurrenceItem() { Caption = "Periodicidad"; } }
+    public class ChangeAppointmentReminderItem : BarEditItem { public ChangeAppointmentReminderItem() { Caption = "Recordatorio"; } }
 
     public class CalendarToolsRibbonPageCategory : RibbonPageCategory
     {
+        public CalendarToolsRibbonPageCategory() { Text = "Herramientas de calendario"; }
         public SchedulerControl Control { get; set; }
     }
 
-    public class AppointmentRibbonPage : RibbonPage { }
-    public class HomeRibbonPage : RibbonPage { }
-    public class ViewRibbonPage : RibbonPage { }
-    public class ActionsRibbonPageGroup : RibbonPageGroup { }
-    public class OptionsRibbonPageGroup : RibbonPageGroup { }
-    public class AppointmentRibbonPageGroup : RibbonPageGroup { }
-    public class NavigatorRibbonPageGroup : RibbonPageGroup { }
-    public class ActiveViewRibbonPageGroup : RibbonPageGroup { }
-    public class GroupByRibbonPageGroup : RibbonPageGroup { }
-    public class TimeScaleRibbonPageGroup : RibbonPageGroup { }
-    public class LayoutRibbonPageGroup : RibbonPageGroup { }
+    public class AppointmentRibbonPage : RibbonPage { public AppointmentRibbonPage() { Text = "Cita"; } }
+    public class HomeRibbonPage : RibbonPage { public HomeRibbonPage() { Text = "Inicio"; } }
+    public class ViewRibbonPage : RibbonPage { public ViewRibbonPage() { Text = "Vista"; } }
+    public class ActionsRibbonPageGroup : RibbonPageGroup { protected override string DefaultText => "Acciones"; }
+    public class OptionsRibbonPageGroup : RibbonPageGroup { protected override string DefaultText => "Opciones"; }
+    public class AppointmentRibbonPageGroup : RibbonPageGroup { protected override string DefaultText => "Cita"; }
+    public class NavigatorRibbonPageGroup : RibbonPageGroup { protected override string DefaultText => "Navegar"; }
+    public class ActiveViewRibbonPageGroup : RibbonPageGroup { protected override string DefaultText => "Vista activa"; }
+    public class GroupByRibbonPageGroup : RibbonPageGroup { protected override string DefaultText => "Agrupar"; }
+    public class TimeScaleRibbonPageGroup : RibbonPageGroup { protected override string DefaultText => "Escala de tiempo"; }
+    public class LayoutRibbonPageGroup : RibbonPageGroup { protected override string DefaultText => "Diseño"; }
 }

@@ -102,6 +102,35 @@ Public Class AgendaTests
     End Sub
 
     ''' <summary>
+    ''' The agenda's own ribbon: its pages and buttons carry their captions; the view, group and navigation
+    ''' buttons set the scheduler's view, grouping and start date, Acercar the day view's time scale, and the
+    ''' Gantt view, which the agenda disables, is not chosen.
+    ''' </summary>
+    <Fact>
+    Public Sub RibbonSetsTheViewGroupingAndStartDate()
+        Dim scheduler As SchedulerControl = OpenAgenda()
+        Assert.Equal({"Inicio", "Vista"}, Member(Of Ribbon.RibbonControl)(Agenda, "RibbonControl").Pages.Select(Function(p) p.Text).ToArray())
+        Dim click As Func(Of String, BarItem) = Function(name)
+                                                    Dim item As BarItem = Member(Of BarItem)(Agenda, name)
+                                                    item.PerformClick()
+                                                    Return item
+                                                End Function
+        Assert.Equal("Semana", click("SwitchToWeekViewItem1").Caption)
+        Assert.Equal(SchedulerViewType.Week, scheduler.ActiveViewType)
+        click("GroupByResourceItem1")
+        Assert.Equal(SchedulerGroupType.Resource, scheduler.GroupType)
+        click("NavigateViewForwardItem1")
+        Assert.Equal(Today.AddDays(7), scheduler.Start)
+        click("GotoTodayItem1")
+        Assert.Equal(Today, scheduler.Start)
+        click("SwitchToGanttViewItem1")
+        Assert.Equal(SchedulerViewType.Week, scheduler.ActiveViewType)
+        click("SwitchToDayViewItem1")
+        click("ViewZoomInItem1")
+        Assert.Equal(TimeSpan.FromMinutes(20), scheduler.Views.DayView.TimeScale)
+    End Sub
+
+    ''' <summary>
     ''' New activity (ribbon): the activity editor adds it to the storage, and it is stored in the chosen
     ''' agenda's book for the user, with its number kept on the appointment.
     ''' </summary>
