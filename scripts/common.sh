@@ -26,6 +26,9 @@ export SAT_FTP_DIR="$RUN/ftp" SMTP_MAILDIR="$RUN/mail" SMTP_PORT
 SAT_FTP_PATH=agti_servicio_ftp/verifica_comprobante_ftp
 export LORVAVEX_SETTINGS_DIR="$PROGRAM_DIR"    # where CLS_Config99("Lorvavex").Read() finds Lorvavex.config.xml
 
+# Stamping provider (PAC) stand-in (stubs/Pac: checks the seal, stamps and cancels); the program finds it at the setting PacUrl.
+PAC_PORT=${PAC_PORT:-14334}
+
 # pyftpdlib's server, read-only: anonymous (the SAT's lists) and the account xPruebasFTP logs in with.
 FTP_SERVER='import sys
 from pyftpdlib.authorizers import DummyAuthorizer
@@ -88,6 +91,7 @@ start_mariadb() {
 
 STANDIN="$ROOT/stubs/SqlServer/bin/Debug/net10.0/SqlServerStandIn.dll"
 LICENSE_STANDIN="$ROOT/stubs/LicenseService/bin/Debug/net10.0/LicenseServiceStandIn.dll"
+PAC_STANDIN="$ROOT/stubs/Pac/bin/Debug/net10.0/PacStandIn.dll"
 
 # database/<key>/*.sql into fresh databases: key system -> $DB_SYSTEM, estuder -> $DB_ESTUDER, pass -> $DB_PASS,
 # any other folder -> $DB_<KEY> or the folder's own name. Files run in name order, batches split at GO lines.
@@ -119,7 +123,7 @@ take_ports() {
   exec 9>"/tmp/lorvavex-services-$SQL_PORT.lock"
   flock 9
   local port
-  for port in "$SQL_PORT" "$LICENSE_PORT" "$FTP_PORT" "$SMTP_PORT"; do
+  for port in "$SQL_PORT" "$LICENSE_PORT" "$FTP_PORT" "$SMTP_PORT" "$PAC_PORT"; do
     for _ in $(seq 1 900); do
       (exec 3<>"/dev/tcp/127.0.0.1/$port") 2>/dev/null || break
       sleep 1
@@ -149,6 +153,9 @@ start_services() {
   dotnet "$LICENSE_STANDIN" "$LICENSE_PORT" >"$RUN/licenseservice.log" 2>&1 &
   echo $! >"$RUN/licenseservice.pid"
   wait_port "$LICENSE_PORT"
+  dotnet "$PAC_STANDIN" "$PAC_PORT" >"$RUN/pac.log" 2>&1 &
+  echo $! >"$RUN/pac.pid"
+  wait_port "$PAC_PORT"
   mkdir -p "$SAT_FTP_DIR/$SAT_FTP_PATH" "$SAT_FTP_DIR/catalogos" "$SMTP_MAILDIR"/{tmp,new,cur}
   /usr/bin/python3 -c "$FTP_SERVER" "$FTP_PORT" "$SAT_FTP_DIR" >"$RUN/ftp.log" 2>&1 &
   echo $! >"$RUN/ftp.pid"
@@ -191,6 +198,7 @@ write_program_settings() {
   <SatFoliosUrl>ftp://127.0.0.1:$FTP_PORT/$SAT_FTP_PATH/foliosCFD.txt</SatFoliosUrl>
   <SatCatalogosUrl>ftp://127.0.0.1:$FTP_PORT/catalogos/catCFDI.xlsx</SatCatalogosUrl>
   <PruebasFtpUrl>ftp://127.0.0.1:$FTP_PORT/Dalvatix/facturaPDF.xml</PruebasFtpUrl>
+  <PacUrl>http://127.0.0.1:$PAC_PORT/</PacUrl>
 </Lorvavex>"
   mkdir -p "$PROGRAM_DIR"
   echo "$x" >"$PROGRAM_DIR/Lorvavex.config.xml"
@@ -202,10 +210,10 @@ write_program_settings() {
 # Ends what start_services started (by the ids it wrote), waiting for each to go.
 stop_services() {
   local f pid
-  for f in "$RUN/cups.pid" "$RUN/smtp.pid" "$RUN/ftp.pid" "$RUN/licenseservice.pid" "$RUN/sqlserver.pid" "$RUN/mariadb.pid"; do
+  for f in "$RUN/cups.pid" "$RUN/smtp.pid" "$RUN/ftp.pid" "$RUN/pac.pid" "$RUN/licenseservice.pid" "$RUN/sqlserver.pid" "$RUN/mariadb.pid"; do
     [ -f "$f" ] || continue
     pid=$(cat "$f"); rm -f "$f"
-    grep -qa -e cupsd -e mariadbd -e SqlServerStandIn -e LicenseServiceStandIn -e pyftpdlib -e aiosmtpd "/proc/$pid/cmdline" 2>/dev/null || continue
+    grep -qa -e cupsd -e mariadbd -e SqlServerStandIn -e LicenseServiceStandIn -e PacStandIn -e pyftpdlib -e aiosmtpd "/proc/$pid/cmdline" 2>/dev/null || continue
     kill "$pid" 2>/dev/null || continue
     for _ in $(seq 1 100); do kill -0 "$pid" 2>/dev/null || break; sleep 0.2; done
   done
