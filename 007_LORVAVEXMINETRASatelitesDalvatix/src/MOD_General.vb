@@ -2555,7 +2555,7 @@ Module MOD_General
             Exit Sub
         End If
 
-        Dim myForm As New xFEC501010
+        Dim myForm As New xFEC500110
         If Not Parent Is Nothing Then
             myForm.MdiParent = Parent
             myForm.ViewOperation = ViewOperation

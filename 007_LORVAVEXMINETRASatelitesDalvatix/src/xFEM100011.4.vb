@@ -144,16 +144,16 @@ Partial Public Class xFEM100011
 
     Private Sub PendientesEmitirBelsarelBButtonItm_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles PendientesEmitirBelsarelBButtonItm.ItemClick
 
-        Dim dlg As xFEC500011
-        dlg = New xFEC500011()
+        Dim dlg As xFEC500110
+        dlg = New xFEC500110()
         dlg.ShowDialog()
 
     End Sub
 
     Private Sub PendientesEmitirGalbedexBButtonItm_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles PendientesEmitirGalbedexBButtonItm.ItemClick
 
-        Dim dlg As xFEC500210
-        dlg = New xFEC500210()
+        Dim dlg As xFEC500110
+        dlg = New xFEC500110()
         ' Set both views before ShowDialog so the screen already has them when it loads. Whatever
         ' Operation and Series hold at click time is passed on as is, including Nothing.
         dlg.ViewOperation = Operation
@@ -164,15 +164,15 @@ Partial Public Class xFEM100011
 
     Private Sub EstacionamientoGarberexBButtonItm_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles EstacionamientoGarberexBButtonItm.ItemClick
 
-        Dim dlg As xFEC500213
-        dlg = New xFEC500213()
+        Dim dlg As xFEC500110
+        dlg = New xFEC500110()
         dlg.ShowDialog()
 
     End Sub
 
     Private Sub BrisavanRegencyMeridaBButtonItm_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles BrisavanRegencyMeridaBButtonItm.ItemClick
 
-        Dim dlg As New xFEC500510
+        Dim dlg As New xFEC500110
         dlg.ShowDialog()
 
     End Sub

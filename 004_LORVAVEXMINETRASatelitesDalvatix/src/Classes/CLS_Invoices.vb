@@ -5,7 +5,8 @@ Imports LORVAVEX.MINETRA.WinForms.Common
 
 ''' <summary>
 ''' The actions of the vouchers' screens on the vouchers checked in their grids (rows with num_doc
-''' and BookId): preview, XML, mail, cancellation, copy of the pre-invoice, addenda, export.
+''' and BookId): preview, XML, mail, cancellation, resealing, copy of the pre-invoice, addenda, export;
+''' and the issuing of the pre-invoices checked in theirs (rows with NUM_DOC and FolioSerie).
 ''' </summary>
 Public Class CLS_Invoices
 
@@ -71,8 +72,35 @@ Public Class CLS_Invoices
 
 #Region "Changes"
     ''' <summary>
-    ''' Cancels the checked vouchers not yet cancelled: each is recorded as cancelled now (what the
-    ''' SAT's monthly report reads). Asks first unless Silencioso.
+    ''' Issues the checked pre-invoices (CLS_ComprobanteBAL.Emitir: sealed, stamped by the PAC and stored
+    ''' as issued) and tells how many; each one refused stays pending and its reason is shown.
+    ''' </summary>
+    Public Sub Emitir(ByVal Selection As GridCheckMarksSelection, ByVal Progress As XtraProgressControl)
+        If Not HasSelection(Selection) Then Exit Sub
+        If MessageBox.Show(String.Format("¿Desea emitir la(s) [{0}] prefactura(s) seleccionada(s)?", Selection.SelectedCount), "Pregunta",
+                           MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then Exit Sub
+        Dim series As New CLS_SerieBAL
+        Dim issued As Integer = ForEachRow(Selection, Progress, Sub(row)
+                                                                    Dim r As DataRowView = CType(row, DataRowView)
+                                                                    m_Comprobantes.Emitir(series.GetSeriesBySerie(r("FolioSerie").ToString()), CInt(r("NUM_DOC")))
+                                                                End Sub)
+        MessageBox.Show(String.Format("Se emitieron {0} factura(s).", issued), "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
+    End Sub
+
+    ''' <summary>
+    ''' Seals and stamps again the checked vouchers (CLS_ComprobanteBAL.Resellar) and tells how many.
+    ''' </summary>
+    Public Sub Resellar(ByVal Selection As GridCheckMarksSelection, ByVal Progress As XtraProgressControl)
+        If Not HasSelection(Selection) Then Exit Sub
+        If MessageBox.Show(String.Format("¿Desea resellar la(s) [{0}] factura(s) seleccionada(s)?", Selection.SelectedCount), "Pregunta",
+                           MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then Exit Sub
+        Dim resealed As Integer = ForEachComprobante(Selection, Progress, Sub(row, info) m_Comprobantes.Resellar(info))
+        MessageBox.Show(String.Format("Se resellaron {0} factura(s).", resealed), "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
+    End Sub
+
+    ''' <summary>
+    ''' Cancels the checked vouchers not yet cancelled: the PAC cancels each stamped one first, then it
+    ''' is recorded as cancelled now (what the SAT's monthly report reads). Asks first unless Silencioso.
     ''' </summary>
     Public Sub Cancel(ByVal Selection As GridCheckMarksSelection, ByVal Progress As XtraProgressControl, ByVal Silencioso As Boolean)
         If Not HasSelection(Selection) Then Exit Sub
@@ -84,6 +112,8 @@ Public Class CLS_Invoices
 
     Friend Sub CancelComprobante(ByVal Info As CLS_ComprobanteInfo)
         If Info.IsCancelled Then Throw New Exception(String.Format("La factura {0}{1} ya está cancelada.", Info.FolioSeries, Info.FolioNumber))
+        ' "*" marks a payment not stamped.
+        If Info.UUID <> "" AndAlso Info.UUID <> "*" Then Call New CLS_PacBAL().Cancelar(Info.UUID)
         Info.IsCancelled = True
         Info.CancelledOn = Now
         m_Comprobantes.Save(Info)
@@ -189,10 +219,17 @@ Public Class CLS_Invoices
     End Function
 
     ''' <summary>
-    ''' Runs Work on each checked row and its voucher, a step of Progress each; the errors go to
-    ''' ErrorMessage and are shown at the end. Returns on how many it succeeded.
+    ''' Runs Work on each checked row and its voucher (ForEachRow).
     ''' </summary>
     Private Function ForEachComprobante(ByVal Selection As GridCheckMarksSelection, ByVal Progress As XtraProgressControl, ByVal Work As Action(Of Object, CLS_ComprobanteInfo)) As Integer
+        Return ForEachRow(Selection, Progress, Sub(row) Work(row, CLS_Utils.Comprobante(row)))
+    End Function
+
+    ''' <summary>
+    ''' Runs Work on each checked row, a step of Progress each; the errors go to ErrorMessage and are
+    ''' shown at the end. Returns on how many it succeeded.
+    ''' </summary>
+    Private Function ForEachRow(ByVal Selection As GridCheckMarksSelection, ByVal Progress As XtraProgressControl, ByVal Work As Action(Of Object)) As Integer
         If Not HasSelection(Selection) Then Return 0
         Dim rows As List(Of Object) = CLS_Utils.SelectedRows(Selection)
         Dim errors As New List(Of String)
@@ -206,7 +243,7 @@ Public Class CLS_Invoices
         Try
             For Each row As Object In rows
                 Try
-                    Work(row, CLS_Utils.Comprobante(row))
+                    Work(row)
                     done += 1
                 Catch ex As Exception
                     errors.Add(ex.Message)

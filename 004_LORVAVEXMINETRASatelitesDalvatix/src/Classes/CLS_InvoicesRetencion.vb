@@ -1,8 +1,8 @@
 Imports LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer
 
 ''' <summary>
-''' The withholding vouchers (CFDI de retenciones, book eFact_Retenciones), named by their number.
-''' Stamping and cancelling them are the stamping provider's (PAC) work, and no PAC is reachable.
+''' The withholding vouchers (CFDI de retenciones, book eFact_Retenciones), named by their number:
+''' stamped and cancelled through the stamping provider (PAC), viewed and exported.
 ''' </summary>
 Public Class CLS_InvoicesRetencion
 
@@ -16,16 +16,27 @@ Public Class CLS_InvoicesRetencion
         Return String.Format("Retencion{0}", Data.Id)
     End Function
 
+    ''' <summary>
+    ''' Stamps the withholding (CLS_RetencionesBAL.Timbrar) and tells its UUID, or why not.
+    ''' </summary>
     Public Sub Commit(ByVal Id As Integer)
-        NoPac(Retencion(Id), "timbrar")
+        Tell(Function() New CLS_RetencionesBAL().Timbrar(Id), "timbrar", "Se timbró la {0} con el UUID {1}.")
     End Sub
 
+    ''' <summary>
+    ''' Cancels the withholding through the PAC (CLS_RetencionesBAL.Cancelar) and tells it, or why not.
+    ''' </summary>
     Public Sub CancelarRetencion(ByVal Id As String)
-        NoPac(Retencion(Id), "cancelar")
+        Tell(Function() New CLS_RetencionesBAL().Cancelar(CInt(Id)), "cancelar", "Se canceló la {0} (UUID {1}).")
     End Sub
 
-    Private Shared Sub NoPac(ByVal Data As CLS_RetencionesInfo, ByVal Action As String)
-        MessageBox.Show(String.Format("No se puede {0} la {1}: no hay un servicio de timbrado (PAC) disponible.", Action, Title(Data)), "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+    Private Shared Sub Tell(ByVal Work As Func(Of CLS_RetencionesInfo), ByVal Action As String, ByVal Done As String)
+        Try
+            Dim data As CLS_RetencionesInfo = Work()
+            MessageBox.Show(String.Format(Done, Title(data), data.UUID), "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Catch ex As Exception
+            MessageBox.Show(String.Format("No se pudo {0} la retención: {1}", Action, ex.Message), "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+        End Try
     End Sub
 
     Public Sub ViewReport(ByVal Id As Integer)

@@ -53,12 +53,12 @@ Public Class CLS_CertificadoBAL
 #End Region
 
     ''' <summary>
-    ''' The active certificate in use on that date: the latest active one issued by then (its ValidTo
-    ''' may have passed; callers check it). Nothing when there is none.
+    ''' The active certificate in use on that date: the latest active one issued by then (of two issued
+    ''' at once, the one loaded last; its ValidTo may have passed; callers check it). Nothing when there is none.
     ''' </summary>
     Public Function GetCertificadoActivo(ByVal InvoiceDate As Date) As CLS_CertificadoInfo
         Return m_Book.Find(Of CLS_CertificadoInfo)("IsActive = 1 AND (ValidFrom IS NULL OR ValidFrom <= @Date)", "@Date", InvoiceDate).
-            OrderByDescending(Function(c) c.ValidFrom).FirstOrDefault()
+            OrderByDescending(Function(c) c.ValidFrom).ThenByDescending(Function(c) c.Id).FirstOrDefault()
     End Function
 
     ''' <summary>

@@ -157,6 +157,13 @@ Namespace BusinessLayer
             Return Issued("InvoiceDate >= @From AND InvoiceDate < @To", "@From", from, "@To", from.AddMonths(1))
         End Function
 
+        ''' <summary>
+        ''' The issued vouchers not cancelled.
+        ''' </summary>
+        Public Function GetComprobantesVigentesTable() As DataTable
+            Return Issued("IsCancelled = 0 OR IsCancelled IS NULL")
+        End Function
+
         Public Function GetComprobantesCanceladosTable() As DataTable
             Return Issued("IsCancelled = 1")
         End Function

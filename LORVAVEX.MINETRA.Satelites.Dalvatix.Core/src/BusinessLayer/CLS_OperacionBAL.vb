@@ -192,6 +192,34 @@ Public Class CLS_OperacionBAL
         Return info
     End Function
 
+    ''' <summary>
+    ''' The pre-invoices not yet issued of the series (those of each series' operation book that carry its
+    ''' name): NUM_DOC, FolioSerie, FechaFactura, Rfc, RazonSocial, TotalImporte, BookId.
+    ''' </summary>
+    Public Function GetOperacionesPendientes(ByVal Series As IEnumerable(Of CLS_SerieInfo)) As DataTable
+        Dim result As New DataTable
+        For Each serie As CLS_SerieInfo In Series
+            Dim book As CLS_BookInfo = If(serie.BookId > 0, m_Default.BookBal().GetBook(serie.BookId), Nothing)
+            If book Is Nothing Then Continue For
+            result.Merge(CLS_Sql.Table(ConnectionString, String.Format("SELECT NUM_DOC, FolioSerie, FechaFactura, Rfc, RazonSocial, TotalImporte, CVE_BLOQ AS BookId FROM [{0}] " &
+                                                                       "WHERE NUM_DOC > 0 AND FolioSerie = @Serie AND (IsGenerated = 0 OR IsGenerated IS NULL) ORDER BY NUM_DOC", book.HeaderTableName),
+                                       "@Serie", serie.Serie), False, MissingSchemaAction.Add)
+        Next
+        Return result
+    End Function
+
+    ''' <summary>
+    ''' Records in pre-invoice OperationId of book OperationBookId the voucher it became: issued, with
+    ''' its series, folio, date, fiscal folio (UUID) and stamping date.
+    ''' </summary>
+    Public Sub MarcarEmitida(ByVal OperationBookId As Integer, ByVal OperationId As Integer, ByVal Comprobante As CLS_ComprobanteInfo)
+        Dim book As CLS_BookInfo = m_Default.BookBal().GetBook(OperationBookId)
+        CoreFoundation.eBOOK.DataLayer.Functions.UpdateinBook(book.Name, New List(Of CLS_FieldValues) From {New CLS_FieldValues("IsGenerated", True),
+            New CLS_FieldValues("FolioSerie", Comprobante.FolioSeries), New CLS_FieldValues("FolioNumber", Comprobante.FolioNumber),
+            New CLS_FieldValues("InvoiceDate", Comprobante.InvoiceDate), New CLS_FieldValues("UUID", Comprobante.UUID),
+            New CLS_FieldValues("FechaTimbrado", Comprobante.FechaTimbrado)}, Nothing, OperationId, CLS_Sql.Connection(ConnectionString))
+    End Sub
+
     Private Shared Function Text(ByVal Row As DataRow, ByVal Column As String) As String
         If Not Row.Table.Columns.Contains(Column) OrElse IsDBNull(Row(Column)) Then Return ""
         Return Row(Column).ToString()

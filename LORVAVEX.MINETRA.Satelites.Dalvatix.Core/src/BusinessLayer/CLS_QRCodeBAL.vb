@@ -106,6 +106,8 @@ Namespace BusinessLayer
         Public Property MontoTotRet As Decimal
         Public Property UUID As String = ""
         Public Property CFDXML As String = ""
+        Public Property IsCancelled As Boolean
+        Public Property CancelledOn As Date
     End Class
 
     ''' <summary>
@@ -116,12 +118,14 @@ Namespace BusinessLayer
     End Class
 
     ''' <summary>
-    ''' The withholding vouchers (book eFact_Retenciones).
+    ''' The withholding vouchers (book eFact_Retenciones), stamped (Retenciones 1.0) and cancelled through
+    ''' the PAC.
     ''' </summary>
     Public Class CLS_RetencionesBAL
 
+        Private Const Retenciones As String = "http://www.sat.gob.mx/esquemas/retencionpago/1"
         Private ReadOnly m_Book As New CLS_DalvatixBook("eFact_Retenciones", "Retenciones", "RfcEmisor", "RfcReceptor", "FechaExp:FECHA", "MontoTotOperacion:NUMERO",
-                                                        "MontoTotRet:NUMERO", "UUID", "CFDXML:MEMO")
+                                                        "MontoTotRet:NUMERO", "UUID", "CFDXML:MEMO", "IsCancelled:LOGICO", "CancelledOn:FECHA")
 
         ''' <summary>
         ''' The withholding voucher with this id; Nothing when there is none.
@@ -131,6 +135,51 @@ Namespace BusinessLayer
             If data Is Nothing Then Return Nothing
             data.BookId = m_Book.Book().Id
             Return New CLS_RetencionInfo With {.Retenciones = data}
+        End Function
+
+        Private Function Existing(ByVal Id As Integer) As CLS_RetencionesInfo
+            Dim data As CLS_RetencionInfo = GetRetencion(Id)
+            If data Is Nothing Then Throw New Exception(String.Format("No existe la retención {0}.", Id))
+            Return data.Retenciones
+        End Function
+
+        ''' <summary>
+        ''' Stamps the withholding: its voucher (Retenciones 1.0: its issuer and receptor, the month of
+        ''' FechaExp as period, the amounts of the operation and withheld; key 25, other withholdings),
+        ''' sealed with the active certificate and stamped by the PAC, keeps its UUID and XML.
+        ''' </summary>
+        Public Function Timbrar(ByVal Id As Integer) As CLS_RetencionesInfo
+            Dim data As CLS_RetencionesInfo = Existing(Id)
+            Dim certificado As CLS_CertificadoInfo = CLS_SelloDigitalBAL.CertificadoVigente()
+            Dim ns As XNamespace = Retenciones
+            Dim fecha As Date = If(data.FechaExp = Date.MinValue, Now, data.FechaExp)
+            Dim voucher As New XElement(ns + "Retenciones", New XAttribute(XNamespace.Xmlns + "retenciones", ns),
+                New XAttribute("Version", "1.0"), New XAttribute("FolioInt", data.Id), New XAttribute("NumCert", certificado.SerialNumber),
+                New XAttribute("Cert", CLS_SelloDigitalBAL.CertificadoBase64(certificado)), New XAttribute("FechaExp", fecha.ToString("yyyy-MM-ddTHH:mm:ss", Globalization.CultureInfo.InvariantCulture)),
+                New XAttribute("CveRetenc", "25"),
+                New XElement(ns + "Emisor", New XAttribute("RFCEmisor", data.RfcEmisor)),
+                New XElement(ns + "Receptor", New XAttribute("Nacionalidad", "Nacional"), New XElement(ns + "Nacional", New XAttribute("RFCRecep", data.RfcReceptor))),
+                New XElement(ns + "Periodo", New XAttribute("MesIni", fecha.Month), New XAttribute("MesFin", fecha.Month), New XAttribute("Ejerc", fecha.Year)),
+                New XElement(ns + "Totales", New XAttribute("montoTotOperacion", data.MontoTotOperacion), New XAttribute("montoTotRet", data.MontoTotRet)))
+            CLS_SelloDigitalBAL.Sellar(voucher, certificado)
+            data.CFDXML = New CLS_PacBAL().Timbrar(voucher.ToString())
+            data.UUID = New Global.CFDLib.Bussines.FacturaHandler().GetTimbreFiscalDigital(data.CFDXML).UUID
+            m_Book.Save(m_Book.Values(data), data.Id)
+            Return data
+        End Function
+
+        ''' <summary>
+        ''' Cancels the stamped withholding through the PAC, then records it cancelled now.
+        ''' </summary>
+        Public Function Cancelar(ByVal Id As Integer) As CLS_RetencionesInfo
+            Dim data As CLS_RetencionesInfo = Existing(Id)
+            If data.UUID = "" Then Throw New Exception(String.Format("La retención {0} no está timbrada.", Id))
+            If data.IsCancelled Then Throw New Exception(String.Format("La retención {0} ya está cancelada.", Id))
+            Call New CLS_PacBAL().Cancelar(data.UUID)
+            data.IsCancelled = True
+            data.CancelledOn = Now
+            m_Book.Save(m_Book.Values(data), data.Id)
+            Return data
         End Function
 
     End Class

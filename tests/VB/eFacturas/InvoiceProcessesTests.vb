@@ -68,21 +68,13 @@ Public Class InvoiceProcessesTests
     End Function
 
     ''' <summary>
-    ''' An invoice of today whose line (book eFact_S&lt;series&gt;09, document = the invoice's number)
-    ''' takes that quantity of the article at 50.
+    ''' An invoice of today, stored as the CFD import stores an issued one, whose line takes that quantity
+    ''' of the article at 50.
     ''' </summary>
     Private Sub InvoiceOf(ByVal folio As Integer, ByVal article As String, ByVal quantity As Integer)
-        Dim info As CLS_ComprobanteInfo = Voucher(folio, Now)
-        Dim key As String = "eFact_S" & Tag & "09"
-        Dim lines As New CLS_Template With {.Description = key}
-        For Each field As String In {"Codigo", "Descripcion", "Cantidad:NUMERO", "ValorUnitario:NUMERO"}
-            lines.Fields.Add(New CLS_Template_Fields With {.FieldName = field.Split(":"c)(0), .Description = field, .FieldType = If(field.Contains(":"), "NUMERO", "TEXTO"), .Length = 250, .SectionType = "D"c})
-        Next
-        Dim made As Boolean
-        Call New CLS_Book().VerifyBookStruct(New CLS_BookStructure("eFacturas", New CLS_BookInfo With {.Name = key, .Description = key}, key, lines), made)
-        DataAccess.SqlHelper.ExecuteNonQuery(String.Format("UPDATE dbconf_bloq SET fol_act = '{0}' WHERE des_bloq = '{1}'", info.Id, key), [GLOBAL].CONFIG.SystemConnectionString)
-        Functions.InsertinBook(key, New List(Of CLS_FieldValues), New List(Of List(Of CLS_FieldValues)) From {New List(Of CLS_FieldValues) From {
-            New CLS_FieldValues("Codigo", article), New CLS_FieldValues("Descripcion", "Artículo " & Tag), New CLS_FieldValues("Cantidad", quantity), New CLS_FieldValues("ValorUnitario", 50)}})
+        Call New CLS_ComprobanteBAL().ImportCFD(String.Format("<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" Version=""3.3"" Serie=""{0}"" Folio=""{1}"" " &
+            "Fecha=""{2:yyyy-MM-ddTHH:mm:ss}""><cfdi:Receptor Rfc=""XAXX010101000"" Nombre=""Cliente {0}"" /><cfdi:Conceptos><cfdi:Concepto NoIdentificacion=""{3}"" " &
+            "Cantidad=""{4}"" Descripcion=""Artículo {0}"" ValorUnitario=""50"" /></cfdi:Conceptos></cfdi:Comprobante>", Tag, folio, Now, article, quantity), CLS_ComprobanteInfo.eCFDDirection.Emitidas)
     End Sub
 
     ''' <summary>

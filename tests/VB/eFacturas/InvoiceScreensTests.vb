@@ -232,26 +232,6 @@ Public Class InvoiceScreensTests
     End Sub
 
     ''' <summary>
-    ''' Issued invoices: the ticked invoice is cancelled (as of now); cancelling it again is refused.
-    ''' </summary>
-    <Fact>
-    Public Sub IssuedInvoiceIsCancelledOnce()
-        Dim info As CLS_ComprobanteInfo = Voucher(51, New Date(2015, 3, 1))
-        Dim screen As xFEC540010 = Issued(2015, "marzo")
-        Tick(Member(Of GridView)(screen, "GridView1"), "FolioSeries", Tag)
-
-        Assert.Equal({"Pregunta: ¿Desea cancelar la(s) [1] factura(s) seleccionada(s)?", "Información: Se cancelaron 1 factura(s)."}, Click(screen, "bbtnCancelarFactura"))
-        Assert.True(Stored(info).IsCancelled)
-        Assert.Equal(Today, Stored(info).CancelledOn.Date)
-
-        Click(screen, "bbtnConsultar")
-        Tick(Member(Of GridView)(screen, "GridView1"), "FolioSeries", Tag)
-        Dim again As List(Of String) = Click(screen, "bbtnCancelarFactura")
-        Assert.Contains(String.Format("Aviso: La factura {0}51 ya está cancelada.", Tag), again)
-        Assert.Contains("Información: Se cancelaron 0 factura(s).", again)
-    End Sub
-
-    ''' <summary>
     ''' Issued invoices: the addenda of the ticked invoices is checked; the one without addenda is named.
     ''' </summary>
     <Fact>

@@ -1,3 +1,4 @@
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
 Imports LORVAVEX.MINETRA.Satelites.Dalvatix
 Imports LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer
 Imports LORVAVEX.MINETRA.Satelites.Dalvatix.eFacturasWinForms
@@ -27,7 +28,7 @@ Public Class InvoicesTests
     End Sub
 
     ''' <summary>
-    ''' A payment voucher is cancelled once; only one not stamped can be deleted.
+    ''' A payment voucher stamped by the PAC is cancelled once; only one not stamped can be deleted.
     ''' </summary>
     <Fact>
     Public Sub PaymentIsCancelledOnceAndOnlyAnUnstampedOneIsDeleted()
@@ -36,7 +37,9 @@ Public Class InvoicesTests
         [GLOBAL].gUsuario = New Classes.CLS_USUARIO With {.Login = "prueba"}
         MOD_Funciones.VerifyDataBase()
         Dim bal As New CLS_ComprobanteBAL
-        Dim stamped As Integer = bal.Save(New CLS_ComprobanteInfo With {.FolioSeries = "P", .FolioNumber = 1, .UUID = Guid.NewGuid().ToString(), .InvoiceDate = Today})
+        Dim folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "pagos" & Guid.NewGuid().ToString("N"))).FullName
+        Stamping.Ready(folder)
+        Dim stamped As Integer = Stamping.Issued(DalvatixTests.NewSerie("P" & Guid.NewGuid().ToString("N").Substring(0, 6), New CLS_Book().GetId("eFact_Operaciones"))).Id
         Dim pending As Integer = bal.Save(New CLS_ComprobanteInfo With {.FolioSeries = "P", .FolioNumber = 2, .UUID = "*", .InvoiceDate = Today})
         Dim pagos As New CLS_InvoicesPagos
 
