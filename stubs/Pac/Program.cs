@@ -115,7 +115,7 @@ namespace PacStandIn
             {
                 if (root.Descendants(Tfd + "TimbreFiscalDigital").Any() || Seals.Contains(seal)) throw new Refusal("El comprobante ya fue timbrado.");
                 string uuid = Guid.NewGuid().ToString().ToUpperInvariant();
-                var stamp = new XElement(Tfd + "TimbreFiscalDigital", new XAttribute(XNamespace.Xmlns + "tfd", Tfd),
+                var stamp = new XElement(Tfd + "TimbreFiscalDigital", new XAttribute(XNamespace.Xmlns + "tfd", Tfd), new XAttribute(XNamespace.Xmlns + "xsi", Xsi),
                     new XAttribute(Xsi + "schemaLocation", "http://www.sat.gob.mx/TimbreFiscalDigital http://www.sat.gob.mx/sitio_internet/cfd/TimbreFiscalDigital/TimbreFiscalDigitalv11.xsd"),
                     new XAttribute("Version", "1.1"), new XAttribute("UUID", uuid), new XAttribute("FechaTimbrado", DateTime.Now.ToString("yyyy-MM-ddTHH:mm:ss")),
                     new XAttribute("RfcProvCertif", ProviderRfc), new XAttribute("SelloCFD", seal), new XAttribute("NoCertificadoSAT", CertificateNumber));
