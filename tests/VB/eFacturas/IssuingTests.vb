@@ -64,6 +64,17 @@ Public Class IssuingTests
     End Sub
 
     ''' <summary>
+    ''' The pending screens of the customers' menus and of Anticipos are Pendientes Emitir.
+    ''' </summary>
+    <Fact>
+    Public Sub CustomersAndAdvancesPendingMenusOpenPendientesEmitir()
+        For Each item As String In {"PendientesEmitirBelsarelBButtonItm", "PendientesEmitirGalbedexBButtonItm", "EstacionamientoGarberexBButtonItm",
+                                    "BrisavanRegencyMeridaBButtonItm", "AnticiposPendientesEmitirBButtonItm"}
+            Assert.StartsWith("Pendientes Emitir: ", Assert.Single(Click(Main, item)))
+        Next
+    End Sub
+
+    ''' <summary>
     ''' The issued invoices are pending to send and among the month's issued ones; the one ticked there is
     ''' cancelled through the PAC (which then holds it cancelled) and recorded as cancelled now; cancelling it
     ''' again is refused.
