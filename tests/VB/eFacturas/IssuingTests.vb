@@ -20,12 +20,18 @@ Imports OperacionBAL = LORVAVEX.MINETRA.Satelites.Dalvatix.CLS_OperacionBAL
 <Collection("GUI")>
 Public Class IssuingTests
     Inherits ScreenTest
+    Implements IDisposable
 
     Private ReadOnly Serie As CLS_SerieInfo
 
     Public Sub New()
         Stamping.Ready(Folder)
         Serie = DalvatixTests.NewSerie(Tag, New CLS_Book().GetId("eFact_Operaciones"))
+    End Sub
+
+    Public Shadows Sub Dispose() Implements IDisposable.Dispose
+        Stamping.Done(Folder)
+        MyBase.Dispose()
     End Sub
 
     ''' <summary>
@@ -193,6 +199,14 @@ Friend Module Stamping
         End If
         Dim certificate As New TestCertificate(folder, "EMP010101AAA")
         Call New CLS_CertificadoBAL().LoadCertificate(certificate.CertificateFile, certificate.KeyFile, TestCertificate.Password)
+    End Sub
+
+    ''' <summary>
+    ''' The certificates made in Folder are no longer active.
+    ''' </summary>
+    Friend Sub Done(ByVal folder As String)
+        DataAccess.SqlHelper.ExecuteNonQuery(String.Format("UPDATE {0} SET IsActive = 0 WHERE CertificateFile LIKE '{1}%'", Functions.GetHeaderTableName("eFact_Certificados"), folder),
+                                             [GLOBAL].CONFIG.SystemConnectionString)
     End Sub
 
     Friend Function Line(ByVal tag As String, ByVal quantity As Decimal, ByVal price As Decimal) As CLS_OperacionDetalleInfo

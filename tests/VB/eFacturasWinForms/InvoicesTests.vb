@@ -40,6 +40,7 @@ Public Class InvoicesTests
         Dim folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "pagos" & Guid.NewGuid().ToString("N"))).FullName
         Stamping.Ready(folder)
         Dim stamped As Integer = Stamping.Issued(DalvatixTests.NewSerie("P" & Guid.NewGuid().ToString("N").Substring(0, 6), New CLS_Book().GetId("eFact_Operaciones"))).Id
+        Stamping.Done(folder)
         Dim pending As Integer = bal.Save(New CLS_ComprobanteInfo With {.FolioSeries = "P", .FolioNumber = 2, .UUID = "*", .InvoiceDate = Today})
         Dim pagos As New CLS_InvoicesPagos
 
