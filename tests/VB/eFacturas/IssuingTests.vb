@@ -23,14 +23,15 @@ Public Class IssuingTests
     Implements IDisposable
 
     Private ReadOnly Serie As CLS_SerieInfo
+    Private ReadOnly Company As Integer
 
     Public Sub New()
-        Stamping.Ready(Folder)
+        Company = Stamping.Ready(Folder)
         Serie = DalvatixTests.NewSerie(Tag, New CLS_Book().GetId("eFact_Operaciones"))
     End Sub
 
     Public Shadows Sub Dispose() Implements IDisposable.Dispose
-        Stamping.Done(Folder)
+        Stamping.Done(Folder, Company)
         MyBase.Dispose()
     End Sub
 
@@ -187,26 +188,30 @@ End Class
 Friend Module Stamping
 
     ''' <summary>
-    ''' The company (one is stored when there is none) and a certificate of its own, made in Folder and
-    ''' loaded as the active one.
+    ''' The company (one is stored when there is none: its number is given, else 0) and a certificate of its
+    ''' own, made in Folder and loaded as the active one.
     ''' </summary>
-    Friend Sub Ready(ByVal folder As String)
+    Friend Function Ready(ByVal folder As String) As Integer
         Dim made As Boolean
+        Dim company As Integer = 0
         Call New CLS_Book().VerifyBookStruct(New CLS_CompaniaBAL().GetCompanyInfobookStructure("eFacturas"), made)
         If New CLS_CompaniaBAL().GetCompaniaInfo() Is Nothing Then
-            Functions.InsertinBook("eFact_CompanyInfo", New List(Of CLS_FieldValues) From {New CLS_FieldValues("rfc", "EMP010101AAA"), New CLS_FieldValues("razonSocial", "Empresa"),
+            company = Functions.InsertinBook("eFact_CompanyInfo", New List(Of CLS_FieldValues) From {New CLS_FieldValues("rfc", "EMP010101AAA"), New CLS_FieldValues("razonSocial", "Empresa"),
                 New CLS_FieldValues("codigoPostal", "06000")}, Nothing)
         End If
         Dim certificate As New TestCertificate(folder, "EMP010101AAA")
         Call New CLS_CertificadoBAL().LoadCertificate(certificate.CertificateFile, certificate.KeyFile, TestCertificate.Password)
-    End Sub
+        Return company
+    End Function
 
     ''' <summary>
-    ''' The certificates made in Folder are no longer active.
+    ''' The certificates made in Folder are no longer active, and the company Ready stored (the company
+    ''' book holds one) is removed.
     ''' </summary>
-    Friend Sub Done(ByVal folder As String)
+    Friend Sub Done(ByVal folder As String, ByVal company As Integer)
         DataAccess.SqlHelper.ExecuteNonQuery(String.Format("UPDATE {0} SET IsActive = 0 WHERE CertificateFile LIKE '{1}%'", Functions.GetHeaderTableName("eFact_Certificados"), folder),
                                              [GLOBAL].CONFIG.SystemConnectionString)
+        DataAccess.SqlHelper.ExecuteNonQuery("DELETE FROM eFact_CompanyInfo WHERE NUM_DOC = " & company, [GLOBAL].CONFIG.SystemConnectionString)
     End Sub
 
     Friend Function Line(ByVal tag As String, ByVal quantity As Decimal, ByVal price As Decimal) As CLS_OperacionDetalleInfo

@@ -38,9 +38,9 @@ Public Class InvoicesTests
         MOD_Funciones.VerifyDataBase()
         Dim bal As New CLS_ComprobanteBAL
         Dim folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "pagos" & Guid.NewGuid().ToString("N"))).FullName
-        Stamping.Ready(folder)
+        Dim company As Integer = Stamping.Ready(folder)
         Dim stamped As Integer = Stamping.Issued(DalvatixTests.NewSerie("P" & Guid.NewGuid().ToString("N").Substring(0, 6), New CLS_Book().GetId("eFact_Operaciones"))).Id
-        Stamping.Done(folder)
+        Stamping.Done(folder, company)
         Dim pending As Integer = bal.Save(New CLS_ComprobanteInfo With {.FolioSeries = "P", .FolioNumber = 2, .UUID = "*", .InvoiceDate = Today})
         Dim pagos As New CLS_InvoicesPagos
 
