@@ -37,9 +37,9 @@ Public Class IssuingTests
 
     ''' <summary>
     ''' B. Pendientes Emitir: the series' three pending pre-invoices ticked and issued; the two with lines
-    ''' take the series' next folios, are stamped (their XML carries the UUID and both seals verify), keep
-    ''' their lines for the stock exits and mark their pre-invoice issued; the one without lines is
-    ''' refused and stays pending.
+    ''' take the series' next folios, are stamped (their XML carries the UUID and both seals verify), get
+    ''' their QR code, keep their lines for the stock exits and mark their pre-invoice issued; the one
+    ''' without lines is refused and stays pending.
     ''' </summary>
     <Fact>
     Public Sub TwoPreInvoicesAreIssuedAndOneWithoutLinesIsRefused()
@@ -62,6 +62,8 @@ Public Class IssuingTests
             Assert.Matches("^[0-9A-F-]{36}$", info.UUID)
             Assert.Contains("UUID=""" & info.UUID & """", info.CFDXML)
             Stamping.Verifies(info.CFDXML)
+            Assert.Equal(1, CInt(DataAccess.SqlHelper.ExecuteScalar(String.Format("SELECT COUNT(*) FROM eFact_QRCode WHERE ComprobanteBookId = {0} AND ComprobanteId = {1}",
+                                                                                   info.ComprobanteBookId, info.Id), [GLOBAL].CONFIG.SystemConnectionString)))
         Next
         Dim operation As CLS_OperacionInfo = New OperacionBAL().GetOperacion(Serie, first)
         Assert.True(operation.IsGenerated)
