@@ -41,6 +41,7 @@ Public Class InvoicesTests
         Dim company As Integer = Stamping.Ready(folder)
         Dim stamped As Integer = Stamping.Issued(DalvatixTests.NewSerie("P" & Guid.NewGuid().ToString("N").Substring(0, 6), New CLS_Book().GetId("eFact_Operaciones"))).Id
         Stamping.Done(folder, company)
+        IO.Directory.Delete(folder, True)
         Dim pending As Integer = bal.Save(New CLS_ComprobanteInfo With {.FolioSeries = "P", .FolioNumber = 2, .UUID = "*", .InvoiceDate = Today})
         Dim pagos As New CLS_InvoicesPagos
 
