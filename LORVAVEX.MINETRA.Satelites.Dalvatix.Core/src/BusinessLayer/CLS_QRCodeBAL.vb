@@ -71,10 +71,14 @@ Namespace BusinessLayer
         End Function
 
         ''' <summary>
-        ''' Builds and stores the QR code of an issued voucher that has a fiscal folio.
+        ''' Builds and stores the QR code of an issued voucher that has a fiscal folio, in place of the
+        ''' one it had (a voucher sealed again, or a number used again once the vouchers were emptied).
         ''' </summary>
         Public Sub BuildAndInsertQRCode(ByVal Info As CLS_ComprobanteInfo)
             If Info Is Nothing OrElse String.IsNullOrEmpty(Info.UUID) Then Exit Sub
+            Book().Book()
+            CLS_Sql.Execute(Nothing, "DELETE FROM [" & BookKey & "] WHERE ComprobanteBookId = @Book AND ComprobanteId = @Id AND Direction = @Direction",
+                            "@Book", Info.ComprobanteBookId, "@Id", Info.Id, "@Direction", CInt(CLS_ComprobanteInfo.eCFDDirection.Emitidas))
             Save(New CLS_QRCodeInfo With {.ComprobanteBookId = Info.ComprobanteBookId, .ComprobanteId = Info.Id, .Direction = CLS_ComprobanteInfo.eCFDDirection.Emitidas,
                                           .QRCode = Build(Info.EmisorRFC, Info.ReceptorRfc, Info.Total, Info.UUID)})
         End Sub
