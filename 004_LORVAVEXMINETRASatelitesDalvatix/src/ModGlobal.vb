@@ -1,4 +1,3 @@
-Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
 Imports LORVAVEX.PROCNASA.BusinessLayer
 
 ''' <summary>
@@ -31,14 +30,8 @@ Public Module ModGlobal
     ''' </summary>
     Private Sub PerformBookClick(ByVal BookKey As String, ByVal e As Microsoft.VisualBasic.ApplicationServices.StartupEventArgs)
         Try
-            Dim BookId As Integer = New CLS_Book().GetId(BookKey)
-            If BookId <= 0 Then
-                MessageBox.Show(String.Format("No existe el book {0}", BookKey), "Importante", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                Exit Sub
-            End If
-            Using myForm As New WinForms.eBook.xEBC110014
+            Using myForm As New BookEditorForm(BookKey)
                 With myForm
-                    .BookId = BookId
                     If Not e Is Nothing Then
                         Dim strDocumentation As String = CLS_ExecutableArguments.ArgumentRequest(e.CommandLine, "URLDOC")
                         If Not String.IsNullOrEmpty(strDocumentation) Then .UrlDocumentation = strDocumentation

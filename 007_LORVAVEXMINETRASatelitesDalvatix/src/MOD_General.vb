@@ -369,7 +369,7 @@ Module MOD_General
 
     Public Sub PerformMenuFormatoImpresionClick(ByVal Parent As Form)
         Try
-            Dim myform As New xFEC530011
+            Dim myform As New xFEC710011
             If Not Parent Is Nothing Then
                 myform.MdiParent = Parent
                 myform.Show()
@@ -1254,7 +1254,7 @@ Module MOD_General
     End Sub
 
     Public Sub PerformReglasDeImpresionClick(Parent As Form)
-        Dim myform As New xFEC710010
+        Dim myform As New xFEC700010
         If Parent IsNot Nothing Then
             myform.MdiParent = Parent
             myform.Show()
@@ -1264,7 +1264,7 @@ Module MOD_General
     End Sub
 
     Public Sub PerformReordenarReglasDeImpresionClick(Parent As Form)
-        Dim myform As New xFEC101010
+        Dim myform As New xFEC700010
         If Parent IsNot Nothing Then
             myform.MdiParent = Parent
             myform.Show()

@@ -4,11 +4,6 @@ Imports DevExpress.XtraPrinting
 Imports DevExpress.XtraBars
 
 Public Class xFEC790010
-    ''' <summary>
-    ''' Set by the menu "U. Asistente Config Inicial ReciboNet".
-    ''' </summary>
-    Public Property IsReciboNET As Boolean
-
     Public Sub SetDataSource(ByVal dt As System.Data.DataTable)
         ' The grid columns bind to the fields "Parameter" and "Description", so the table needs
         ' columns with those names to fill the grid.

@@ -37,9 +37,9 @@ Partial Public Class xFEM100011
     End Sub
 
     Private Sub AsistConfigInicialRecibonetBButtonItm_ItemClick(ByVal sender As Object, ByVal e As ItemClickEventArgs) Handles AsistConfigInicialRecibonetBButtonItm.ItemClick
-        Dim dlg As New xFEC790010
+        Dim dlg As New xFEC670012
         ' IsReciboNET must be set before ShowDialog so the wizard starts in ReciboNET mode. The
-        ' ValidaNET wizard entry goes through performAsistenteValidanet instead of this form.
+        ' ValidaNET wizard entry goes through performAsistenteValidanet, the same wizard.
         dlg.IsReciboNET = True
         dlg.ShowDialog()
     End Sub

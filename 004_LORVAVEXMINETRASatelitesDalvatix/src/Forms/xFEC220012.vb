@@ -1,13 +1,65 @@
+Imports DevExpress.XtraBars
+Imports LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer
+Imports LORVAVEX.MINETRA.Satelites.Dalvatix.EntityObjects
+
 ''' <summary>
-''' "Plantillas Correo" (menu G. Plantillas Correo [AF]).
+''' "Plantillas Correo" (menu G. Plantillas Correo [AF]): the mails the vouchers go with, one per voucher type
+''' (book eFact_MailTemplates; a type without one gets it, as after editing the types). Editar opens the
+''' template in the mail template screen (eBook.Forms.xFrmMailTemplate) and keeps what it accepts.
 ''' </summary>
 Public Class xFEC220012
-    Inherits DevExpress.XtraEditors.XtraForm
+    Inherits ListForm
 
-    Public Property UrlDocumentation As String = ""
+    Public WithEvents EditarBarButtonItem As New BarButtonItem With {.Caption = "Editar", .Name = "EditarBarButtonItem"}
+    Public WithEvents HelpBarButtonItem As New BarButtonItem With {.Caption = "Documentación", .Name = "HelpBarButtonItem", .Visibility = BarItemVisibility.Never}
+
+    Private m_UrlDocumentation As String = ""
+
+    ''' <summary>
+    ''' The help's address (the URLDOC argument of a launcher); Documentación opens it.
+    ''' </summary>
+    Public Property UrlDocumentation As String
+        Get
+            Return m_UrlDocumentation
+        End Get
+        Set(ByVal value As String)
+            m_UrlDocumentation = value
+            HelpBarButtonItem.Visibility = If(String.IsNullOrEmpty(value), BarItemVisibility.Never, BarItemVisibility.Always)
+        End Set
+    End Property
 
     Public Sub New()
-        Text = "Plantillas Correo"
+        MyBase.New("Plantillas Correo")
+        AddItem(EditarBarButtonItem)
+        AddItem(HelpBarButtonItem)
+    End Sub
+
+    Protected Overrides Function Consulta() As Object
+        CLS_MailTemplateBAL.VerifyDefaultTemplatesCfg()
+        Return New CLS_MailTemplateBAL().GetMailTemplates()
+    End Function
+
+    Private Sub HelpBarButtonItem_ItemClick(ByVal sender As Object, ByVal e As ItemClickEventArgs) Handles HelpBarButtonItem.ItemClick
+        Process.Start(UrlDocumentation)
+    End Sub
+
+    Private Sub EditarBarButtonItem_ItemClick(ByVal sender As Object, ByVal e As ItemClickEventArgs) Handles EditarBarButtonItem.ItemClick
+        Try
+            Dim template As CLS_MailTemplateInfo = TryCast(ListGridView.GetFocusedRow(), CLS_MailTemplateInfo)
+            If template Is Nothing Then Exit Sub
+            Using editor As New WinForms.eBook.Forms.xFrmMailTemplate With {.DisplaySendButton = False, .DisplayDestinatario = False,
+                .SenderEmailAddress = template.EmailSender, .DisplayName = template.DisplayName, .Subject = template.Subject, .EmailBody = template.Body}
+                If editor.ShowDialog() <> DialogResult.OK Then Exit Sub
+                template.EmailSender = editor.SenderEmailAddress
+                template.DisplayName = editor.DisplayName
+                template.Subject = editor.Subject
+                template.Body = editor.EmailBody
+            End Using
+            Call New CLS_MailTemplateBAL().Save(template)
+            ShowList()
+        Catch ex As Exception
+            MessageBox.Show(String.Format("EditarBarButtonItem_ItemClick: {0}", ex.Message))
+        End Try
     End Sub
 
 End Class

@@ -1,11 +1,23 @@
+Imports DevExpress.XtraEditors
+
 ''' <summary>
-''' "Lista folios SAT" (menu N. Lista folios SAT [AE2]).
+''' "Lista folios SAT" (menu N. Lista folios SAT [AE2]): the SAT's list of approved folios (SAT_Folios) of an
+''' RFC and a series, or all.
 ''' </summary>
 Public Class xFEC240310
-    Inherits DevExpress.XtraEditors.XtraForm
+    Inherits ListForm
+
+    Public RfcTextEdit As New TextEdit With {.Name = "RfcTextEdit"}
+    Public SerieTextEdit As New TextEdit With {.Name = "SerieTextEdit"}
 
     Public Sub New()
-        Text = "Lista folios SAT"
+        MyBase.New("Lista folios SAT")
+        AddFilter("RFC:", RfcTextEdit)
+        AddFilter("Serie:", SerieTextEdit)
     End Sub
+
+    Protected Overrides Function Consulta() As Object
+        Return SatList(New BusinessLayer.CLS_SerieBAL().GetSatFoliosTable(RfcTextEdit.Text, SerieTextEdit.Text), "folios")
+    End Function
 
 End Class

@@ -1,11 +1,13 @@
 ''' <summary>
-''' "Configuracion Interfase Recepcion" (menu N. Configuracion Interfase Recepcion).
+''' "Configuracion Interfase Recepcion" (menu N. Configuracion Interfase Recepcion): the settings of the interface
+''' that receives vouchers (book eFact_ConfiguracionInterfaseRecepcion) in the book editor, on their one document.
 ''' </summary>
 Public Class xFEC680110
-    Inherits DevExpress.XtraEditors.XtraForm
+    Inherits BookEditorForm
 
     Public Sub New()
-        Text = "Configuracion Interfase Recepcion"
+        OnlyOneDocument = True
+        BookStructure = New BusinessLayer.CLS_ConfiguracionBAL(Recepcion:=True).GetBookStructure(ModuleName)
     End Sub
 
 End Class

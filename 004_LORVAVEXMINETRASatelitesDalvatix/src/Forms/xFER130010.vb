@@ -1,11 +1,12 @@
 ''' <summary>
-''' "Restricciones de Usuarios" (menu R. Restricciones de Usuarios [XFER130010]).
+''' "Restricciones de Usuarios" (menu R. Restricciones de Usuarios [XFER130010]): what each user may do on the
+''' invoicing screens (book eFact_Permisos: user, permission number, allowed) in the book editor.
 ''' </summary>
 Public Class xFER130010
-    Inherits DevExpress.XtraEditors.XtraForm
+    Inherits BookEditorForm
 
     Public Sub New()
-        Text = "Restricciones de Usuarios"
+        BookStructure = New BusinessLayer.CLS_PermissionBAL().GetBookStructure(ModuleName)
     End Sub
 
 End Class

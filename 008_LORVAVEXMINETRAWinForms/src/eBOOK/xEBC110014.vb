@@ -113,7 +113,7 @@ Namespace eBook
         ''' <summary>
         ''' Lists the documents (number and first fields), the shown one focused.
         ''' </summary>
-        Private Sub LoadDocuments()
+        Protected Sub LoadDocuments()
             Dim ready As Boolean = m_Ready
             m_Ready = False
             Dim columns As String() = {"NUM_DOC"}.Concat(m_Fields.Take(3).Select(Function(f) f.FieldName)).ToArray()
@@ -128,7 +128,7 @@ Namespace eBook
         ''' <summary>
         ''' Shows document n (a new one with the fields' default values when n is 0 or unknown).
         ''' </summary>
-        Private Sub ShowDocument(ByVal n As Integer)
+        Protected Sub ShowDocument(ByVal n As Integer)
             m_Document = New CLS_Book_Document(m_Book)
             m_Document.SetNumDocto(n)
             Dim row As DataRow = If(m_Document.dtEnc.Rows.Count > 0, m_Document.dtEnc.Rows(0), Nothing)

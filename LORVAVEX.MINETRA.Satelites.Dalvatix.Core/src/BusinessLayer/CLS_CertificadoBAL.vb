@@ -62,6 +62,22 @@ Public Class CLS_CertificadoBAL
     End Function
 
     ''' <summary>
+    ''' The company's certificates (NUM_DOC, RFC, serial number, validity, in use, listed by the SAT),
+    ''' without their files and password.
+    ''' </summary>
+    Public Function GetCertificadosTable() As DataTable
+        Return m_Book.Rows("").DefaultView.ToTable(False, "NUM_DOC", "Rfc", "SerialNumber", "ValidFrom", "ValidTo", "IsActive", "ValidForSAT")
+    End Function
+
+    ''' <summary>
+    ''' The SAT's list of certificates (table SAT_CSD) of that RFC (all when empty); Nothing while the
+    ''' list was never downloaded.
+    ''' </summary>
+    Public Function GetSatCertificatesTable(ByVal Rfc As String) As DataTable
+        Return CLS_SatList.Find(Nothing, "SAT_CSD", "RFC", Rfc)
+    End Function
+
+    ''' <summary>
     ''' Loads a certificate of digital seal (.cer, DER) and its private key (.key, PKCS#8 DER encrypted
     ''' with KeyPassword) as a certificate of the company in use: serial number, RFC and validity are
     ''' read from the certificate; the key must open with the password and belong to the certificate.

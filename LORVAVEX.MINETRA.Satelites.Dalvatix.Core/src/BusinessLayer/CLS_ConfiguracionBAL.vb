@@ -130,6 +130,10 @@ Namespace BusinessLayer
 
         Private ReadOnly m_Book As New CLS_DalvatixBook("eFact_Permisos", "Permisos de usuario", "Usuario", "Permiso:NUMERO", "Permitido:LOGICO")
 
+        Public Function GetBookStructure(ByVal AssemblyName As String) As CLS_BookStructure
+            Return m_Book.GetBookStructure(AssemblyName)
+        End Function
+
         ''' <summary>
         ''' The signed-in user's permissions; Nothing (everything allowed) when none is set for the user.
         ''' </summary>
@@ -202,11 +206,21 @@ Namespace BusinessLayer
     End Class
 
     ''' <summary>
-    ''' How the interface files are read (book eFact_ConfiguracionInterfase, one document).
+    ''' How the interface files are read (book eFact_ConfiguracionInterfase, one document); with Recepcion,
+    ''' the same for the interface that receives vouchers (book eFact_ConfiguracionInterfaseRecepcion).
     ''' </summary>
     Public Class CLS_ConfiguracionBAL
 
-        Private ReadOnly m_Book As New CLS_DalvatixBook("eFact_ConfiguracionInterfase", "Configuración de interfases", "InterfaseType:NUMERO")
+        Private ReadOnly m_Book As CLS_DalvatixBook
+
+        Public Sub New(Optional ByVal Recepcion As Boolean = False)
+            m_Book = If(Recepcion, New CLS_DalvatixBook("eFact_ConfiguracionInterfaseRecepcion", "Configuración de la interfase de recepción", "InterfaseType:NUMERO"),
+                        New CLS_DalvatixBook("eFact_ConfiguracionInterfase", "Configuración de interfases", "InterfaseType:NUMERO"))
+        End Sub
+
+        Public Function GetBookStructure(ByVal AssemblyName As String) As CLS_BookStructure
+            Return m_Book.GetBookStructure(AssemblyName)
+        End Function
 
         ''' <summary>
         ''' The configuration; the default one (single company) when none is stored.

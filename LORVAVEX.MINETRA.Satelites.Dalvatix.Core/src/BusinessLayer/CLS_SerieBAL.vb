@@ -124,6 +124,14 @@ Namespace BusinessLayer
         End Sub
 
         ''' <summary>
+        ''' The SAT's list of approved folios (table SAT_Folios) of that RFC and series (all when
+        ''' empty); Nothing while the list was never downloaded.
+        ''' </summary>
+        Public Function GetSatFoliosTable(ByVal Rfc As String, ByVal Serie As String) As DataTable
+            Return CLS_SatList.Find(ConnectionString, "SAT_Folios", "RFC", Rfc, "Serie", Serie)
+        End Function
+
+        ''' <summary>
         ''' Loads the SAT's folio file (lines RFC|NoAprobacion|AnoAprobacion|Serie|FolioInicial|FolioFinal)
         ''' into table SAT_Folios, which it replaces.
         ''' </summary>

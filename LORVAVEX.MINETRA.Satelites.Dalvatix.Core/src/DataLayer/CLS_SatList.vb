@@ -43,6 +43,22 @@ Namespace DataLayer
             Return count
         End Function
 
+        ''' <summary>
+        ''' The rows of a list whose columns have the values given in pairs (column name, value; an empty
+        ''' value is no filter); Nothing while the list was never loaded.
+        ''' </summary>
+        Friend Shared Function Find(ByVal ConnectionString As String, ByVal Table As String, ByVal ParamArray Filters() As String) As DataTable
+            If Not CLS_Sql.TableExists(ConnectionString, Table) Then Return Nothing
+            Dim conditions As New List(Of String)
+            Dim args As New List(Of Object)
+            For i As Integer = 0 To Filters.Length - 2 Step 2
+                If String.IsNullOrWhiteSpace(Filters(i + 1)) Then Continue For
+                conditions.Add(String.Format("[{0}] = @{0}", Filters(i)))
+                args.AddRange({"@" & Filters(i), Filters(i + 1).Trim()})
+            Next
+            Return CLS_Sql.Table(ConnectionString, String.Format("SELECT * FROM [{0}]{1}", Table, If(conditions.Count = 0, "", " WHERE " & String.Join(" AND ", conditions))), args.ToArray())
+        End Function
+
     End Class
 
 End Namespace

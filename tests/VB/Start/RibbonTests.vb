@@ -99,12 +99,11 @@ Public Class RibbonTests
     End Sub
 
     ''' <summary>
-    ''' Configuration assistants: the general one and the ReciboNET one (which marks the screen).
+    ''' The general configuration assistant (O. Asistente Configuracion General) opens the parameters screen.
     ''' </summary>
     <Fact>
-    Public Sub ConfigurationAssistantsOpenTheParametersScreen()
-        Assert.False(Click(Of xFEC790010)("AsistenteBarButtonItem").IsReciboNET)
-        Assert.True(Click(Of xFEC790010)("AsistConfigInicialRecibonetBButtonItm").IsReciboNET)
+    Public Sub GeneralConfigurationAssistantOpensTheParametersScreen()
+        Click(Of xFEC790010)("AsistenteBarButtonItem")
     End Sub
 
     ''' <summary>
