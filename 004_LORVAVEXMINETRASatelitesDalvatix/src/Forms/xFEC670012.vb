@@ -24,7 +24,6 @@ Public Class xFEC670012
 #End Region
 
     Public Sub New()
-        Text = "Asistente Config Inicial"
         ClientSize = New Size(560, 360)
         StartPosition = FormStartPosition.CenterParent
         WizardControl.Pages.Add(New WelcomeWizardPage With {.Text = "Configuración inicial",
@@ -35,7 +34,7 @@ Public Class xFEC670012
         AddStep("Certificados", "El certificado de sello digital y su llave privada.", Sub() ShowStep(New xFEC230011))
         AddStep("Series", "Las series de folios de los comprobantes.", Sub() PerformMenuSeriesClick(Nothing, Nothing))
         AddStep("Configuración general", "La configuración general del módulo.",
-                Sub() ShowStep(New xFEC670011 With {.IsRecibonet = IsReciboNET, .IsValidaNet = Not IsReciboNET}))
+                Sub() ShowStep(New xFEC670011 With {.IsRecibonet = IsReciboNET}))
         WizardControl.Pages.Add(New CompletionWizardPage With {.Text = "Configuración terminada", .FinishText = "La configuración inicial está completa.",
                                                                .ProceedText = "Presione Terminar para cerrar el asistente."})
         Controls.Add(WizardControl)

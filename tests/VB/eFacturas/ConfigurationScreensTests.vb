@@ -2,7 +2,6 @@ Imports System.Windows.Forms
 Imports DevExpress.XtraBars
 Imports DevExpress.XtraEditors
 Imports DevExpress.XtraGrid.Views.Grid
-Imports DevExpress.XtraWizard
 Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
@@ -23,7 +22,7 @@ Public Class ConfigurationScreensTests
 
     ''' <summary>
     ''' Clicks the ribbon item and works on the screen of type T it opened, a child of the main form or a
-    ''' dialog; Look answers the dialogs opened meanwhile (T's too); gives the messages and dialogs seen.
+    ''' dialog; Look answers the other dialogs opened meanwhile; gives the messages and dialogs seen.
     ''' </summary>
     Private Function Use(Of T As Form)(ByVal item As String, ByVal work As Action(Of T), Optional ByVal look As Action(Of Form) = Nothing) As List(Of String)
         Dim used As Boolean = False
