@@ -123,6 +123,10 @@ Namespace BusinessLayer
         Private ReadOnly m_Book As New CLS_DalvatixBook("eFact_Retenciones", "Retenciones", "RfcEmisor", "RfcReceptor", "FechaExp:FECHA", "MontoTotOperacion:NUMERO",
                                                         "MontoTotRet:NUMERO", "UUID", "CFDXML:MEMO")
 
+        Public Function GetBookStructure(ByVal AssemblyName As String) As CLS_BookStructure
+            Return m_Book.GetBookStructure(AssemblyName)
+        End Function
+
         ''' <summary>
         ''' The withholding voucher with this id; Nothing when there is none.
         ''' </summary>

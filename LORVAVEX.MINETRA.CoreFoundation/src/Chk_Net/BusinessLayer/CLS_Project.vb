@@ -26,18 +26,16 @@ Namespace Chk_Net.BusinessLayer
         End Sub
 
         ''' <summary>
-        ''' Creates or completes (CLS_Book.VerifyBookStruct) every book of the registered modules in
-        ''' the project's book database (Config.SystemConnectionString).
+        ''' Runs the installation of every registered module (ExecuteAssemblyBookStructure: its books
+        ''' created or completed, then the module's own data) in the project's book database, that of
+        ''' the program's settings (GLOBAL.CONFIG, which the program hands in as Config).
         ''' </summary>
         Public Sub VerifyProjectDatabases(ByVal Config As CLS_Config99)
             Try
-                Dim books As New eBook.BusinessLayer.CLS_Book With {.ConnectionString = Config.SystemConnectionString}
                 For Each factory As Func(Of eBook.BusinessLayer.CLS_AssemblyStructure) In AssemblyStructures
-                    For Each struct As eBook.BusinessLayer.CLS_BookStructure In factory.Invoke().GetDefaultBookStruct()
-                        Dim result As Boolean
-                        books.VerifyBookStruct(struct, result)
-                        ProgressTable.Rows.Add(struct.Book.Name)
-                    Next
+                    Dim modulo As eBook.BusinessLayer.CLS_AssemblyStructure = factory.Invoke()
+                    modulo.ExecuteAssemblyBookStructure()
+                    ProgressTable.Merge(modulo.ProgressTable)
                 Next
             Catch ex As Exception
                 Throw New Exception("CLS_Project.VerifyProjectDatabases: " & ex.Message)

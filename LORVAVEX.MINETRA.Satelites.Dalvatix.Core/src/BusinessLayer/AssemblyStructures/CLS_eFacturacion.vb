@@ -1,5 +1,7 @@
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.InternalBooks
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.InternalBooks
 
 Namespace BusinessLayer.AssemblyStructures
 
@@ -17,6 +19,13 @@ Namespace BusinessLayer.AssemblyStructures
         Public Overrides Function GetAssemblyDescription() As String
             Return "Módulo de Facturación Electrónica."
         End Function
+
+        ''' <summary>
+        ''' The delivery offices (Oficinas de entrega): whom an operation is delivered to, with the
+        ''' fields the operation books keep of it (EntregarA…).
+        ''' </summary>
+        Private Shared ReadOnly DeliveryInfoBook As New DataLayer.CLS_DalvatixBook("efact_DeliveryInfo", "Información de entrega", "NombreComercial", "RazonSocial",
+                                                                                    "Calle", "Colonia", "Estado", "Pais")
 
         Public Overrides Function GetDefaultBookStruct() As List(Of CLS_BookStructure)
             Dim name As String = GetAssemblyName()
@@ -36,11 +45,40 @@ Namespace BusinessLayer.AssemblyStructures
                 New CLS_EmailRulerBAL().GetBookStructure(name),
                 CLS_ConfiguracionPacBAL.GetBookStructure(name),
                 New CLS_FoliosControlBAL().GetBookStructure(name),
-                CLS_ConcentradorBAL.GetBookStructure(name)}
+                CLS_ConcentradorBAL.GetBookStructure(name),
+                New Client().GetClientsBookStructure(name),
+                New CLS_ProductBAL().GetBookStructure(name),
+                New CLS_SupplierBAL().GetBookStructure(name),
+                DeliveryInfoBook.GetBookStructure(name)}
             books.AddRange(New CLS_ComprobanteBAL().GetBookStructures(name))
             books.Add(New Global.LORVAVEX.MINETRA.Satelites.Dalvatix.CLS_OperacionBAL().GetBookStructure(name))
+            books.Add(New CLS_RetencionesBAL().GetBookStructure(name))
             Return books
         End Function
+
+        ''' <summary>
+        ''' The installation: the module's books, then what the main menu opens over them when missing:
+        ''' the subsets of the payments issued and received and of the withholdings issued, and the
+        ''' withholdings' integrator.
+        ''' </summary>
+        Public Overrides Function ExecuteAssemblyBookStructure() As Integer
+            Dim result As Integer = MyBase.ExecuteAssemblyBookStructure()
+            Dim books As New CLS_Book
+            Dim retenciones As Integer = books.GetId("eFact_Retenciones")
+            VerifySubset("RecepcionPagoSubset", "Pagos emitidos", books.GetId(CLS_ComprobanteBAL.IssuedKey))
+            VerifySubset("RecepcionPagoRecibidosSubset", "Pagos recibidos", books.GetId(CLS_ComprobanteBAL.ReceivedKey))
+            VerifySubset("SubSet-RetencionGeneradaView", "Retenciones emitidas", retenciones)
+            Call New CLS_IntegradorConfigBAL().GetOrCreate("eIntegradorRetenciones", retenciones)
+            Return result
+        End Function
+
+        Private Shared Sub VerifySubset(ByVal Code As String, ByVal Title As String, ByVal BookId As Integer)
+            Dim subsets As New CLS_SubSet
+            If subsets.GetSubSetConfiguration(Code) Is Nothing Then
+                subsets.Save(New CLS_SubsetInfo With {.Code = Code, .Title = Title, .SourceType = CLS_SubsetInfo.eSubSetSourceType.Book, .SourceId = BookId,
+                                                      .DisplayExcelButton = True, .DisplayPreviewButton = True})
+            End If
+        End Sub
 
         ''' <summary>
         ''' The OpenSSL library the seals are made with: here the Debian package openssl, which must

@@ -39,9 +39,7 @@ Namespace eBook.BusinessLayer.DefaultBooks
         ''' </summary>
         Public Function GetOrCreateDefaultIntegrador() As CLS_IntegradorConfigInfo
             Dim integradores As New CLS_IntegradorConfigBAL
-            Dim id As Integer = integradores.GetId("Integrador-eSupplier")
-            If id = 0 Then id = CLS_IntegradorConfigBAL.Book.Save(New CLS_IntegradorConfigInfo With {.Code = "Integrador-eSupplier", .BookId = m_Book.Book().Id}, 0)
-            Return integradores.GetEntityObject(id)
+            Return integradores.GetEntityObject(integradores.GetOrCreate("Integrador-eSupplier", m_Book.Book().Id))
         End Function
 
         ''' <summary>

@@ -22,6 +22,15 @@ Namespace eBook.BusinessLayer.InternalBooks
             Return Book.Find(Of CLS_IntegradorConfigInfo)("NUM_DOC = @Id", "@Id", Id).FirstOrDefault()
         End Function
 
+        ''' <summary>
+        ''' The id of the integrator with that key, created over the book when missing.
+        ''' </summary>
+        Public Function GetOrCreate(ByVal Key As String, ByVal BookId As Integer) As Integer
+            Dim id As Integer = GetId(Key)
+            If id = 0 Then id = Book.Save(New CLS_IntegradorConfigInfo With {.Code = Key, .BookId = BookId}, 0)
+            Return id
+        End Function
+
     End Class
 
     ''' <summary>
