@@ -25,12 +25,15 @@ Namespace BusinessLayer
     End Class
 
     ''' <summary>
-    ''' The concentrator the invoices are sent to (book ConcentradorCfg, one document).
+    ''' The concentrator the invoices are sent to (book ConcentradorCfg, one document). Its user is kept
+    ''' in the field NombreUsuario: a header table's own column USUARIO holds who saved the document.
     ''' </summary>
     Public Class CLS_ConcentradorBAL
 
+        Private Const UserField As String = "NombreUsuario"
+
         Private Shared Function Book() As CLS_DalvatixBook
-            Return New CLS_DalvatixBook("ConcentradorCfg", "Configuración del concentrador", "Url", "Usuario", "Password", "Activo:LOGICO")
+            Return New CLS_DalvatixBook("ConcentradorCfg", "Configuración del concentrador", "Url", UserField, "Password", "Activo:LOGICO")
         End Function
 
         Public Shared Function GetBookStructure(ByVal AssemblyName As String) As CLS_BookStructure
@@ -41,7 +44,11 @@ Namespace BusinessLayer
         ''' The configuration; Nothing when none is stored.
         ''' </summary>
         Public Function LoadGeneralConfiguracion() As CLS_ConcentradorInfo
-            Return Book().Find(Of CLS_ConcentradorInfo)("").FirstOrDefault()
+            Dim row As DataRow = Book().Rows("").Rows.Cast(Of DataRow)().FirstOrDefault()
+            If row Is Nothing Then Return Nothing
+            Dim info As CLS_ConcentradorInfo = CLS_DalvatixBook.ToEntity(Of CLS_ConcentradorInfo)(row)
+            info.Usuario = Convert.ToString(row(UserField))
+            Return info
         End Function
 
     End Class
