@@ -1975,6 +1975,7 @@ Module MOD_General
 
             Using OpForm As New eFacturasWinForms.FC210010
                 With OpForm
+                    .ShowOperationBook = False
 
                     ' Returns the operation book form's result only when FC210010 and xFEC130110
                     ' both close with OK and the operation id is above 0. Every other path,
@@ -1995,6 +1996,7 @@ Module MOD_General
                                     With MyOperationForm
                                         .BookId = OpForm.OperationBook
                                         .OnlyOneDocument = True
+                                        .DocumentNumber = FacturasForm.OperationId
 
                                         Return .ShowDialog
                                     End With

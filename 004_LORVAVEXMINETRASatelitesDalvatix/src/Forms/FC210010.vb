@@ -1,9 +1,12 @@
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.Tipos
 Imports LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer
 
 ''' <summary>
 ''' "Nueva Operación" (menus A. Nueva Factura [CA] and I. Nueva Prefactura [130110]): picks the
 ''' series (cboSerie, its value the series' Id); Serie is the chosen one and OperationBook the book
-''' of its pre-invoices (0 while none is chosen).
+''' of its pre-invoices (0 while none is chosen). Aceptar on an ordinary series then shows that book
+''' on a new document (a payment series' pre-invoice is made by xFEC590010); the dialog ends OK
+''' when the document was saved.
 ''' </summary>
 Public Class FC210010
     Inherits LORVAVEX.PROCNASA.Forms.Generic.xFrmSimpleComboSelector
@@ -11,6 +14,10 @@ Public Class FC210010
     Public cboSerie As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .DisplayMember = "Serie", .ValueMember = "Id"}
     Public Property ViewSeries As String = ""
     Public Property ViewOperation As String = ""
+    ''' <summary>
+    ''' False when the caller makes the document itself and only wants the series (Nueva Prefactura).
+    ''' </summary>
+    Public Property ShowOperationBook As Boolean = True
 
     Public Sub New()
         Text = "Nueva Operación"
@@ -26,6 +33,20 @@ Public Class FC210010
             cboSerie.DataSource = New CLS_SerieBAL().GetSeries()
         Catch ex As Exception
             MessageBox.Show(String.Format("FC210010_Load: {0}", ex.Message))
+        End Try
+    End Sub
+
+    Private Sub FC210010_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        If DialogResult <> DialogResult.OK OrElse Not ShowOperationBook OrElse OperationBook <= 0 Then Exit Sub
+        Try
+            Dim tipo As CLS_TipoComprobanteInfo = New CLS_TipoComprobanteBAL().GetTipoComprobante(Serie.OperationType)
+            If tipo IsNot Nothing AndAlso tipo.TipoOperacion = TipoOperacion.Pagos Then Exit Sub
+            Using editor As New WinForms.eBook.xEBC110014 With {.BookId = OperationBook, .OnlyOneDocument = True}
+                DialogResult = editor.ShowDialog()
+            End Using
+        Catch ex As Exception
+            MessageBox.Show(String.Format("FC210010_FormClosing: {0}", ex.Message))
+            DialogResult = DialogResult.Cancel
         End Try
     End Sub
 
