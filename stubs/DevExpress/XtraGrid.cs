@@ -220,6 +220,19 @@ namespace DevExpress.XtraGrid.Views.Base
     }
 
     public delegate void CellValueChangedEventHandler(object sender, CellValueChangedEventArgs e);
+
+    /// <summary>An unbound cell of a row: IsGetData asks its Value, IsSetData hands on the Value set.</summary>
+    public class CustomColumnDataEventArgs : EventArgs
+    {
+        public CustomColumnDataEventArgs(GridColumn column, object row, object value, bool isGetData) { Column = column; Row = row; Value = value; IsGetData = isGetData; }
+        public GridColumn Column { get; }
+        public object Row { get; }
+        public object Value { get; set; }
+        public bool IsGetData { get; }
+        public bool IsSetData => !IsGetData;
+    }
+
+    public delegate void CustomColumnDataEventHandler(object sender, CustomColumnDataEventArgs e);
 }
 
 namespace DevExpress.XtraGrid.Views.Grid.ViewInfo
@@ -336,6 +349,8 @@ namespace DevExpress.XtraGrid.Views.Grid
         public event RowCellStyleEventHandler RowCellStyle;
         public event FocusedRowChangedEventHandler FocusedRowChanged;
         public event CellValueChangedEventHandler CellValueChanged;
+        /// <summary>Raised for unbound cells: a value its handlers give is shown instead of the one the view keeps.</summary>
+        public event CustomColumnDataEventHandler CustomUnboundColumnData;
         public event CancelEventHandler ShowingEditor;
         public event EventHandler Click;
         /// <summary>Raised when the columns shown, their order or their widths change.</summary>
@@ -660,8 +675,17 @@ namespace DevExpress.XtraGrid.Views.Grid
             var row = GetRow(rowHandle);
             if (row == null) return null;
             if (column != null && IsUnbound(column))
-                return unbound.TryGetValue(Key(row), out var values) && values.TryGetValue(column, out var v) ? v : null;
+                return UnboundData(column, row, null, true) ?? (unbound.TryGetValue(Key(row), out var values) && values.TryGetValue(column, out var v) ? v : null);
             return Fields.Find(fieldName, true)?.GetValue(row);
+        }
+
+        /// <summary>Asks the CustomUnboundColumnData handlers for an unbound cell's value (null: the view's own) or hands them the value set.</summary>
+        object UnboundData(GridColumn column, object row, object value, bool get)
+        {
+            if (CustomUnboundColumnData == null) return null;
+            var e = new CustomColumnDataEventArgs(column, row, value, get);
+            CustomUnboundColumnData(this, e);
+            return get ? e.Value : null;
         }
 
         public void SetRowCellValue(int rowHandle, GridColumn column, object value) => SetValue(rowHandle, column, column?.FieldName, value, true);
@@ -675,6 +699,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             {
                 if (!unbound.TryGetValue(Key(row), out var values)) unbound[Key(row)] = values = new Dictionary<GridColumn, object>();
                 values[column] = value;
+                UnboundData(column, row, value, false);
             }
             else if (row is DataRowView v && v.Row.Table.Columns.Contains(fieldName))
                 v.Row[fieldName] = value ?? DBNull.Value;
