@@ -162,10 +162,18 @@ Namespace BusinessLayer
         End Function
 
         ''' <summary>
-        ''' The vouchers of the month the SAT's monthly report lists (all issued in it).
+        ''' The lines of the SAT's monthly report: the vouchers issued in the month, as issued (IsCancelled
+        ''' False: state 1), then those cancelled in it (CancelledOn; IsCancelled True: state 0). A voucher
+        ''' issued and cancelled in the month is listed both ways.
         ''' </summary>
         Public Function GetComprobantesToReportTable(ByVal Year As Integer, ByVal Month As Integer) As DataTable
-            Return GetComprobantesEmitidosTable(Year, Month)
+            Dim from As New Date(Year, Month, 1)
+            Dim report As DataTable = GetComprobantesEmitidosTable(Year, Month)
+            For Each r As DataRow In report.Rows
+                r("IsCancelled") = False
+            Next
+            report.Merge(Issued("IsCancelled = 1 AND CancelledOn >= @From AND CancelledOn < @To", "@From", from, "@To", from.AddMonths(1)), False, MissingSchemaAction.Add)
+            Return report
         End Function
 
         Public Function GetComprobantesEmitidosByFecha(ByVal Fecha As Date) As DataTable
