@@ -10,7 +10,18 @@ namespace DevExpress.XtraEditors
 {
     public enum LabelAutoSizeMode { Default, None, Horizontal, Vertical }
 
-    public class XtraForm : Form { }
+    public class XtraForm : Form
+    {
+        /// <summary>
+        /// As on .NET, disposing a form shown modal ends its dialog (Cancel unless a result was set). Mono's dialog, when
+        /// its form is destroyed with no result, would leave the windows it disabled disabled: the result is set first.
+        /// </summary>
+        protected override void Dispose(bool disposing)
+        {
+            if (disposing && Modal && DialogResult == DialogResult.None) DialogResult = DialogResult.Cancel;
+            base.Dispose(disposing);
+        }
+    }
 
     public class XtraUserControl : UserControl { }
 
