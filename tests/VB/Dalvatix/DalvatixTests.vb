@@ -30,16 +30,16 @@ Public Class DalvatixTests
     End Sub
 
     ''' <summary>
-    ''' A series as the series book editor stores it, with its operation book.
+    ''' A series as the series book editor stores it, with its operation book and voucher type.
     ''' </summary>
-    Friend Shared Function NewSerie(ByVal serie As String, ByVal operationBook As Integer) As CLS_SerieInfo
+    Friend Shared Function NewSerie(ByVal serie As String, ByVal operationBook As Integer, Optional ByVal operationType As Integer = 1) As CLS_SerieInfo
         Dim bal As New CLS_SerieBAL
         Dim result As Boolean
         Call New CLS_Book().VerifyBookStruct(bal.GetSeriesBookStructure("eFacturas"), result)
         Functions.InsertinBook("eFact_Folios", New List(Of CLS_FieldValues) From {
             New CLS_FieldValues("Rfc", "AAA010101AAA"), New CLS_FieldValues("Serie", serie), New CLS_FieldValues("FirstFolio", 1),
             New CLS_FieldValues("LastFolio", 1000), New CLS_FieldValues("NextFolio", 7), New CLS_FieldValues("BookId", operationBook),
-            New CLS_FieldValues("OperationType", 1)}, Nothing)
+            New CLS_FieldValues("OperationType", operationType)}, Nothing)
         Return bal.GetSeriesBySerie(serie)
     End Function
 

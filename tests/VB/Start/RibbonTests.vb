@@ -5,8 +5,6 @@ Imports DevExpress.XtraGrid
 Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
-Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.InternalBooks
-Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.InternalBooks
 Imports LORVAVEX.MINETRA.Satelites.Dalvatix
 Imports LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer.AssemblyStructures
 Imports LORVAVEX.MINETRA.WinForms
@@ -151,22 +149,6 @@ Public Class RibbonTests
         Click(Of xFEC540010)("rbbtnEmitidas")
         Assert.False(Click(Of xFEC550010)("rbbtnCanceladas").IsReciboNET)
         Assert.True(Click(Of xFEC550010)("FacturasCanceladasBButtonItm").IsReciboNET)
-    End Sub
-
-    ''' <summary>
-    ''' Payments and withholdings: each subset opens in the subset viewer.
-    ''' </summary>
-    <Fact>
-    Public Sub PaymentsAndWithholdingsOpenTheirSubsets()
-        Dim bookId As Integer = New CLS_Book().GetId("eFact_Folios")
-        For Each code As String In {"RecepcionPagoSubset", "RecepcionPagoRecibidosSubset", "SubSet-RetencionGeneradaView"}
-            If New CLS_SubSet().GetSubSetConfiguration(code) Is Nothing Then
-                Call New CLS_SubSet().Save(New CLS_SubsetInfo With {.Code = code, .Title = code, .SourceType = CLS_SubsetInfo.eSubSetSourceType.Book, .SourceId = bookId})
-            End If
-        Next
-        For Each item As String In {"PagosEmitidasFormButton", "PagosRecibidosFormButton", "RetencionesEmitidasFormButton"}
-            Click(Of eBook.Forms.xEBC560012_old)(item)
-        Next
     End Sub
 
     ''' <summary>

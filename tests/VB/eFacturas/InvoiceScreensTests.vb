@@ -25,7 +25,7 @@ Public Class InvoiceScreensTests
 
     ''' <summary>
     ''' The SAT's monthly file: the month's vouchers queried (the file needs the query first), then written
-    ''' to the file the user names.
+    ''' to the file the user names: those issued in the month (state 1) and those cancelled in it (state 0).
     ''' </summary>
     <Fact>
     Public Sub SatFileListsTheMonthsVouchersAndWritesThem()
@@ -36,9 +36,16 @@ Public Class InvoiceScreensTests
         End If
         Try
             Voucher(1, New Date(2013, 2, 5, 9, 0, 0))
-            Dim cancelled As CLS_ComprobanteInfo = Voucher(2, New Date(2013, 2, 6, 9, 0, 0))
-            cancelled.IsCancelled = True
-            Call New CLS_ComprobanteBAL().Save(cancelled)
+            Dim cancel As Action(Of Integer, Date, Date) = Sub(folio, issued, cancelledOn)
+                                                               Dim cancelled As CLS_ComprobanteInfo = Voucher(folio, issued)
+                                                               cancelled.IsCancelled = True
+                                                               cancelled.CancelledOn = cancelledOn
+                                                               Call New CLS_ComprobanteBAL().Save(cancelled)
+                                                           End Sub
+            ' Issued and cancelled in February; issued in January, cancelled in February; issued in February, cancelled in March.
+            cancel(2, New Date(2013, 2, 6, 9, 0, 0), New Date(2013, 2, 20))
+            cancel(4, New Date(2013, 1, 30), New Date(2013, 2, 1))
+            cancel(5, New Date(2013, 2, 27), New Date(2013, 3, 2))
             Voucher(3, New Date(2013, 3, 1))
             Click(Main, "rbbtnSatFile")
             Dim screen As xFEC560010 = Opened(Of xFEC560010)()
@@ -48,14 +55,13 @@ Public Class InvoiceScreensTests
 
             Click(screen, "bbtnConsultar")
             Dim view As GridView = Member(Of GridView)(screen, "GridView1")
-            Assert.Equal({1, 2}, Folios(view))
+            Assert.Equal({1, 2, 2, 4, 5}, Folios(view))
 
             Dim file As String = IO.Path.Combine(Folder, "sat.txt")
             Click(screen, "bbtnGenerarArchivo", file)
             Dim lines As String() = IO.File.ReadAllLines(file).Where(Function(l) l.Contains("|" & Tag & "|")).ToArray()
-            Assert.Equal(2, lines.Length)
             Assert.Equal(String.Format("|XAXX010101000|{0}|1|4321|05/02/2013 09:00:00|116.00|16.00|1|I||||", Tag), lines(0))
-            Assert.EndsWith("|0|I||||", lines(1))
+            Assert.Equal({"1 1", "2 1", "5 1", "2 0", "4 0"}, lines.Select(Function(l) l.Split("|"c)(3) & " " & l.Split("|"c)(8)))
         Finally
             If company > 0 Then DataAccess.SqlHelper.ExecuteNonQuery("DELETE FROM eFact_CompanyInfo WHERE NUM_DOC = " & company, [GLOBAL].CONFIG.SystemConnectionString)
         End Try
