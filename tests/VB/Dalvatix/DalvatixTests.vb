@@ -89,6 +89,7 @@ Public Class DalvatixTests
         ' Another certificate's key does not belong to it.
         Dim other As New TestCertificate(folder, "OTR010101AB1")
         Assert.Contains("no corresponde", Assert.Throws(Of Exception)(Function() bal.LoadCertificate(made.CertificateFile, other.KeyFile, TestCertificate.Password)).Message)
+        TestCertificate.Deactivate(folder)
         IO.Directory.Delete(folder, True)
     End Sub
 

@@ -20,6 +20,15 @@ Friend Class TestCertificate
         KeyFile = name & ".key"
     End Sub
 
+    ''' <summary>
+    ''' The certificates loaded from the files of the folder are no longer in use (the certificates' book
+    ''' lives through a run, and the one in use is the latest active one).
+    ''' </summary>
+    Public Shared Sub Deactivate(ByVal folder As String)
+        LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteNonQuery(String.Format("UPDATE {0} SET IsActive = 0 WHERE CertificateFile LIKE '{1}%'",
+            LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions.GetHeaderTableName("eFact_Certificados"), folder), LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
+    End Sub
+
     Private Shared Sub OpenSsl(ByVal arguments As String)
         LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer.AssemblyStructures.CLS_eFacturacion.RunOpenSSL(arguments)
     End Sub

@@ -151,6 +151,7 @@ Public Class ConfigurationScreensTests
                 Assert.Equal({"UNO" & Tag & "AB1", "DOS" & Tag & "AB1"}, Column(list.ListGridView, "Rfc").Where(Function(r) r.Contains(Tag)).ToArray())
                 Assert.Null(list.ListGridView.Columns("KeyPassword"))
             End Sub)
+        TestCertificate.Deactivate(Folder)
     End Sub
 
     ''' <summary>
@@ -197,8 +198,12 @@ Public Class ConfigurationScreensTests
         formats.Save(New CLS_PrintTemplateInfo With {.Descripcion = "Uno " & Tag, .ReportType = "Rptx"})
         formats.Save(New CLS_PrintTemplateInfo With {.Descripcion = "Dos " & Tag, .ReportType = "Rptx"})
         Dim rules As New CLS_PrintRuleBAL
-        rules.Save(New CLS_RuleInfo With {.Nombre = "Regla uno " & Tag})
-        rules.Save(New CLS_RuleInfo With {.Nombre = "Regla dos " & Tag})
+        ' Rules of this test's series alone (a rule without conditions would fit every voucher of the run).
+        For Each name As String In {"Regla uno ", "Regla dos "}
+            Dim rule As New CLS_RuleInfo With {.Nombre = name & Tag}
+            rule.Rules.Add(New CLS_RuleInfo.CLS_RuleFieldsInfo With {.RuleFieldName = "FolioSeries", .RuleFieldValue = Tag})
+            rules.Save(rule)
+        Next
 
         Use(Of xFEC710011)("rbbtnFormatoImpresion",
             Sub(screen) Assert.Equal({"Uno " & Tag, "Dos " & Tag}, Column(Member(Of GridView)(screen, "GridView1"), "TemplateName").Where(Function(n) n.EndsWith(Tag))))

@@ -211,8 +211,7 @@ Friend Module Stamping
     ''' book holds one) is removed.
     ''' </summary>
     Friend Sub Done(ByVal folder As String, ByVal company As Integer)
-        DataAccess.SqlHelper.ExecuteNonQuery(String.Format("UPDATE {0} SET IsActive = 0 WHERE CertificateFile LIKE '{1}%'", Functions.GetHeaderTableName("eFact_Certificados"), folder),
-                                             [GLOBAL].CONFIG.SystemConnectionString)
+        TestCertificate.Deactivate(folder)
         DataAccess.SqlHelper.ExecuteNonQuery("DELETE FROM eFact_CompanyInfo WHERE NUM_DOC = " & company, [GLOBAL].CONFIG.SystemConnectionString)
     End Sub
 
