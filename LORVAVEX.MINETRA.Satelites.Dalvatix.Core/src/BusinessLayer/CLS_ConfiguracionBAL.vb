@@ -131,11 +131,12 @@ Namespace BusinessLayer
 
     ''' <summary>
     ''' The users' permissions over the invoicing screens (book eFact_Permisos: user, permission
-    ''' number, allowed).
+    ''' number, allowed). The user is kept in the field NombreUsuario: a header table's own column
+    ''' USUARIO holds who saved the document.
     ''' </summary>
     Public Class CLS_PermissionBAL
 
-        Private ReadOnly m_Book As New CLS_DalvatixBook("eFact_Permisos", "Permisos de usuario", "Usuario", "Permiso:NUMERO", "Permitido:LOGICO")
+        Private ReadOnly m_Book As New CLS_DalvatixBook("eFact_Permisos", "Permisos de usuario", "NombreUsuario", "Permiso:NUMERO", "Permitido:LOGICO")
 
         Public Function GetBookStructure(ByVal AssemblyName As String) As CLS_BookStructure
             Return m_Book.GetBookStructure(AssemblyName)
@@ -147,7 +148,7 @@ Namespace BusinessLayer
         Public Function GetUserPermissionsOverDalvatix() As LORVAVEX.PROCNASA.Classes.CLS_PERMISOS
             Dim user As LORVAVEX.PROCNASA.Classes.CLS_USUARIO = LORVAVEX.PROCNASA.GLOBAL.gUsuario
             If user Is Nothing Then Return Nothing
-            Dim rows As DataTable = m_Book.Rows("Usuario = @User", "@User", If(user.Login, ""))
+            Dim rows As DataTable = m_Book.Rows("NombreUsuario = @User", "@User", If(user.Login, ""))
             If rows.Rows.Count = 0 Then Return Nothing
             Dim result As New LORVAVEX.PROCNASA.Classes.CLS_PERMISOS
             For Each r As DataRow In rows.Rows

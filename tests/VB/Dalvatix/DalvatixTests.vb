@@ -256,9 +256,10 @@ Public Class DalvatixTests
 
     <Fact>
     Public Sub UserPermissionsAreAllWhenNoneIsSetElseTheStoredFlags()
-        [GLOBAL].gUsuario = New Classes.CLS_USUARIO With {.Login = "u" & Tag}
+        ' The restriction is saved by another user (the administrator) for user u<Tag>.
+        Functions.InsertinBook("eFact_Permisos", New List(Of CLS_FieldValues) From {New CLS_FieldValues("NombreUsuario", "u" & Tag), New CLS_FieldValues("Permiso", 11), New CLS_FieldValues("Permitido", True)}, Nothing)
         Assert.Null(New CLS_PermissionBAL().GetUserPermissionsOverDalvatix())
-        Functions.InsertinBook("eFact_Permisos", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Usuario", "u" & Tag), New CLS_FieldValues("Permiso", 11), New CLS_FieldValues("Permitido", True)}, Nothing)
+        [GLOBAL].gUsuario = New Classes.CLS_USUARIO With {.Login = "u" & Tag}
         Dim flags As Classes.CLS_PERMISOS = New CLS_PermissionBAL().GetUserPermissionsOverDalvatix()
         Assert.True(flags(11))
         Assert.False(flags(10))

@@ -107,13 +107,13 @@ Public Class ConfigurationScreensTests
         Dim permiso As Integer = New Random().Next(100000, 999999)
         Dim refused As List(Of String) = Use(Of xFER130010)("RestriccionesBarButtonItem",
             Sub(editor)
-                SaveNew(editor, "Usuario", "uno" & Tag, "Permiso", permiso, "Permitido", True)
-                SaveNew(editor, "Usuario", "dos" & Tag, "Permiso", permiso + 1, "Permitido", False)
-                SaveNew(editor, "Usuario", "tres" & Tag, "Permiso", "cinco")
+                SaveNew(editor, "NombreUsuario", "uno" & Tag, "Permiso", permiso, "Permitido", True)
+                SaveNew(editor, "NombreUsuario", "dos" & Tag, "Permiso", permiso + 1, "Permitido", False)
+                SaveNew(editor, "NombreUsuario", "tres" & Tag, "Permiso", "cinco")
             End Sub)
         Assert.Contains("Información: El valor del campo [Permiso] no es válido.", refused)
-        Assert.Equal({permiso & ":True", permiso + 1 & ":False"},
-                     Values("eFact_Permisos", "Permiso", "Permitido").Where(Function(p) p.StartsWith(CStr(permiso)) OrElse p.StartsWith(CStr(permiso + 1))).ToArray())
+        Assert.Equal({"uno" & Tag & ":" & permiso & ":True", "dos" & Tag & ":" & permiso + 1 & ":False"},
+                     Values("eFact_Permisos", "NombreUsuario", "Permiso", "Permitido").Where(Function(p) p.Contains(Tag)).ToArray())
 
         Use(Of xFEC840010)("RulersSendMailBarButtonItem",
             Sub(editor)
