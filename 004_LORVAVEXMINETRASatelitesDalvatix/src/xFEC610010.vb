@@ -21,9 +21,10 @@ Public Class xFEC610010
     ''' <summary>
     ''' Set by the callers before Show: the import direction (index of the "Importar En" item that
     ''' the screen selects), whether it processes on its own, the folder to read and whether through
-    ''' FTP.
+    ''' FTP, and the branch the vouchers are imported for (none when 0).
     ''' </summary>
     Public Property CFDDirection As CLS_ComprobanteInfo.eCFDDirection
+    Public Property Sucursal As Integer
     Public Property AutoProcess As Boolean
     Public Property Path As String = ""
     Public Property ActivarFTP As Boolean
@@ -179,7 +180,7 @@ Public Class xFEC610010
                         CfdFileName = TryCast(TempGridCheckMarksSelection.GetSelectedRow(i), DataRowView)("CfdFileName").ToString.Trim
                         xmlstring = CLS_Xml.GetXMLString(CfdFileName, "")
                         Dim objCfd As New CLS_ComprobanteBAL
-                        objCfd.ImportCFD(xmlstring, CType(ImportInRepositoryItemComboBox.Items.IndexOf(ImportInBarEditItem.EditValue), CLS_ComprobanteInfo.eCFDDirection))
+                        objCfd.ImportCFD(xmlstring, CType(ImportInRepositoryItemComboBox.Items.IndexOf(ImportInBarEditItem.EditValue), CLS_ComprobanteInfo.eCFDDirection), Sucursal)
                     Next
                     MessageBox.Show("Certificados importados correctamente.")
 

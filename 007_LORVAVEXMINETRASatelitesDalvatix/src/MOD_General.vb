@@ -1142,7 +1142,7 @@ Module MOD_General
         End If
     End Sub
     Public Sub PerformImportCfd2(ByVal Parent As Form, ByVal CFDDirection As CLS_ComprobanteInfo.eCFDDirection, Optional ByVal AutoProcess As Boolean = False, Optional ByVal Sucursal As Integer = 1)
-        Dim A As New xFEC610015
+        Dim A As New xFEC610010
         A.CFDDirection = CFDDirection
         A.AutoProcess = AutoProcess
         A.Sucursal = Sucursal
@@ -1163,7 +1163,7 @@ Module MOD_General
         ' False.
         AutoProcess_B = IIf(AutoProcess = "1", True, False)
 
-        Dim A As New xCUS010010
+        Dim A As New xFEC610010
         A.AutoProcess = AutoProcess_B
         ' The combo is locked and the category colored only in auto mode, while the direction is
         ' always Recibidas.
@@ -1205,7 +1205,7 @@ Module MOD_General
     End Sub
 
     Public Sub PerformReceivedInvoices(Parent As Form)
-        Dim myform As New xFEC630011
+        Dim myform As New xFEC630013
         If Parent IsNot Nothing Then
             myform.MdiParent = Parent
             myform.Show()
@@ -2085,7 +2085,7 @@ Module MOD_General
     End Sub
 
     Public Sub PerfomFacturacionFija()
-        Using myform As New xFEC810010
+        Using myform As New xFEC640010
             myform.ShowDialog()
         End Using
     End Sub

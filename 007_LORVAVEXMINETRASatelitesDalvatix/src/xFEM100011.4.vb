@@ -86,17 +86,17 @@ Partial Public Class xFEM100011
 
     Private Sub FacturasRecibidas3BButtonItm_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles FacturasRecibidas3BButtonItm.ItemClick
 
-        ' Each received-invoice entry opens a different screen. A new instance is built on every
-        ' click, and ShowDialog blocks the ribbon until it closes.
-        Dim dlg As xFEC630010
-        dlg = New xFEC630010()
+        ' Each received-invoice entry opens the received vouchers' screen. A new instance is built
+        ' on every click, and ShowDialog blocks the ribbon until it closes.
+        Dim dlg As xFEC630013
+        dlg = New xFEC630013()
         dlg.ShowDialog()
 
     End Sub
 
     Private Sub FacturasRecibidas4BButtonItm_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles FacturasRecibidas4BButtonItm.ItemClick
-        Dim dlg As xFEC630012
-        dlg = New xFEC630012()
+        Dim dlg As xFEC630013
+        dlg = New xFEC630013()
         dlg.ShowDialog()
     End Sub
 

@@ -96,18 +96,66 @@ Public Class CLS_Invoices
     Public Sub CopyOperation(ByVal Selection As GridCheckMarksSelection, ByVal Progress As XtraProgressControl)
         Dim copies As New List(Of Integer)
         ForEachComprobante(Selection, Progress, Sub(row, info)
-                                                    Dim operations As New CLS_OperacionBAL
-                                                    Dim op As CLS_OperacionInfo = operations.GetOperacionByComprobante(Nothing, info.OperationBookId, info.OperationId)
+                                                    Dim op As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacionByComprobante(Nothing, info.OperationBookId, info.OperationId)
                                                     If op Is Nothing Then Throw New Exception(String.Format("La factura {0}{1} no tiene prefactura.", info.FolioSeries, info.FolioNumber))
-                                                    op.FolioNumber = 0
-                                                    op.UUID = ""
-                                                    op.IsGenerated = False
-                                                    op.FechaFactura = Date.Today
-                                                    op.InvoiceDate = Nothing
-                                                    op.FechaTimbrado = Nothing
-                                                    copies.Add(operations.Save(op))
+                                                    copies.Add(CopyOperacion(op))
                                                 End Sub)
-        If copies.Count > 0 Then MessageBox.Show(String.Format("Se crearon las prefacturas: {0}.", String.Join(", ", copies)), "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        ShowCopies(copies)
+    End Sub
+
+    ''' <summary>
+    ''' Repeats each checked fixed pre-invoice (rows with NUM_DOC and BookId of its operation book)
+    ''' into a new pre-invoice and tells their numbers.
+    ''' </summary>
+    Public Sub CopyFixedOperations(ByVal Selection As GridCheckMarksSelection)
+        If Not HasSelection(Selection) Then Exit Sub
+        Dim operations As New CLS_OperacionBAL
+        Dim copies As List(Of Integer) = (From row As DataRowView In CLS_Utils.SelectedRows(Selection)
+                                          Select CopyOperacion(operations.GetOperacionByComprobante(Nothing, CInt(row("BookId")), CInt(row("NUM_DOC"))))).ToList()
+        ShowCopies(copies)
+    End Sub
+
+    ''' <summary>
+    ''' Copies the pre-invoice into a new one of its book, neither invoiced nor fixed, dated today;
+    ''' returns its number.
+    ''' </summary>
+    Private Shared Function CopyOperacion(ByVal Operacion As CLS_OperacionInfo) As Integer
+        Operacion.FolioNumber = 0
+        Operacion.UUID = ""
+        Operacion.IsGenerated = False
+        Operacion.Fija = False
+        Operacion.FechaFactura = Date.Today
+        Operacion.InvoiceDate = Nothing
+        Operacion.FechaTimbrado = Nothing
+        Return New CLS_OperacionBAL().Save(Operacion)
+    End Function
+
+    Private Shared Sub ShowCopies(ByVal Copies As List(Of Integer))
+        If Copies.Count > 0 Then MessageBox.Show(String.Format("Se crearon las prefacturas: {0}.", String.Join(", ", Copies)), "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
+    End Sub
+
+    ''' <summary>
+    ''' Captures, in the book editor, the notary public complement of the first checked voucher.
+    ''' </summary>
+    Public Sub CaptureNotaryComplement(ByVal Selection As GridCheckMarksSelection, ByVal Owner As Form)
+        If Not HasSelection(Selection) Then Exit Sub
+        Dim complements As New CLS_ComplementoNotarioBAL
+        Using editor As New eBook.xEBC110014 With {.BookId = complements.BookId(), .OnlyOneDocument = True,
+                                                   .DocumentNumber = complements.GetComplemento(CLS_Utils.Comprobante(Selection.GetSelectedRow(0)))}
+            editor.ShowDialog(Owner)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Marks the checked vouchers paid (not the cancelled nor the paid ones) and tells how many.
+    ''' </summary>
+    Public Sub Pay(ByVal Selection As GridCheckMarksSelection)
+        Dim paid As Integer = ForEachComprobante(Selection, Nothing, Sub(row, info)
+                                                                         If info.IsCancelled Then Throw New Exception(String.Format("La factura {0}{1} está cancelada.", info.FolioSeries, info.FolioNumber))
+                                                                         If info.IsPaid Then Throw New Exception(String.Format("La factura {0}{1} ya está pagada.", info.FolioSeries, info.FolioNumber))
+                                                                         m_Comprobantes.PagaComprobante(info)
+                                                                     End Sub)
+        If paid > 0 Then MessageBox.Show(String.Format("Se pagaron {0} factura(s).", paid), "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
     End Sub
 
     ''' <summary>
@@ -135,6 +183,38 @@ Public Class CLS_Invoices
                                    If Direction = CLS_ComprobanteInfo.eCFDDirection.Recibidas AndAlso CLS_FacturaPreview.AttachedPdf(info, folder) <> "" Then Exit Sub
                                    CLS_Utils.WriteFiles(folder, info, False, True)
                                End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Hands the XML of each checked voucher on to the concentrator and marks it sent there: to the
+    ''' address of its settings (ConcentradorCfg: Url, a folder or an ftp/http/file address, signed in
+    ''' with Usuario and Password) when they are active, else to the folder the user picks.
+    ''' </summary>
+    Public Sub SendToConcentrator(ByVal Selection As GridCheckMarksSelection)
+        If Not HasSelection(Selection) Then Exit Sub
+        Dim config As CLS_ConcentradorInfo = New CLS_ConcentradorBAL().LoadGeneralConfiguracion()
+        Dim target As String = If(config IsNot Nothing AndAlso config.Activo AndAlso config.Url.Trim() <> "", config.Url.Trim(), CLS_Utils.AskForFolder())
+        If target = "" Then Exit Sub
+        Dim sent As Integer = ForEachComprobante(Selection, Nothing, Sub(row, info)
+                                                                         If IO.Directory.Exists(target) Then
+                                                                             CLS_Utils.WriteFiles(target, info, True, False)
+                                                                         Else
+                                                                             Upload(target, info, config)
+                                                                         End If
+                                                                         m_Comprobantes.SetEnviadoConcentrador(info)
+                                                                     End Sub)
+        If sent > 0 Then MessageBox.Show(String.Format("Se enviaron {0} factura(s) al concentrador {1}.", sent, target), "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
+    End Sub
+
+    ''' <summary>
+    ''' Uploads the voucher's XML under its file name to the address (ftp: stored, else put).
+    ''' </summary>
+    Private Shared Sub Upload(ByVal Address As String, ByVal Info As CLS_ComprobanteInfo, ByVal Config As CLS_ConcentradorInfo)
+        Using client As New Net.WebClient
+            If Config.Usuario <> "" Then client.Credentials = New Net.NetworkCredential(Config.Usuario, Config.Password)
+            Dim file As New Uri(New Uri(Address.TrimEnd("/"c) & "/"), IO.Path.GetFileName(CLS_Utils.FileName("", Info, ".xml")))
+            client.UploadData(file, If(file.Scheme = Uri.UriSchemeFtp, Net.WebRequestMethods.Ftp.UploadFile, "PUT"), Text.Encoding.UTF8.GetBytes(Info.CFDXML))
+        End Using
     End Sub
 
     Private Sub ExportFiles(ByVal Selection As GridCheckMarksSelection, ByVal Write As Action(Of String, CLS_ComprobanteInfo))

@@ -1,11 +1,20 @@
 ''' <summary>
-''' "Facturas de los Créditos" (menu K. Facturas de los Créditos [XFEC500610]).
+''' "Facturas de los Créditos" (menu K. Facturas de los Créditos [XFEC500610]): the issued vouchers of
+''' the period that are neither paid nor cancelled; "Pagar Factura" marks the checked ones paid.
 ''' </summary>
 Public Class xFEC500610
-    Inherits DevExpress.XtraEditors.XtraForm
+    Inherits xFrmComprobantes
 
     Public Sub New()
-        Text = "Facturas de los Créditos"
+        MyBase.New("Facturas de los Créditos", CLS_ComprobanteInfo.eCFDDirection.Emitidas)
+        AddAction(AccionesRibbonPageGroup, "PagarFacturaBarButtonItem", "Pagar Factura", Sub()
+                                                                                             Invoices.Pay(Selection)
+                                                                                             Consultar()
+                                                                                         End Sub)
     End Sub
+
+    Protected Overrides Function Comprobantes(ByVal Desde As Date, ByVal Hasta As Date) As DataTable
+        Return Vouchers.GetComprobantesTable(Direction, Desde, Hasta, "(IsPaid = 0 OR IsPaid IS NULL) AND (IsCancelled = 0 OR IsCancelled IS NULL)")
+    End Function
 
 End Class

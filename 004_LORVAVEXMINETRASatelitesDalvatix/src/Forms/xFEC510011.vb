@@ -1,11 +1,21 @@
 ''' <summary>
-''' "Enviar a Concentrador" (menu G. Enviar a Concentrador [DG]).
+''' "Enviar a Concentrador" (menu G. Enviar a Concentrador [DG]): the issued vouchers of the period
+''' not yet sent to the concentrator nor cancelled; "Enviar" hands the checked ones on as the
+''' concentrator's settings say (CLS_Invoices.SendToConcentrator).
 ''' </summary>
 Public Class xFEC510011
-    Inherits DevExpress.XtraEditors.XtraForm
+    Inherits xFrmComprobantes
 
     Public Sub New()
-        Text = "Enviar a Concentrador"
+        MyBase.New("Enviar a Concentrador", CLS_ComprobanteInfo.eCFDDirection.Emitidas)
+        AddAction(AccionesRibbonPageGroup, "EnviarBarButtonItem", "Enviar", Sub()
+                                                                                Invoices.SendToConcentrator(Selection)
+                                                                                Consultar()
+                                                                            End Sub)
     End Sub
+
+    Protected Overrides Function Comprobantes(ByVal Desde As Date, ByVal Hasta As Date) As DataTable
+        Return Vouchers.GetComprobantesTable(Direction, Desde, Hasta, "(EnviadoConcentrador = 0 OR EnviadoConcentrador IS NULL) AND (IsCancelled = 0 OR IsCancelled IS NULL)")
+    End Function
 
 End Class

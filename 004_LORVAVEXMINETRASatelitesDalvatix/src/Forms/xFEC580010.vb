@@ -1,11 +1,16 @@
 ''' <summary>
-''' "CFDI Dalvatix" (menu A. CFDI Dalvatix [CCB3]).
+''' "CFDI Dalvatix" (menu A. CFDI Dalvatix [CCB3]): the folios registered in the CFDI service, that is
+''' the issued vouchers of the period that were stamped (have a UUID).
 ''' </summary>
 Public Class xFEC580010
-    Inherits DevExpress.XtraEditors.XtraForm
+    Inherits xFrmComprobantes
 
     Public Sub New()
-        Text = "CFDI Dalvatix"
+        MyBase.New("CFDI Dalvatix", CLS_ComprobanteInfo.eCFDDirection.Emitidas, "FechaTimbrado:Fecha de timbrado", "CertificateSerialNumber:Certificado", "IsCancelled:Cancelada")
     End Sub
+
+    Protected Overrides Function Comprobantes(ByVal Desde As Date, ByVal Hasta As Date) As DataTable
+        Return Vouchers.GetComprobantesTable(Direction, Desde, Hasta, "UUID <> ''")
+    End Function
 
 End Class

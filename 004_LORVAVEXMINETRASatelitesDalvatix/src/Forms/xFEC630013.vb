@@ -1,11 +1,16 @@
 ''' <summary>
-''' "Facturas Recibidas" (menu B. Facturas Recibidas; H. Facturas Recibidas2 [CEA2]).
+''' "Facturas Recibidas" (menus A./B. Facturas Recibidas; G. [CEA], H. [CEA2], I. [63] and J. [63.12]
+''' Facturas Recibidas): the received vouchers (eFact_ReceivedCFD) of the period.
 ''' </summary>
 Public Class xFEC630013
-    Inherits DevExpress.XtraEditors.XtraForm
+    Inherits xFrmComprobantes
 
     Public Sub New()
-        Text = "Facturas Recibidas"
+        MyBase.New("Facturas Recibidas", CLS_ComprobanteInfo.eCFDDirection.Recibidas, "FechaTimbrado:Fecha de timbrado")
     End Sub
+
+    Protected Overrides Function Comprobantes(ByVal Desde As Date, ByVal Hasta As Date) As DataTable
+        Return Vouchers.GetComprobantesTable(Direction, Desde, Hasta, "")
+    End Function
 
 End Class

@@ -1,11 +1,12 @@
 ''' <summary>
-''' "Conector ValidaNet-SAP(Evneren)" (menu A. Conector ValidaNet-SAP(Evneren) [82]).
+''' "Conector ValidaNet-SAP(Evneren)" (menu A. Conector ValidaNet-SAP(Evneren) [82]): the received
+''' vouchers handed on as xFEC820110 does.
 ''' </summary>
 Public Class xFEC820010
-    Inherits DevExpress.XtraEditors.XtraForm
+    Inherits xFEC820110
 
     Public Sub New()
-        Text = "Conector ValidaNet-SAP(Evneren)"
+        MyBase.New("SAP(Evneren)")
     End Sub
 
 End Class

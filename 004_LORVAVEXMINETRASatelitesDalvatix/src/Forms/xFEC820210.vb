@@ -1,17 +1,12 @@
 ''' <summary>
-''' "Conector ValidaNet-Dorvovik" (menu A. Conector ValidNet-Dorvovik [82.04]).
+''' "Conector ValidaNet-Dorvovik" (menu A. Conector ValidNet-Dorvovik [82.04]): the received vouchers
+''' handed on as xFEC820110 does.
 ''' </summary>
 Public Class xFEC820210
-    Inherits DevExpress.XtraEditors.XtraForm
-
-    Public Enum TypeSource
-        ValidaNet
-    End Enum
-
-    Public Property SourceDataFrom As TypeSource
+    Inherits xFEC820110
 
     Public Sub New()
-        Text = "Conector ValidaNet-Dorvovik"
+        MyBase.New("Dorvovik")
     End Sub
 
 End Class

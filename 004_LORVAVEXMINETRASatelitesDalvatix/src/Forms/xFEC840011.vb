@@ -1,14 +1,22 @@
 Namespace Forms
 
     ''' <summary>
-    ''' "Prefacturas Fijas" (menu E. Prefacturas Fijas [XFEC8400]).
+    ''' "Prefacturas Fijas" (menu E. Prefacturas Fijas [XFEC8400]): the pre-invoices configured as
+    ''' fixed (Fija) in the series' operation books; "Generar Prefacturas" repeats the checked ones
+    ''' into new pre-invoices.
     ''' </summary>
     Public Class xFEC840011
-        Inherits DevExpress.XtraEditors.XtraForm
+        Inherits xFrmListado
 
         Public Sub New()
-            Text = "Prefacturas Fijas"
+            MyBase.New("Prefacturas Fijas", {"FolioSerie:Serie", "NUM_DOC:Prefactura", "Rfc:RFC", "RazonSocial:Cliente", "FechaFactura:Fecha", "TotalImporte:Total"})
+            ListadoRibbonPage.Text = "Prefacturas"
+            AddAction(AccionesRibbonPageGroup, "GenerarBarButtonItem", "Generar Prefacturas", Sub() Invoices.CopyFixedOperations(Selection))
         End Sub
+
+        Protected Overrides Function Datos() As DataTable
+            Return New CLS_OperacionBAL().GetPrefacturasFijas()
+        End Function
 
     End Class
 

@@ -1,11 +1,18 @@
 ''' <summary>
-''' "Captura Complemento Notario" (menu C. Captura Complemento Notario).
+''' "Captura Complemento Notario" (menu C. Captura Complemento Notario): the issued vouchers of the
+''' period; "Complemento Notario" opens, in the book editor, the notary public complement
+''' (CLS_ComplementoNotarioBAL) joined to the first checked voucher.
 ''' </summary>
 Public Class xFEC860010
-    Inherits DevExpress.XtraEditors.XtraForm
+    Inherits xFrmComprobantes
 
     Public Sub New()
-        Text = "Captura Complemento Notario"
+        MyBase.New("Captura Complemento Notario", CLS_ComprobanteInfo.eCFDDirection.Emitidas)
+        AddAction(AccionesRibbonPageGroup, "ComplementoBarButtonItem", "Complemento Notario", Sub() Invoices.CaptureNotaryComplement(Selection, Me))
     End Sub
+
+    Protected Overrides Function Comprobantes(ByVal Desde As Date, ByVal Hasta As Date) As DataTable
+        Return Vouchers.GetComprobantesTable(Direction, Desde, Hasta, "")
+    End Function
 
 End Class

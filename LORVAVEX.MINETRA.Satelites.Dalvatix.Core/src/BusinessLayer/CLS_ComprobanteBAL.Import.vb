@@ -10,9 +10,9 @@ Namespace BusinessLayer
         ''' <summary>
         ''' Stores the CFD/CFDI of the XML text (any version: attributes are read whatever their
         ''' case, the UUID and stamping date from its TimbreFiscalDigital) as an issued or a received
-        ''' voucher; returns its number.
+        ''' voucher of the branch Sucursal (none when 0); returns its number.
         ''' </summary>
-        Public Function ImportCFD(ByVal XmlString As String, ByVal Direction As CLS_ComprobanteInfo.eCFDDirection) As Integer
+        Public Function ImportCFD(ByVal XmlString As String, ByVal Direction As CLS_ComprobanteInfo.eCFDDirection, Optional ByVal Sucursal As Integer = 0) As Integer
             Try
                 Dim root As XElement = XDocument.Parse(XmlString).Root
                 Dim emisor As XElement = Child(root, "Emisor"), receptor As XElement = Child(root, "Receptor")
@@ -26,7 +26,7 @@ Namespace BusinessLayer
                     .DigitalSeal = Attr(root, "sello"), .EmisorRFC = Attr(emisor, "rfc"), .EmisorName = Attr(emisor, "nombre"),
                     .ReceptorRfc = Attr(receptor, "rfc"), .ReceptorName = Attr(receptor, "nombre"),
                     .Iva = Number(Attr(Child(root, "Impuestos"), "totalImpuestosTrasladados")), .TasaIVA = Number(Attr(iva, "tasa") & Attr(iva, "TasaOCuota")),
-                    .UUID = Attr(timbre, "UUID"), .CFDXML = XmlString}
+                    .UUID = Attr(timbre, "UUID"), .CFDXML = XmlString, .IdSucursal = Sucursal}
                 If Attr(timbre, "FechaTimbrado") <> "" Then info.FechaTimbrado = DateTime.Parse(Attr(timbre, "FechaTimbrado"), CultureInfo.InvariantCulture)
                 Dim book As CLS_DalvatixBook = If(Direction = CLS_ComprobanteInfo.eCFDDirection.Recibidas, m_Received, m_Issued)
                 info.Id = book.Save(book.Values(info), 0)

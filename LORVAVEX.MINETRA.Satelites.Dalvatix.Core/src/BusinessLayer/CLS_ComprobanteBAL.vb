@@ -24,7 +24,8 @@ Namespace BusinessLayer
             "TasaIVA:NUMERO", "IVA:NUMERO", "Total:NUMERO", "Moneda", "FolioSeries", "FolioNumber:NUMERO", "FolioApprovalNumber:NUMERO", "Version",
             "InvoiceDate:FECHA", "Email", "IsSent:LOGICO", "IsCancelled:LOGICO", "CancelledOn:FECHA", "IsPaid:LOGICO", "OperationType:NUMERO",
             "OperationId:NUMERO", "OperationBookId:NUMERO", "SerieId:NUMERO", "UUID", "FechaTimbrado:FECHA", "CertificateSerialNumber",
-            "DigitalSeal:MEMO", "OriginalString:MEMO", "CFDXML:MEMO"}
+            "DigitalSeal:MEMO", "OriginalString:MEMO", "CFDXML:MEMO",
+            "IdSucursal:NUMERO", "EnviadoConcentrador:LOGICO"}
 
         Private ReadOnly m_Issued As New CLS_DalvatixBook(IssuedKey, "Comprobantes emitidos", Fields)
         Private ReadOnly m_Received As New CLS_DalvatixBook(ReceivedKey, "Comprobantes recibidos", Fields)
@@ -69,8 +70,15 @@ Namespace BusinessLayer
         ''' The issued vouchers that meet the condition, from every issued book, with BookId.
         ''' </summary>
         Private Function Issued(ByVal Condition As String, ByVal ParamArray Args() As Object) As DataTable
+            Return Vouchers(IssuedBooks(ConnectionString), Condition, Args)
+        End Function
+
+        ''' <summary>
+        ''' The vouchers of the books that meet the condition, with BookId.
+        ''' </summary>
+        Private Function Vouchers(ByVal Books As IEnumerable(Of CLS_BookInfo), ByVal Condition As String, ByVal Args() As Object) As DataTable
             Dim result As DataTable = Nothing
-            For Each book As CLS_BookInfo In IssuedBooks(ConnectionString)
+            For Each book As CLS_BookInfo In Books
                 Dim sql As String = String.Format("SELECT *, CVE_BLOQ AS BookId FROM [{0}] WHERE NUM_DOC > 0", book.HeaderTableName)
                 If Not String.IsNullOrEmpty(Condition) Then sql &= " AND (" & Condition & ")"
                 Dim dt As DataTable = CLS_Sql.Table(ConnectionString, sql & " ORDER BY NUM_DOC", Args)
@@ -155,6 +163,16 @@ Namespace BusinessLayer
         Public Function GetComprobantesEmitidosTable(ByVal Year As Integer, ByVal Month As Integer) As DataTable
             Dim from As New Date(Year, Month, 1)
             Return Issued("InvoiceDate >= @From AND InvoiceDate < @To", "@From", from, "@To", from.AddMonths(1))
+        End Function
+
+        ''' <summary>
+        ''' The vouchers of that direction dated from Desde to Hasta (whole days) that meet the
+        ''' condition (SQL on their fields, parameters as pairs), with BookId.
+        ''' </summary>
+        Public Function GetComprobantesTable(ByVal Direction As CLS_ComprobanteInfo.eCFDDirection, ByVal Desde As Date, ByVal Hasta As Date, ByVal Condition As String, ByVal ParamArray Args() As Object) As DataTable
+            Dim books As IEnumerable(Of CLS_BookInfo) = If(Direction = CLS_ComprobanteInfo.eCFDDirection.Recibidas, {m_Received.Book()}, IssuedBooks(ConnectionString))
+            Dim period As String = "InvoiceDate >= @Desde AND InvoiceDate < @Hasta" & If(String.IsNullOrEmpty(Condition), "", " AND (" & Condition & ")")
+            Return Vouchers(books, period, New Object() {"@Desde", Desde.Date, "@Hasta", Hasta.Date.AddDays(1)}.Concat(Args).ToArray())
         End Function
 
         Public Function GetComprobantesCanceladosTable() As DataTable
@@ -243,6 +261,14 @@ Namespace BusinessLayer
         Public Function PagaComprobante(ByVal Info As CLS_ComprobanteInfo) As Integer
             Info.IsPaid = True
             Return UpdateFields(Info, New CLS_FieldValues("IsPaid", True))
+        End Function
+
+        ''' <summary>
+        ''' Marks the voucher sent to the concentrator; returns the rows changed.
+        ''' </summary>
+        Public Function SetEnviadoConcentrador(ByVal Info As CLS_ComprobanteInfo) As Integer
+            Info.EnviadoConcentrador = True
+            Return UpdateFields(Info, New CLS_FieldValues("EnviadoConcentrador", True))
         End Function
 
         Private Function UpdateFields(ByVal Info As CLS_ComprobanteInfo, ByVal ParamArray Values() As CLS_FieldValues) As Integer

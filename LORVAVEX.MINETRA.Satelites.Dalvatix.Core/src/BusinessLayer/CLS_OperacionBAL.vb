@@ -20,7 +20,7 @@ Public Class CLS_OperacionBAL
         "TasaIva:NUMERO", "TotalIva:NUMERO", "TotalImporte:NUMERO", "IsrRetenido:NUMERO", "IvaRetenido:NUMERO", "Observaciones1", "Observaciones2", "Observaciones3",
         "Observaciones4", "Observaciones5", "Observaciones10", "ExtraNumerico10:NUMERO", "ClaveCliente", "Rfc", "RazonSocial", "NombreComercial", "Telefono", "Email",
         "Calle", "noExterior", "noInterior", "Referencia", "Colonia", "Localidad", "Municipio", "Estado", "Pais", "CodigoPostal", "IdSucursal:NUMERO",
-        "EntregarANombreComercial", "EntregarARazonSocial", "EntregarACalle", "EntregarAColonia", "EntregarAEstado", "EntregarAPais"}
+        "EntregarANombreComercial", "EntregarARazonSocial", "EntregarACalle", "EntregarAColonia", "EntregarAEstado", "EntregarAPais", "Fija:LOGICO"}
     Private Shared ReadOnly LineFieldSpecs As String() = {"Cantidad:NUMERO:D", "Unidades::D", "Identificacion::D", "Codigo::D", "Descripcion::D", "DescripcionLarga:MEMO:D",
         "ValorUnitario:NUMERO:D", "Importe:NUMERO:D", "DescuentoPorciento:NUMERO:D", "DescuentoImporte:NUMERO:D", "IepsPorcentaje:NUMERO:D", "IepsImporte:NUMERO:D",
         "IVARetPorcentaje:NUMERO:D", "IVARetImporte:NUMERO:D", "ISRRetPorcentaje:NUMERO:D", "ISRRetImporte:NUMERO:D", "ClaveProdServ::D", "ClaveUnidad::D",
@@ -74,15 +74,21 @@ Public Class CLS_OperacionBAL
     ''' </summary>
     Public Sub AlterTableFieldsOperacion()
         Try
-            Dim done As New HashSet(Of Integer)
-            For Each serie As CLS_SerieInfo In New BusinessLayer.CLS_SerieBAL With {.ConnectionString = ConnectionString}.GetSeries()
-                Dim book As CLS_BookInfo = If(serie.BookId > 0, m_Default.BookBal().GetBook(serie.BookId), Nothing)
-                If book IsNot Nothing AndAlso done.Add(book.Id) Then OperationsBook(book.Name, False).CheckFields(MOD_Funciones.AssemblyName)
+            For Each book As CLS_BookInfo In SeriesBooks()
+                OperationsBook(book.Name, False).CheckFields(MOD_Funciones.AssemblyName)
             Next
         Catch ex As Exception
             Throw New Exception("CLS_OperacionBAL.AlterTableFieldsOperacion: " & ex.Message)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' The operation books of the series, each once.
+    ''' </summary>
+    Private Function SeriesBooks() As List(Of CLS_BookInfo)
+        Return (From serie As CLS_SerieInfo In New BusinessLayer.CLS_SerieBAL With {.ConnectionString = ConnectionString}.GetSeries() Where serie.BookId > 0
+                Select m_Default.BookBal().GetBook(serie.BookId)).Where(Function(b) b IsNot Nothing).GroupBy(Function(b) b.Id).Select(Function(g) g.First()).ToList()
+    End Function
 
     ''' <summary>
     ''' The declaration of operation book BookId with the lines' IVA fields (rate and amount per
@@ -144,6 +150,19 @@ Public Class CLS_OperacionBAL
         Catch ex As Exception
             Throw New Exception("CLS_OperacionBAL.Save: " & ex.Message)
         End Try
+    End Function
+
+    ''' <summary>
+    ''' The pre-invoices marked fixed (Fija) of the series' operation books, with BookId.
+    ''' </summary>
+    Public Function GetPrefacturasFijas() As DataTable
+        Dim result As DataTable = Nothing
+        For Each book As CLS_BookInfo In SeriesBooks()
+            OperationsBook(book.Name, False).Book()
+            Dim fixed As DataTable = CLS_Sql.Table(ConnectionString, String.Format("SELECT *, CVE_BLOQ AS BookId FROM [{0}] WHERE NUM_DOC > 0 AND Fija = 1 ORDER BY NUM_DOC", book.HeaderTableName))
+            If result Is Nothing Then result = fixed Else result.Merge(fixed, False, MissingSchemaAction.Add)
+        Next
+        Return result
     End Function
 
     Private Shared Function Address(ByVal Prefix As String, ByVal Domicilio As CLS_DomicilioFiscalInfo) As IEnumerable(Of CLS_FieldValues)

@@ -45,5 +45,10 @@ Public Class CLS_ComprobanteInfo
     Public Property CertificateSerialNumber As String = ""
     Public Property UUID As String = ""
     Public Property FechaTimbrado As Date
+    ''' <summary>
+    ''' The branch (eFact_Sucursales) the voucher was imported for; 0 when none.
+    ''' </summary>
+    Public Property IdSucursal As Integer
+    Public Property EnviadoConcentrador As Boolean
 
 End Class

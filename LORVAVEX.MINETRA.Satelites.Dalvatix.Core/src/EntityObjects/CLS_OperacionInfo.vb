@@ -20,6 +20,10 @@ Public Class CLS_OperacionInfo
     Public Property UUID As String = ""
     Public Property FechaTimbrado As Date
     Public Property IsGenerated As Boolean
+    ''' <summary>
+    ''' A fixed pre-invoice, repeated into new ones (Prefacturas Fijas).
+    ''' </summary>
+    Public Property Fija As Boolean
     Public Property CondicionesPago As String = ""
     Public Property FormaPago As String = ""
     Public Property MetodoPago As String = ""
