@@ -5,6 +5,9 @@
 Public Class frmBitacoraCFDI
     Inherits xFrmComprobantes
 
+    ''' <summary>
+    ''' The vouchers are read from here on: a voucher of an earlier period may be stamped or cancelled in this one.
+    ''' </summary>
     Private Shared ReadOnly Desde1900 As New Date(1900, 1, 1)
 
     Public Sub New()

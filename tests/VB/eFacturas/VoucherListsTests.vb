@@ -143,7 +143,7 @@ Public Class VoucherListsTests
 
     ''' <summary>
     ''' The credits list the invoices neither paid nor cancelled; "Pagar Factura" marks the checked one
-    ''' paid, and the list drops it.
+    ''' paid, and the list drops it; with none checked the user is told to check one.
     ''' </summary>
     <Fact>
     Public Sub CreditsListTheUnpaidInvoicesAndPayThem()
@@ -156,13 +156,14 @@ Public Class VoucherListsTests
         Dim listed As New List(Of Integer())
         Dim said As List(Of String) = Open("FacturasCreditosBButtonItm", Sub(screen)
                                                                              listed.Add(Folios(Grid(screen)).ToArray())
+                                                                             Item(screen, "PagarFacturaBarButtonItem").PerformClick()
                                                                              TickFolio(screen, 1)
                                                                              Item(screen, "PagarFacturaBarButtonItem").PerformClick()
                                                                              listed.Add(Folios(Grid(screen)).ToArray())
                                                                          End Sub)
         Assert.Equal({New Integer() {1, 2}, New Integer() {2}}, listed)
         Assert.True(Stored(first).IsPaid)
-        Assert.Equal({"Información: Se pagaron 1 factura(s)."}, said)
+        Assert.Equal({"Aviso: Debe seleccionar al menos una factura.", "Información: Se pagaron 1 factura(s)."}, said)
     End Sub
 
     ''' <summary>
