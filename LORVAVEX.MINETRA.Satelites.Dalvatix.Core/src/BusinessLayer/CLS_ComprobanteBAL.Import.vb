@@ -9,12 +9,13 @@ Namespace BusinessLayer
 
 #Region "Import"
         ''' <summary>
-        ''' Stores the CFD/CFDI of the XML text (ReadCFD) as an issued or a received voucher; an issued
-        ''' one keeps its lines (KeepLines). Returns its number.
+        ''' Stores the CFD/CFDI of the XML text (ReadCFD) as an issued or a received voucher of the branch
+        ''' Sucursal (none when 0); an issued one keeps its lines (KeepLines). Returns its number.
         ''' </summary>
-        Public Function ImportCFD(ByVal XmlString As String, ByVal Direction As CLS_ComprobanteInfo.eCFDDirection) As Integer
+        Public Function ImportCFD(ByVal XmlString As String, ByVal Direction As CLS_ComprobanteInfo.eCFDDirection, Optional ByVal Sucursal As Integer = 0) As Integer
             Try
                 Dim info As CLS_ComprobanteInfo = ReadCFD(XmlString)
+                info.IdSucursal = Sucursal
                 Dim book As CLS_DalvatixBook = If(Direction = CLS_ComprobanteInfo.eCFDDirection.Recibidas, m_Received, m_Issued)
                 info.Id = book.Save(book.Values(info), 0)
                 info.ComprobanteBookId = book.Book().Id
