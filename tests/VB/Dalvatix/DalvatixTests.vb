@@ -256,7 +256,10 @@ Public Class DalvatixTests
 
     <Fact>
     Public Sub UserPermissionsAreAllWhenNoneIsSetElseTheStoredFlags()
+        [GLOBAL].gUsuario = New Classes.CLS_USUARIO With {.Login = "u" & Tag}
+        Assert.Null(New CLS_PermissionBAL().GetUserPermissionsOverDalvatix())
         ' The restriction is saved by another user (the administrator) for user u<Tag>.
+        [GLOBAL].gUsuario = New Classes.CLS_USUARIO With {.Login = "admin"}
         Functions.InsertinBook("eFact_Permisos", New List(Of CLS_FieldValues) From {New CLS_FieldValues("NombreUsuario", "u" & Tag), New CLS_FieldValues("Permiso", 11), New CLS_FieldValues("Permitido", True)}, Nothing)
         Assert.Null(New CLS_PermissionBAL().GetUserPermissionsOverDalvatix())
         [GLOBAL].gUsuario = New Classes.CLS_USUARIO With {.Login = "u" & Tag}

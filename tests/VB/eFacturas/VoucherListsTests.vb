@@ -124,21 +124,27 @@ Public Class VoucherListsTests
     End Sub
 
     ''' <summary>
-    ''' The invoice manager cancels the checked invoice; cancelling it again is refused.
+    ''' The invoice manager cancels the checked invoice (stamped, so the PAC cancels it); cancelling it again
+    ''' is refused.
     ''' </summary>
     <Fact>
     Public Sub InvoiceManagerCancelsTheCheckedInvoice()
-        Dim first As CLS_ComprobanteInfo = Voucher(1, Today)
-        Voucher(2, Today)
-        Dim said As List(Of String) = Open("ManagerBarButtonItem", Sub(screen)
-                                                                       Assert.Equal({1, 2}, Folios(Grid(screen)))
-                                                                       For i As Integer = 1 To 2
-                                                                           TickFolio(screen, 1)
-                                                                           Item(screen, "CancelarBarButtonItem").PerformClick()
-                                                                       Next
-                                                                   End Sub)
-        Assert.True(Stored(first).IsCancelled)
-        Assert.Contains(said, Function(s) s.EndsWith(String.Format("La factura {0}1 ya está cancelada.", Tag)))
+        Dim company As Integer = Stamping.Ready(Folder)
+        Try
+            Dim first As CLS_ComprobanteInfo = Stamping.Issued(Serie)
+            Stamping.Issued(Serie)
+            Dim said As List(Of String) = Open("ManagerBarButtonItem", Sub(screen)
+                                                                           Assert.Equal({7, 8}, Folios(Grid(screen)))
+                                                                           For i As Integer = 1 To 2
+                                                                               TickFolio(screen, 7)
+                                                                               Item(screen, "CancelarBarButtonItem").PerformClick()
+                                                                           Next
+                                                                       End Sub)
+            Assert.True(Stored(first).IsCancelled)
+            Assert.Contains(said, Function(s) s.EndsWith(String.Format("La factura {0}7 ya está cancelada.", Tag)))
+        Finally
+            Stamping.Done(Folder, company)
+        End Try
     End Sub
 
     ''' <summary>
