@@ -8,9 +8,9 @@ Imports LORVAVEX.MINETRA.Satelites.Dalvatix.EntityObjects
 ''' template in the mail template screen (eBook.Forms.xFrmMailTemplate) and keeps what it accepts.
 ''' </summary>
 Public Class xFEC220012
-    Inherits ListForm
+    Inherits xFrmListado
 
-    Public WithEvents EditarBarButtonItem As New BarButtonItem With {.Caption = "Editar", .Name = "EditarBarButtonItem"}
+    Public ReadOnly EditarBarButtonItem As BarButtonItem
     Public WithEvents HelpBarButtonItem As New BarButtonItem With {.Caption = "Documentación", .Name = "HelpBarButtonItem", .Visibility = BarItemVisibility.Never}
 
     Private m_UrlDocumentation As String = ""
@@ -30,11 +30,11 @@ Public Class xFEC220012
 
     Public Sub New()
         MyBase.New("Plantillas Correo")
-        AddItem(EditarBarButtonItem)
-        AddItem(HelpBarButtonItem)
+        EditarBarButtonItem = AddAction(AccionesRibbonPageGroup, "EditarBarButtonItem", "Editar", AddressOf Editar)
+        AddItem(AccionesRibbonPageGroup, HelpBarButtonItem)
     End Sub
 
-    Protected Overrides Function Consulta() As Object
+    Protected Overrides Function Datos() As Object
         CLS_MailTemplateBAL.VerifyDefaultTemplatesCfg()
         Return New CLS_MailTemplateBAL().GetMailTemplates()
     End Function
@@ -43,23 +43,22 @@ Public Class xFEC220012
         Process.Start(UrlDocumentation)
     End Sub
 
-    Private Sub EditarBarButtonItem_ItemClick(ByVal sender As Object, ByVal e As ItemClickEventArgs) Handles EditarBarButtonItem.ItemClick
-        Try
-            Dim template As CLS_MailTemplateInfo = TryCast(ListGridView.GetFocusedRow(), CLS_MailTemplateInfo)
-            If template Is Nothing Then Exit Sub
-            Using editor As New WinForms.eBook.Forms.xFrmMailTemplate With {.DisplaySendButton = False, .DisplayDestinatario = False,
-                .SenderEmailAddress = template.EmailSender, .DisplayName = template.DisplayName, .Subject = template.Subject, .EmailBody = template.Body}
-                If editor.ShowDialog() <> DialogResult.OK Then Exit Sub
-                template.EmailSender = editor.SenderEmailAddress
-                template.DisplayName = editor.DisplayName
-                template.Subject = editor.Subject
-                template.Body = editor.EmailBody
-            End Using
-            Call New CLS_MailTemplateBAL().Save(template)
-            ShowList()
-        Catch ex As Exception
-            MessageBox.Show(String.Format("EditarBarButtonItem_ItemClick: {0}", ex.Message))
-        End Try
+    ''' <summary>
+    ''' Edits the focused template in the mail template screen and keeps what it accepts.
+    ''' </summary>
+    Private Sub Editar()
+        Dim template As CLS_MailTemplateInfo = TryCast(ListadoGridView.GetFocusedRow(), CLS_MailTemplateInfo)
+        If template Is Nothing Then Exit Sub
+        Using editor As New WinForms.eBook.Forms.xFrmMailTemplate With {.DisplaySendButton = False, .DisplayDestinatario = False,
+            .SenderEmailAddress = template.EmailSender, .DisplayName = template.DisplayName, .Subject = template.Subject, .EmailBody = template.Body}
+            If editor.ShowDialog() <> DialogResult.OK Then Exit Sub
+            template.EmailSender = editor.SenderEmailAddress
+            template.DisplayName = editor.DisplayName
+            template.Subject = editor.Subject
+            template.Body = editor.EmailBody
+        End Using
+        Call New CLS_MailTemplateBAL().Save(template)
+        Consultar()
     End Sub
 
 End Class

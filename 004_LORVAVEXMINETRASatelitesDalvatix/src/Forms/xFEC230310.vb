@@ -5,7 +5,7 @@ Imports DevExpress.XtraEditors
 ''' of digital seal (sellos, SAT_CSD) or of approved folios (SAT_Folios), of one RFC or all.
 ''' </summary>
 Public Class xFEC230310
-    Inherits ListForm
+    Inherits xFrmListado
 
     Public ListaComboBoxEdit As New ComboBoxEdit With {.Name = "ListaComboBoxEdit"}
     Public RfcTextEdit As New TextEdit With {.Name = "RfcTextEdit"}
@@ -18,7 +18,7 @@ Public Class xFEC230310
         AddFilter("RFC:", RfcTextEdit)
     End Sub
 
-    Protected Overrides Function Consulta() As Object
+    Protected Overrides Function Datos() As Object
         If ListaComboBoxEdit.SelectedIndex = 1 Then Return SatList(New BusinessLayer.CLS_SerieBAL().GetSatFoliosTable(RfcTextEdit.Text, ""), "folios")
         Return SatList(New CLS_CertificadoBAL().GetSatCertificatesTable(RfcTextEdit.Text), "sellos")
     End Function

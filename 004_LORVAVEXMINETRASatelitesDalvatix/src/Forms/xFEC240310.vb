@@ -5,7 +5,7 @@ Imports DevExpress.XtraEditors
 ''' RFC and a series, or all.
 ''' </summary>
 Public Class xFEC240310
-    Inherits ListForm
+    Inherits xFrmListado
 
     Public RfcTextEdit As New TextEdit With {.Name = "RfcTextEdit"}
     Public SerieTextEdit As New TextEdit With {.Name = "SerieTextEdit"}
@@ -16,7 +16,7 @@ Public Class xFEC240310
         AddFilter("Serie:", SerieTextEdit)
     End Sub
 
-    Protected Overrides Function Consulta() As Object
+    Protected Overrides Function Datos() As Object
         Return SatList(New BusinessLayer.CLS_SerieBAL().GetSatFoliosTable(RfcTextEdit.Text, SerieTextEdit.Text), "folios")
     End Function
 

@@ -14,7 +14,7 @@ Namespace Forms
             AddAction(AccionesRibbonPageGroup, "GenerarBarButtonItem", "Generar Prefacturas", Sub() Invoices.CopyFixedOperations(Selection))
         End Sub
 
-        Protected Overrides Function Datos() As DataTable
+        Protected Overrides Function Datos() As Object
             Return New CLS_OperacionBAL().GetPrefacturasFijas()
         End Function
 

@@ -148,8 +148,8 @@ Public Class ConfigurationScreensTests
 
         Use(Of xFEC230210)("ListadoCertificadoBButtonItm",
             Sub(list)
-                Assert.Equal({"UNO" & Tag & "AB1", "DOS" & Tag & "AB1"}, Column(list.ListGridView, "Rfc").Where(Function(r) r.Contains(Tag)).ToArray())
-                Assert.Null(list.ListGridView.Columns("KeyPassword"))
+                Assert.Equal({"UNO" & Tag & "AB1", "DOS" & Tag & "AB1"}, Column(list.ListadoGridView, "Rfc").Where(Function(r) r.Contains(Tag)).ToArray())
+                Assert.Null(list.ListadoGridView.Columns("KeyPassword"))
             End Sub)
         TestCertificate.Deactivate(Folder)
     End Sub
@@ -174,17 +174,17 @@ Public Class ConfigurationScreensTests
             Sub(list)
                 list.RfcTextEdit.Text = rfc
                 list.ConsultarBarButtonItem.PerformClick()
-                Assert.Equal({"30001" & Tag, "30002" & Tag}, Column(list.ListGridView, "NoSerie"))
+                Assert.Equal({"30001" & Tag, "30002" & Tag}, Column(list.ListadoGridView, "NoSerie"))
                 list.ListaComboBoxEdit.SelectedIndex = 1
                 list.ConsultarBarButtonItem.PerformClick()
-                Assert.Equal({"A", "B"}, Column(list.ListGridView, "Serie"))
+                Assert.Equal({"A", "B"}, Column(list.ListadoGridView, "Serie"))
             End Sub)
         Use(Of xFEC240310)("ListaFoliosSATBButtonItm",
             Sub(list)
                 list.RfcTextEdit.Text = rfc
                 list.SerieTextEdit.Text = "B"
                 list.ConsultarBarButtonItem.PerformClick()
-                Assert.Equal({"501:900"}, Rows(list.ListGridView).Select(Function(h) list.ListGridView.GetRowCellValue(h, "FolioInicial") & ":" & list.ListGridView.GetRowCellValue(h, "FolioFinal")))
+                Assert.Equal({"501:900"}, Rows(list.ListadoGridView).Select(Function(h) list.ListadoGridView.GetRowCellValue(h, "FolioInicial") & ":" & list.ListadoGridView.GetRowCellValue(h, "FolioFinal")))
             End Sub)
     End Sub
 
@@ -225,7 +225,7 @@ Public Class ConfigurationScreensTests
         Dim seen As List(Of String) = Use(Of xFEC220012)("rbbtnPlantillaCorreo",
             Sub(list)
                 For Each edit In {(types(0), "tipo" & types(0) & "@example.com"), (types(1), "tipo" & types(1) & "@example.com"), (types(0), "no es correo")}
-                    list.ListGridView.FocusedRowHandle = Rows(list.ListGridView).Single(Function(h) CInt(list.ListGridView.GetRowCellValue(h, "OperationType")) = edit.Item1)
+                    list.ListadoGridView.FocusedRowHandle = Rows(list.ListadoGridView).Single(Function(h) CInt(list.ListadoGridView.GetRowCellValue(h, "OperationType")) = edit.Item1)
                     sender = edit.Item2
                     list.EditarBarButtonItem.PerformClick()
                 Next
