@@ -28,45 +28,6 @@ Public NotInheritable Class CLS_Utils
     End Function
 
     ''' <summary>
-    ''' Makes a list screen: Consultar, the screen's Action and Salir on a ribbon page, and the grid filling
-    ''' the rest with the columns (each "Field:Caption") after the check marks. The grid shows what Data
-    ''' gives when the screen loads and on Consultar; Action runs Act on the check marks, then lists again.
-    ''' </summary>
-    Friend Shared Sub ListScreen(ByVal Screen As LORVAVEX.MINETRA.WinForms.eBookGeneralRibbonForm, ByVal Grid As DevExpress.XtraGrid.GridControl,
-                                 ByVal View As DevExpress.XtraGrid.Views.Grid.GridView, ByVal Consultar As DevExpress.XtraBars.BarItem, ByVal Action As DevExpress.XtraBars.BarItem,
-                                 ByVal Act As Action(Of WinForms.Common.GridCheckMarksSelection), ByVal Data As Func(Of DataTable), ByVal ParamArray Columns() As String)
-        Dim group As New DevExpress.XtraBars.Ribbon.RibbonPageGroup With {.Name = "AccionesRibbonPageGroup", .Text = "Acciones"}
-        For Each item As DevExpress.XtraBars.BarItem In {Consultar, Action, Screen.ExitBarButtonItem}
-            Screen.RibbonControl.Items.Add(item)
-            group.ItemLinks.Add(item)
-        Next
-        Dim page As New DevExpress.XtraBars.Ribbon.RibbonPage With {.Name = "InicioRibbonPage", .Text = "Inicio"}
-        page.Groups.Add(group)
-        Screen.RibbonControl.Pages.Add(page)
-        Grid.MainView = View
-        View.GridControl = Grid
-        For i As Integer = 0 To Columns.Length - 1
-            View.Columns.Add(New DevExpress.XtraGrid.Columns.GridColumn With {.FieldName = Columns(i).Split(":"c)(0), .Caption = Columns(i).Split(":"c)(1), .VisibleIndex = i})
-        Next
-        Screen.ClientPanel.Controls.Add(Grid)
-        Screen.ClientSize = New Size(900, 500)
-        Dim selection As New WinForms.Common.GridCheckMarksSelection(View)
-        Dim list As Action = Sub()
-                                 Try
-                                     Grid.DataSource = Data()
-                                 Catch ex As Exception
-                                     MessageBox.Show(String.Format("{0}: {1}", Screen.GetType().Name, ex.Message))
-                                 End Try
-                             End Sub
-        AddHandler Screen.Load, Sub(sender, e) list()
-        AddHandler Consultar.ItemClick, Sub(sender, e) list()
-        AddHandler Action.ItemClick, Sub(sender, e)
-                                         Act(selection)
-                                         list()
-                                     End Sub
-    End Sub
-
-    ''' <summary>
     ''' The folder the user picks for the files, "" when cancelled.
     ''' </summary>
     Friend Shared Function AskForFolder() As String

@@ -1,6 +1,4 @@
 Imports DevExpress.XtraBars
-Imports DevExpress.XtraGrid
-Imports DevExpress.XtraGrid.Views.Grid
 Imports LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer
 
 ''' <summary>
@@ -8,18 +6,20 @@ Imports LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer
 ''' again the ticked ones (CLS_Invoices.Resellar), "Consultar" lists them again.
 ''' </summary>
 Public Class xFEC660010
-    Inherits LORVAVEX.MINETRA.WinForms.eBookGeneralRibbonForm
+    Inherits xFrmListado
 
-    Public bbtnConsultar As New BarButtonItem With {.Caption = "Consultar", .Name = "bbtnConsultar"}
-    Public bbtnResellar As New BarButtonItem With {.Caption = "Resellar", .Name = "bbtnResellar"}
-    Public GridControl1 As New GridControl With {.Name = "GridControl1", .Dock = DockStyle.Fill}
-    Public GridView1 As New GridView With {.Name = "GridView1"}
+    Public ReadOnly bbtnResellar As BarButtonItem
 
     Public Sub New()
-        Text = "Resellado"
-        CLS_Utils.ListScreen(Me, GridControl1, GridView1, bbtnConsultar, bbtnResellar, Sub(selection) Call New CLS_Invoices().Resellar(selection, Nothing),
-                             Function() New CLS_ComprobanteBAL().GetComprobantesVigentesTable(),
-                             "FolioSeries:Serie", "FolioNumber:Folio", "InvoiceDate:Fecha", "UUID:UUID", "ReceptorRFC:RFC", "ReceptorName:Cliente", "Total:Total")
+        MyBase.New("Resellado", {"FolioSeries:Serie", "FolioNumber:Folio", "InvoiceDate:Fecha", "UUID:UUID", "ReceptorRFC:RFC", "ReceptorName:Cliente", "Total:Total"})
+        bbtnResellar = AddAction(AccionesRibbonPageGroup, "bbtnResellar", "Resellar", Sub()
+                                                                                        Invoices.Resellar(Selection, Nothing)
+                                                                                        Consultar()
+                                                                                    End Sub)
     End Sub
+
+    Protected Overrides Function Datos() As Object
+        Return New CLS_ComprobanteBAL().GetComprobantesVigentesTable()
+    End Function
 
 End Class

@@ -48,7 +48,7 @@ Public Class IssuingTests
         Dim empty As Integer = Stamping.PreInvoice(Serie, "XAXX010101000")
         Click(Main, "rbbtnPendienteEmitir")
         Dim screen As xFEC500110 = Opened(Of xFEC500110)()
-        Dim view As GridView = Member(Of GridView)(screen, "GridView1")
+        Dim view As GridView = screen.ListadoGridView
         Assert.Equal(3, Tick(view, "FolioSerie", Tag))
 
         Assert.Equal({"Pregunta: ¿Desea emitir la(s) [3] prefactura(s) seleccionada(s)?", String.Format("Aviso: La prefactura {0} no tiene conceptos.", empty),
@@ -125,7 +125,7 @@ Public Class IssuingTests
         Call New CLS_CertificadoBAL().LoadCertificate(certificate.CertificateFile, certificate.KeyFile, TestCertificate.Password)
         Click(Main, "ReselloBarButtonItem")
         Dim screen As xFEC660010 = Opened(Of xFEC660010)()
-        Assert.Equal(1, Tick(Member(Of GridView)(screen, "GridView1"), "UUID", info.UUID))
+        Assert.Equal(1, Tick(screen.ListadoGridView, "UUID", info.UUID))
 
         Assert.Equal({"Pregunta: ¿Desea resellar la(s) [1] factura(s) seleccionada(s)?", "Información: Se resellaron 1 factura(s)."}, Click(screen, "bbtnResellar"))
 
