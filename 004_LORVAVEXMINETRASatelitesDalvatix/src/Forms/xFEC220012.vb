@@ -11,37 +11,16 @@ Public Class xFEC220012
     Inherits xFrmListado
 
     Public ReadOnly EditarBarButtonItem As BarButtonItem
-    Public WithEvents HelpBarButtonItem As New BarButtonItem With {.Caption = "Documentación", .Name = "HelpBarButtonItem", .Visibility = BarItemVisibility.Never}
-
-    Private m_UrlDocumentation As String = ""
-
-    ''' <summary>
-    ''' The help's address (the URLDOC argument of a launcher); Documentación opens it.
-    ''' </summary>
-    Public Property UrlDocumentation As String
-        Get
-            Return m_UrlDocumentation
-        End Get
-        Set(ByVal value As String)
-            m_UrlDocumentation = value
-            HelpBarButtonItem.Visibility = If(String.IsNullOrEmpty(value), BarItemVisibility.Never, BarItemVisibility.Always)
-        End Set
-    End Property
 
     Public Sub New()
         MyBase.New("Plantillas Correo")
         EditarBarButtonItem = AddAction(AccionesRibbonPageGroup, "EditarBarButtonItem", "Editar", AddressOf Editar)
-        AddItem(AccionesRibbonPageGroup, HelpBarButtonItem)
     End Sub
 
     Protected Overrides Function Datos() As Object
         CLS_MailTemplateBAL.VerifyDefaultTemplatesCfg()
         Return New CLS_MailTemplateBAL().GetMailTemplates()
     End Function
-
-    Private Sub HelpBarButtonItem_ItemClick(ByVal sender As Object, ByVal e As ItemClickEventArgs) Handles HelpBarButtonItem.ItemClick
-        Process.Start(UrlDocumentation)
-    End Sub
 
     ''' <summary>
     ''' Edits the focused template in the mail template screen and keeps what it accepts.

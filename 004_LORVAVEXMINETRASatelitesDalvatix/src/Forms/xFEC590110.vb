@@ -1,5 +1,4 @@
 Imports System.Xml.Linq
-Imports DevExpress.XtraBars
 
 ''' <summary>
 ''' "Documentos Relacionados" (MOD_General.PerformMenuDocRelacionClick): the documents the issued
@@ -10,25 +9,10 @@ Imports DevExpress.XtraBars
 Public Class xFEC590110
     Inherits xFrmComprobantes
 
-    Private ReadOnly m_Documentacion As BarButtonItem
-    Private m_UrlDocumentation As String = ""
-
     Public Sub New()
         MyBase.New("Documentos Relacionados", CLS_ComprobanteInfo.eCFDDirection.Emitidas, "TipoRelacion:Tipo de relación", "UUIDRelacionado:UUID relacionado",
                    "SerieRelacionado:Serie relacionada", "FolioRelacionado:Folio relacionado", "TotalRelacionado:Total relacionado")
-        m_Documentacion = AddAction(AccionesRibbonPageGroup, "DocumentacionBarButtonItem", "Documentación", Sub() Process.Start(m_UrlDocumentation))
-        m_Documentacion.Visibility = BarItemVisibility.Never
     End Sub
-
-    Public Property UrlDocumentation As String
-        Get
-            Return m_UrlDocumentation
-        End Get
-        Set(ByVal value As String)
-            m_UrlDocumentation = value
-            m_Documentacion.Visibility = If(String.IsNullOrEmpty(value), BarItemVisibility.Never, BarItemVisibility.Always)
-        End Set
-    End Property
 
     Protected Overrides Function Comprobantes(ByVal Desde As Date, ByVal Hasta As Date) As DataTable
         Dim issued As DataTable = Vouchers.GetComprobantesTable(Direction, Desde, Hasta, "CFDXML LIKE '%CfdiRelacionado%'")

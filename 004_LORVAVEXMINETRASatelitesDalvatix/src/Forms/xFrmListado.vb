@@ -10,7 +10,7 @@ Imports LORVAVEX.MINETRA.WinForms.Common
 ''' <summary>
 ''' Base of this library's lists: the rows the screen's Datos gives (a table or a list of objects; read when
 ''' the screen opens and on Consultar, with the values of its filters, AddFilter) in a grid with its find
-''' panel, and the screen's actions (AddAction). Given Columns ("Field:Caption") the grid shows those after
+''' panel, and the screen's actions (AddAction), with Documentación when the caller gives UrlDocumentation. Given Columns ("Field:Caption") the grid shows those after
 ''' check marks (Selection), on which the actions work; else the columns of the rows read.
 ''' </summary>
 Public MustInherit Class xFrmListado
@@ -22,6 +22,7 @@ Public MustInherit Class xFrmListado
     Public ConsultaRibbonPageGroup As New RibbonPageGroup With {.Name = "ConsultaRibbonPageGroup", .Text = "Consulta"}
     Public AccionesRibbonPageGroup As New RibbonPageGroup With {.Name = "AccionesRibbonPageGroup", .Text = "Acciones"}
     Public ReadOnly ConsultarBarButtonItem As BarButtonItem
+    Public ReadOnly HelpBarButtonItem As BarButtonItem
     Public FiltersPanel As New FlowLayoutPanel With {.Name = "FiltersPanel", .Dock = DockStyle.Top, .Height = 32, .Visible = False}
     Public ListadoGridControl As New GridControl With {.Name = "ListadoGridControl", .Dock = DockStyle.Fill}
     Public ListadoGridView As New GridView With {.Name = "ListadoGridView"}
@@ -30,6 +31,10 @@ Public MustInherit Class xFrmListado
     ''' The check marks; Nothing on a list of the rows' own columns.
     ''' </summary>
     Protected ReadOnly Selection As GridCheckMarksSelection
+    ''' <summary>
+    ''' The help's address (the URLDOC argument of a launcher); Documentación opens it.
+    ''' </summary>
+    Public Property UrlDocumentation As String = ""
 
 #End Region
 
@@ -41,6 +46,7 @@ Public MustInherit Class xFrmListado
         RibbonControl.Pages.Add(ListadoRibbonPage)
         ConsultarBarButtonItem = AddAction(ConsultaRibbonPageGroup, "ConsultarBarButtonItem", "Consultar", AddressOf Consultar)
         AddItem(ConsultaRibbonPageGroup, ExitBarButtonItem)
+        HelpBarButtonItem = AddAction(AccionesRibbonPageGroup, "HelpBarButtonItem", "Documentación", Sub() Process.Start(UrlDocumentation))
         ListadoGridControl.MainView = ListadoGridView
         If Columns Is Nothing Then
             ListadoGridView.OptionsBehavior.Editable = False
@@ -130,6 +136,7 @@ Public MustInherit Class xFrmListado
         FormNameBarStaticItem.Caption = Name
         VersionBarStaticItem.Caption = Application.ProductVersion
         If LORVAVEX.PROCNASA.GLOBAL.gUsuario IsNot Nothing Then UserNameBarStaticItem.Caption = LORVAVEX.PROCNASA.GLOBAL.gUsuario.Nombre
+        HelpBarButtonItem.Visibility = If(String.IsNullOrEmpty(UrlDocumentation), BarItemVisibility.Never, BarItemVisibility.Always)
         ListadoGridView.ShowFindPanel()
         Run(AddressOf Consultar)
     End Sub
