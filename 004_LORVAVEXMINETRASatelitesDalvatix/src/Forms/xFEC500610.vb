@@ -7,14 +7,11 @@ Public Class xFEC500610
 
     Public Sub New()
         MyBase.New("Facturas de los Créditos", CLS_ComprobanteInfo.eCFDDirection.Emitidas)
+        Condicion = "(IsPaid = 0 OR IsPaid IS NULL) AND (IsCancelled = 0 OR IsCancelled IS NULL)"
         AddAction(AccionesRibbonPageGroup, "PagarFacturaBarButtonItem", "Pagar Factura", Sub()
                                                                                              Invoices.Pay(Selection)
                                                                                              Consultar()
                                                                                          End Sub)
     End Sub
-
-    Protected Overrides Function Comprobantes(ByVal Desde As Date, ByVal Hasta As Date) As DataTable
-        Return Vouchers.GetComprobantesTable(Direction, Desde, Hasta, "(IsPaid = 0 OR IsPaid IS NULL) AND (IsCancelled = 0 OR IsCancelled IS NULL)")
-    End Function
 
 End Class

@@ -8,14 +8,11 @@ Public Class xFEC510011
 
     Public Sub New()
         MyBase.New("Enviar a Concentrador", CLS_ComprobanteInfo.eCFDDirection.Emitidas)
+        Condicion = "(EnviadoConcentrador = 0 OR EnviadoConcentrador IS NULL) AND (IsCancelled = 0 OR IsCancelled IS NULL)"
         AddAction(AccionesRibbonPageGroup, "EnviarBarButtonItem", "Enviar", Sub()
                                                                                 Invoices.SendToConcentrator(Selection)
                                                                                 Consultar()
                                                                             End Sub)
     End Sub
-
-    Protected Overrides Function Comprobantes(ByVal Desde As Date, ByVal Hasta As Date) As DataTable
-        Return Vouchers.GetComprobantesTable(Direction, Desde, Hasta, "(EnviadoConcentrador = 0 OR EnviadoConcentrador IS NULL) AND (IsCancelled = 0 OR IsCancelled IS NULL)")
-    End Function
 
 End Class

@@ -7,10 +7,7 @@ Public Class xFEC580010
 
     Public Sub New()
         MyBase.New("CFDI Dalvatix", CLS_ComprobanteInfo.eCFDDirection.Emitidas, "FechaTimbrado:Fecha de timbrado", "CertificateSerialNumber:Certificado", "IsCancelled:Cancelada")
+        Condicion = "UUID <> ''"
     End Sub
-
-    Protected Overrides Function Comprobantes(ByVal Desde As Date, ByVal Hasta As Date) As DataTable
-        Return Vouchers.GetComprobantesTable(Direction, Desde, Hasta, "UUID <> ''")
-    End Function
 
 End Class

@@ -9,8 +9,4 @@ Public Class xFEC630013
         MyBase.New("Facturas Recibidas", CLS_ComprobanteInfo.eCFDDirection.Recibidas, "FechaTimbrado:Fecha de timbrado")
     End Sub
 
-    Protected Overrides Function Comprobantes(ByVal Desde As Date, ByVal Hasta As Date) As DataTable
-        Return Vouchers.GetComprobantesTable(Direction, Desde, Hasta, "")
-    End Function
-
 End Class

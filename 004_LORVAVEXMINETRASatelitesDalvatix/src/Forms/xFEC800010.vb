@@ -20,8 +20,4 @@ Public Class xFEC800010
         AddAction(AccionesRibbonPageGroup, "AddendaBarButtonItem", "Addenda", Sub() Invoices.AddAddenda(Selection))
     End Sub
 
-    Protected Overrides Function Comprobantes(ByVal Desde As Date, ByVal Hasta As Date) As DataTable
-        Return Vouchers.GetComprobantesTable(Direction, Desde, Hasta, "")
-    End Function
-
 End Class

@@ -11,8 +11,4 @@ Public Class xFEC860010
         AddAction(AccionesRibbonPageGroup, "ComplementoBarButtonItem", "Complemento Notario", Sub() Invoices.CaptureNotaryComplement(Selection, Me))
     End Sub
 
-    Protected Overrides Function Comprobantes(ByVal Desde As Date, ByVal Hasta As Date) As DataTable
-        Return Vouchers.GetComprobantesTable(Direction, Desde, Hasta, "")
-    End Function
-
 End Class

@@ -24,6 +24,10 @@ Public MustInherit Class xFrmComprobantes
     ''' Issued or received: a received voucher's PDF is the one attached to it when it has one.
     ''' </summary>
     Protected Direction As CLS_ComprobanteInfo.eCFDDirection
+    ''' <summary>
+    ''' The condition (SQL on the vouchers' fields) the screen's vouchers meet; "" for all of the period.
+    ''' </summary>
+    Protected Condicion As String = ""
 
     Protected Sub New(ByVal Caption As String, ByVal Direction As CLS_ComprobanteInfo.eCFDDirection, ByVal ParamArray ExtraColumns() As String)
         MyBase.New(Caption, Columnas.Concat(ExtraColumns))
@@ -47,8 +51,11 @@ Public MustInherit Class xFrmComprobantes
     End Function
 
     ''' <summary>
-    ''' The vouchers of the period that the screen lists (rows with num_doc and BookId).
+    ''' The vouchers of the period that the screen lists (rows with num_doc and BookId): those of its
+    ''' direction that meet Condicion.
     ''' </summary>
-    Protected MustOverride Function Comprobantes(ByVal Desde As Date, ByVal Hasta As Date) As DataTable
+    Protected Overridable Function Comprobantes(ByVal Desde As Date, ByVal Hasta As Date) As DataTable
+        Return Vouchers.GetComprobantesTable(Direction, Desde, Hasta, Condicion)
+    End Function
 
 End Class
