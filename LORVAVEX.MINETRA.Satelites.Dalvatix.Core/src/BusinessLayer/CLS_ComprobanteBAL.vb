@@ -70,21 +70,7 @@ Namespace BusinessLayer
         ''' The issued vouchers that meet the condition, from every issued book, with BookId.
         ''' </summary>
         Private Function Issued(ByVal Condition As String, ByVal ParamArray Args() As Object) As DataTable
-            Return Vouchers(IssuedBooks(ConnectionString), Condition, Args)
-        End Function
-
-        ''' <summary>
-        ''' The vouchers of the books that meet the condition, with BookId.
-        ''' </summary>
-        Private Function Vouchers(ByVal Books As IEnumerable(Of CLS_BookInfo), ByVal Condition As String, ByVal Args() As Object) As DataTable
-            Dim result As DataTable = Nothing
-            For Each book As CLS_BookInfo In Books
-                Dim sql As String = String.Format("SELECT *, CVE_BLOQ AS BookId FROM [{0}] WHERE NUM_DOC > 0", book.HeaderTableName)
-                If Not String.IsNullOrEmpty(Condition) Then sql &= " AND (" & Condition & ")"
-                Dim dt As DataTable = CLS_Sql.Table(ConnectionString, sql & " ORDER BY NUM_DOC", Args)
-                If result Is Nothing Then result = dt Else result.Merge(dt, False, MissingSchemaAction.Add)
-            Next
-            Return result
+            Return CLS_DalvatixBook.BooksRows(ConnectionString, IssuedBooks(ConnectionString), Condition, Args)
         End Function
 
         ''' <summary>
@@ -179,7 +165,7 @@ Namespace BusinessLayer
         Public Function GetComprobantesTable(ByVal Direction As CLS_ComprobanteInfo.eCFDDirection, ByVal Desde As Date, ByVal Hasta As Date, ByVal Condition As String, ByVal ParamArray Args() As Object) As DataTable
             Dim books As IEnumerable(Of CLS_BookInfo) = If(Direction = CLS_ComprobanteInfo.eCFDDirection.Recibidas, {m_Received.Book()}, IssuedBooks(ConnectionString))
             Dim period As String = "InvoiceDate >= @Desde AND InvoiceDate < @Hasta" & If(String.IsNullOrEmpty(Condition), "", " AND (" & Condition & ")")
-            Return Vouchers(books, period, New Object() {"@Desde", Desde.Date, "@Hasta", Hasta.Date.AddDays(1)}.Concat(Args).ToArray())
+            Return CLS_DalvatixBook.BooksRows(ConnectionString, books, period, New Object() {"@Desde", Desde.Date, "@Hasta", Hasta.Date.AddDays(1)}.Concat(Args).ToArray())
         End Function
 
         Public Function GetComprobantesCanceladosTable() As DataTable

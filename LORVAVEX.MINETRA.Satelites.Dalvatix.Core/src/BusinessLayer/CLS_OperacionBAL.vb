@@ -156,13 +156,10 @@ Public Class CLS_OperacionBAL
     ''' The pre-invoices marked fixed (Fija) of the series' operation books, with BookId.
     ''' </summary>
     Public Function GetPrefacturasFijas() As DataTable
-        Dim result As DataTable = Nothing
-        For Each book As CLS_BookInfo In SeriesBooks()
-            OperationsBook(book.Name, False).Book()
-            Dim fixed As DataTable = CLS_Sql.Table(ConnectionString, String.Format("SELECT *, CVE_BLOQ AS BookId FROM [{0}] WHERE NUM_DOC > 0 AND Fija = 1 ORDER BY NUM_DOC", book.HeaderTableName))
-            If result Is Nothing Then result = fixed Else result.Merge(fixed, False, MissingSchemaAction.Add)
-        Next
-        Return result
+        Dim books As List(Of CLS_BookInfo) = SeriesBooks()
+        ' Each book gets the field Fija when it lacks it.
+        books.ForEach(Sub(book) OperationsBook(book.Name, False).Book())
+        Return CLS_DalvatixBook.BooksRows(ConnectionString, books, "Fija = 1")
     End Function
 
     Private Shared Function Address(ByVal Prefix As String, ByVal Domicilio As CLS_DomicilioFiscalInfo) As IEnumerable(Of CLS_FieldValues)

@@ -130,6 +130,21 @@ Namespace DataLayer
             Return CLS_Sql.Table(ConnectionString, sql & " ORDER BY NUM_DOC", Args)
         End Function
 
+        ''' <summary>
+        ''' The documents of the books that meet the condition, as Rows gives them, one book after the other,
+        ''' each with BookId (its book); Nothing when there is no book.
+        ''' </summary>
+        Friend Shared Function BooksRows(ByVal ConnectionString As String, ByVal Books As IEnumerable(Of CLS_BookInfo), ByVal Condition As String, ByVal ParamArray Args() As Object) As DataTable
+            Dim result As DataTable = Nothing
+            For Each book As CLS_BookInfo In Books
+                Dim sql As String = String.Format("SELECT *, CVE_BLOQ AS BookId FROM [{0}] WHERE NUM_DOC > 0", book.HeaderTableName)
+                If Not String.IsNullOrEmpty(Condition) Then sql &= " AND (" & Condition & ")"
+                Dim dt As DataTable = CLS_Sql.Table(ConnectionString, sql & " ORDER BY NUM_DOC", Args)
+                If result Is Nothing Then result = dt Else result.Merge(dt, False, MissingSchemaAction.Add)
+            Next
+            Return result
+        End Function
+
         Friend Function Lines(ByVal NumDoc As Integer) As DataTable
             Return CLS_Sql.Table(ConnectionString, String.Format("SELECT * FROM [{0}] WHERE num_doc = @n ORDER BY idDet", Book().DetailTableName), "@n", NumDoc)
         End Function
