@@ -21,29 +21,6 @@ Public Class ConfigurationScreensTests
     Inherits ScreenTest
 
     ''' <summary>
-    ''' Clicks the ribbon item and works on the screen of type T it opened, a child of the main form or a
-    ''' dialog; Look answers the other dialogs opened meanwhile; gives the messages and dialogs seen.
-    ''' </summary>
-    Private Function Use(Of T As Form)(ByVal item As String, ByVal work As Action(Of T), Optional ByVal look As Action(Of Form) = Nothing) As List(Of String)
-        Dim used As Boolean = False
-        Dim seen As List(Of String) = Answering(AddressOf Member(Of BarItem)(Main, item).PerformClick, look:=
-            Sub(dialog)
-                If TypeOf dialog Is T AndAlso Not used Then
-                    used = True
-                    work(CType(dialog, T))
-                ElseIf look IsNot Nothing Then
-                    look(dialog)
-                End If
-            End Sub)
-        If Not used Then
-            Dim screen As T = Opened(Of T)()
-            seen.AddRange(Answering(Sub() work(screen), look:=look))
-            screen.Close()
-        End If
-        Return seen
-    End Function
-
-    ''' <summary>
     ''' Writes the fields of the editor's document (pairs of field and value).
     ''' </summary>
     Private Shared Sub Fill(ByVal editor As eBook.xEBC110014, ParamArray values() As Object)

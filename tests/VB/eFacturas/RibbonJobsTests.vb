@@ -29,17 +29,7 @@ Public Class RibbonJobsTests
     ''' throws is thrown once the item's handler has returned.
     ''' </summary>
     Private Function Run(ByVal item As String, Optional ByVal look As Action(Of Form) = Nothing) As List(Of String)
-        Dim failure As Exception = Nothing
-        Dim said As List(Of String) = Answering(AddressOf Member(Of BarItem)(Main, item).PerformClick,
-            look:=Sub(dialog)
-                      Try
-                          If look IsNot Nothing Then look(dialog)
-                      Catch ex As Exception
-                          failure = If(failure, ex)
-                      End Try
-                  End Sub)
-        If failure IsNot Nothing Then Throw New Exception(item & ": " & failure.Message, failure)
-        Return said
+        Return Answering(AddressOf Member(Of BarItem)(Main, item).PerformClick, look:=look)
     End Function
 
     ''' <summary>

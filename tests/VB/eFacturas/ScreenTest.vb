@@ -64,6 +64,42 @@ Public MustInherit Class ScreenTest
     End Sub
 
     ''' <summary>
+    ''' Runs Act and works on the first screen of type T it opened, a dialog or a window of the main form,
+    ''' which is then closed; the other windows on the way go to Look. Gives the messages shown (the
+    ''' windows left out).
+    ''' </summary>
+    Protected Function Use(Of T As Form)(ByVal act As Action, ByVal work As Action(Of T), Optional ByVal look As Action(Of Form) = Nothing) As List(Of String)
+        ' The windows' captions: Answering lists each window it sees beside the messages.
+        Dim windows As New List(Of String)
+        Dim used As Boolean = False
+        Dim workOrLook As Action(Of Form) = Sub(form)
+                                                windows.Add(form.Text & ": ")
+                                                If TypeOf form Is T AndAlso Not used Then
+                                                    used = True
+                                                    work(CType(form, T))
+                                                ElseIf look IsNot Nothing Then
+                                                    look(form)
+                                                End If
+                                            End Sub
+        Dim said As List(Of String) = Answering(act, look:=workOrLook)
+        If Not used Then
+            Dim screen As T = Opened(Of T)()
+            used = True
+            said.AddRange(Answering(Sub() work(screen), look:=workOrLook))
+            screen.Close()
+        End If
+        said.RemoveAll(Function(s) windows.Any(Function(w) s.StartsWith(w, StringComparison.Ordinal)))
+        Return said
+    End Function
+
+    ''' <summary>
+    ''' Clicks the main form's item and works on the screen of type T it opened, as Use does.
+    ''' </summary>
+    Protected Function Use(Of T As Form)(ByVal item As String, ByVal work As Action(Of T), Optional ByVal look As Action(Of Form) = Nothing) As List(Of String)
+        Return Use(AddressOf Member(Of BarItem)(Main, item).PerformClick, work, look)
+    End Function
+
+    ''' <summary>
     ''' The screen of type T that the last action opened in the main form.
     ''' </summary>
     Protected Shared Function Opened(Of T As Form)() As T
@@ -75,28 +111,31 @@ Public MustInherit Class ScreenTest
     ''' <summary>
     ''' Runs Act, answering the dialogs it opens; gives them as "caption: text" in order. A window
     ''' that is no file, folder or message dialog is handed to Look (after Act's own handler has
-    ''' returned, so what Look opens is answered too) and closed.
+    ''' returned, so what Look opens is answered too) and closed; what Look throws is thrown once Act
+    ''' has returned.
     ''' </summary>
     Protected Function Answering(ByVal act As Action, Optional ByVal files() As String = Nothing, Optional ByVal look As Action(Of Form) = Nothing) As List(Of String)
         Dim seen As New List(Of String)
         Dim handled As New HashSet(Of Form)
         Dim pending As New Queue(Of String)(If(files, {}))
+        Dim failures As New List(Of Exception)
         Using timer As New Timer With {.Interval = 100}
             AddHandler timer.Tick,
                 Sub()
                     For Each dialog As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso Not handled.Contains(f)).ToArray()
                         handled.Add(dialog)
-                        Answer(dialog, seen, pending, look)
+                        Answer(dialog, seen, pending, look, failures)
                     Next
                 End Sub
             timer.Start()
             act()
             Application.DoEvents()
         End Using
+        If failures.Count > 0 Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failures(0)).Throw()
         Return seen
     End Function
 
-    Private Sub Answer(ByVal dialog As Form, ByVal seen As List(Of String), ByVal pending As Queue(Of String), ByVal look As Action(Of Form))
+    Private Sub Answer(ByVal dialog As Form, ByVal seen As List(Of String), ByVal pending As Queue(Of String), ByVal look As Action(Of Form), ByVal failures As List(Of Exception))
         Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
         Dim all As List(Of Control) = Descendants(dialog)
         If dialog.GetType().Name = "MessageBoxForm" Then
@@ -116,8 +155,13 @@ Public MustInherit Class ScreenTest
         Else
             seen.Add(dialog.Text & ": " & String.Join(" ", all.Select(Function(c) c.Text).Where(Function(t) t <> "")))
             dialog.BeginInvoke(Sub()
-                                   If look IsNot Nothing Then look(dialog)
-                                   dialog.Close()
+                                   Try
+                                       If look IsNot Nothing Then look(dialog)
+                                   Catch ex As Exception
+                                       failures.Add(ex)
+                                   Finally
+                                       dialog.Close()
+                                   End Try
                                End Sub)
         End If
     End Sub

@@ -28,45 +28,6 @@ Public Class VoucherListsTests
     End Sub
 
     ''' <summary>
-    ''' Runs Act and hands the list it opened (a dialog, or a window of the main form) to Look, then
-    ''' closes it; other windows on the way go to Answer. Gives the messages shown.
-    ''' </summary>
-    Private Function Open(ByVal act As Action, ByVal look As Action(Of xFrmListado), Optional ByVal answer As Action(Of Form) = Nothing) As List(Of String)
-        ' The windows' captions: Answering lists each window it sees beside the messages.
-        Dim windows As New List(Of String)
-        Dim seen As Boolean = False
-        ' A failure in a window's handler is kept and thrown once the window is closed.
-        Dim failure As Exception = Nothing
-        Dim lookOrAnswer As Action(Of Form) = Sub(form)
-                                                  windows.Add(form.Text & ": ")
-                                                  Try
-                                                      If TypeOf form Is xFrmListado AndAlso Not seen Then
-                                                          seen = True
-                                                          look(CType(form, xFrmListado))
-                                                      ElseIf answer IsNot Nothing Then
-                                                          answer(form)
-                                                      End If
-                                                  Catch ex As Exception
-                                                      If failure Is Nothing Then failure = ex
-                                                  End Try
-                                              End Sub
-        Dim said As List(Of String) = Answering(act, look:=lookOrAnswer)
-        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
-        If Not seen Then
-            Dim screen As xFrmListado = Opened(Of xFrmListado)()
-            seen = True
-            said.AddRange(Answering(Sub() look(screen), look:=lookOrAnswer))
-            screen.Close()
-        End If
-        said.RemoveAll(Function(s) windows.Any(Function(w) s.StartsWith(w, StringComparison.Ordinal)))
-        Return said
-    End Function
-
-    Private Function Open(ByVal item As String, ByVal look As Action(Of xFrmListado), Optional ByVal answer As Action(Of Form) = Nothing) As List(Of String)
-        Return Open(AddressOf Member(Of BarItem)(Main, item).PerformClick, look, answer)
-    End Function
-
-    ''' <summary>
     ''' The list's button of that name.
     ''' </summary>
     Private Shared Function Item(ByVal screen As xFrmListado, ByVal name As String) As BarItem
@@ -108,13 +69,13 @@ Public Class VoucherListsTests
         Voucher(3, Today)
         For Each item As String In {"ReceivedInvoicesBarButtonItem", "FacturasRecibidasBButtonItm", "FacturasRecibidas2BButtonItm", "FacturasRecibidas3BButtonItm", "FacturasRecibidas4BButtonItm"}
             Dim folios As List(Of Integer) = Nothing
-            Open(item, Sub(screen)
+            Use(Of xFrmListado)(item, Sub(screen)
                            Assert.IsType(Of xFEC630013)(screen)
                            folios = Me.Folios(Grid(screen))
                        End Sub)
             Assert.Equal({1, 2}, folios)
         Next
-        Dim said As List(Of String) = Open("FacturasRecibidasBButtonItm", Sub(screen)
+        Dim said As List(Of String) = Use(Of xFrmListado)("FacturasRecibidasBButtonItm", Sub(screen)
                                                                               Item(screen, "ExportarXmlBarButtonItem").PerformClick()
                                                                               Tick(Grid(screen), "FolioSeries", Tag)
                                                                               Item(screen, "ExportarXmlBarButtonItem").PerformClick()
@@ -133,7 +94,7 @@ Public Class VoucherListsTests
         Try
             Dim first As CLS_ComprobanteInfo = Stamping.Issued(Serie)
             Stamping.Issued(Serie)
-            Dim said As List(Of String) = Open("ManagerBarButtonItem", Sub(screen)
+            Dim said As List(Of String) = Use(Of xFrmListado)("ManagerBarButtonItem", Sub(screen)
                                                                            Assert.Equal({7, 8}, Folios(Grid(screen)))
                                                                            For i As Integer = 1 To 2
                                                                                TickFolio(screen, 7)
@@ -160,7 +121,7 @@ Public Class VoucherListsTests
         cancelled.IsCancelled = True
         Call New CLS_ComprobanteBAL().Save(cancelled)
         Dim listed As New List(Of Integer())
-        Dim said As List(Of String) = Open("FacturasCreditosBButtonItm", Sub(screen)
+        Dim said As List(Of String) = Use(Of xFrmListado)("FacturasCreditosBButtonItm", Sub(screen)
                                                                              listed.Add(Folios(Grid(screen)).ToArray())
                                                                              Item(screen, "PagarFacturaBarButtonItem").PerformClick()
                                                                              TickFolio(screen, 1)
@@ -184,11 +145,11 @@ Public Class VoucherListsTests
         other.ReceptorRfc = "OTR" & Tag & "A1"
         Call New CLS_ComprobanteBAL().Save(other)
         Dim folios As List(Of Integer) = Nothing
-        Open("CFDIDalvatixBarButtonItem", Sub(screen) folios = Me.Folios(Grid(screen)))
+        Use(Of xFrmListado)("CFDIDalvatixBarButtonItem", Sub(screen) folios = Me.Folios(Grid(screen)))
         Assert.Equal({1}, folios)
-        Open(Sub() Perform("PerformMenuComprobantesEmitidosByClientClick", Nothing, other.ReceptorRfc), Sub(screen) folios = Me.Folios(Grid(screen)))
+        Use(Of xFrmListado)(Sub() Perform("PerformMenuComprobantesEmitidosByClientClick", Nothing, other.ReceptorRfc), Sub(screen) folios = Me.Folios(Grid(screen)))
         Assert.Equal({2}, folios)
-        Dim said As List(Of String) = Open(Sub() Perform("PerformMenuProdByClientClick", Nothing, ""), Sub(screen) Assert.IsType(Of xFEC570010)(screen))
+        Dim said As List(Of String) = Use(Of xFrmListado)(Sub() Perform("PerformMenuProdByClientClick", Nothing, ""), Sub(screen) Assert.IsType(Of xFEC570010)(screen))
         Assert.Equal({"Aviso: xFEC570010: Indique el RFC del cliente."}, said)
     End Sub
 
@@ -205,14 +166,14 @@ Public Class VoucherListsTests
         second.CFDXML = String.Format("<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3""><cfdi:CfdiRelacionados TipoRelacion=""04""><cfdi:CfdiRelacionado UUID=""{0}"" /></cfdi:CfdiRelacionados></cfdi:Comprobante>", first.UUID)
         Call New CLS_ComprobanteBAL().Save(second)
         Dim events As List(Of String) = Nothing
-        Open(Sub() Perform("PerformBitacoraCFDI"), Sub(screen)
+        Use(Of xFrmListado)(Sub() Perform("PerformBitacoraCFDI"), Sub(screen)
                                                        Dim view As GridView = Grid(screen)
                                                        events = Rows(view).Where(Function(h) view.GetRowCellValue(h, "FolioSeries").ToString() = Tag).
                                                            Select(Function(h) view.GetRowCellValue(h, "Evento").ToString() & view.GetRowCellValue(h, "FolioNumber").ToString()).ToList()
                                                    End Sub)
         Assert.Equal({"Cancelado2", "Emitido2", "Emitido1"}, events)
         Dim related As String() = Nothing
-        Open(Sub() Perform("PerformMenuDocRelacionClick", Nothing, Nothing), Sub(screen)
+        Use(Of xFrmListado)(Sub() Perform("PerformMenuDocRelacionClick", Nothing, Nothing), Sub(screen)
                                                                                  Dim view As GridView = Grid(screen)
                                                                                  Dim h As Integer = Rows(view).Single(Function(r) view.GetRowCellValue(r, "FolioSeries").ToString() = Tag)
                                                                                  related = {"FolioNumber", "TipoRelacion", "SerieRelacionado", "FolioRelacionado"}.Select(Function(c) view.GetRowCellValue(h, c).ToString()).ToArray()
@@ -242,7 +203,7 @@ Public Class VoucherListsTests
             Dim listed As New List(Of Integer())
             For Each folio As Integer In {1, 2}
                 configure(folio = 2)
-                Open("EnvioConcentradorBarButtonItem", Sub(screen)
+                Use(Of xFrmListado)("EnvioConcentradorBarButtonItem", Sub(screen)
                                                            listed.Add(Folios(Grid(screen)).ToArray())
                                                            TickFolio(screen, folio)
                                                            Item(screen, "EnviarBarButtonItem").PerformClick()
@@ -280,14 +241,14 @@ Public Class VoucherListsTests
                             New With {.Item = "ConectorValidaNetDorvovikBButtonItm", .Caption = "Conector ValidaNet-Dorvovik", .Folios = {1}}}
             Dim caption As String = Nothing
             Dim folios As List(Of Integer) = Nothing
-            Open(source.Item, Sub(screen)
+            Use(Of xFrmListado)(source.Item, Sub(screen)
                                   caption = screen.Text
                                   folios = Me.Folios(Grid(screen))
                               End Sub)
             Assert.Equal(source.Caption, caption)
             Assert.Equal(source.Folios, folios)
         Next
-        Dim said As List(Of String) = Open("ConectorDalvatixAlbedorBButtonItm", Sub(screen)
+        Dim said As List(Of String) = Use(Of xFrmListado)("ConectorDalvatixAlbedorBButtonItm", Sub(screen)
                                                                                     Tick(Grid(screen), "FolioSeries", Tag)
                                                                                     Item(screen, "EnviarBarButtonItem").PerformClick()
                                                                                 End Sub)
@@ -308,7 +269,7 @@ Public Class VoucherListsTests
             Call New LORVAVEX.MINETRA.Satelites.Dalvatix.CLS_OperacionBAL().Save(Serie, op)
         Next
         Dim listed As Integer = 0
-        Dim said As List(Of String) = Open("PrefacturasFijasBarButtonItem", Sub(screen)
+        Dim said As List(Of String) = Use(Of xFrmListado)("PrefacturasFijasBarButtonItem", Sub(screen)
                                                                                 Item(screen, "GenerarBarButtonItem").PerformClick()
                                                                                 listed = Tick(Grid(screen), "Rfc", rfc)
                                                                                 Item(screen, "GenerarBarButtonItem").PerformClick()
@@ -331,7 +292,7 @@ Public Class VoucherListsTests
     Public Sub NotaryComplementIsCapturedJoinedToTheInvoice()
         Voucher(1, Today)
         Dim second As CLS_ComprobanteInfo = Voucher(2, Today)
-        Dim said As List(Of String) = Open("BarButtonItem1", Sub(screen)
+        Dim said As List(Of String) = Use(Of xFrmListado)("BarButtonItem1", Sub(screen)
                                                                  Item(screen, "ComplementoBarButtonItem").PerformClick()
                                                                  TickFolio(screen, 2)
                                                                  Item(screen, "ComplementoBarButtonItem").PerformClick()
