@@ -10,8 +10,9 @@ Imports LORVAVEX.MINETRA.WinForms.Common
 ''' <summary>
 ''' Base of this library's lists: the rows the screen's Datos gives (a table or a list of objects; read when
 ''' the screen opens and on Consultar, with the values of its filters, AddFilter) in a grid with its find
-''' panel, and the screen's actions (AddAction), with Documentación when the caller gives UrlDocumentation. Given Columns ("Field:Caption") the grid shows those after
-''' check marks (Selection), on which the actions work; else the columns of the rows read.
+''' panel, and the screen's actions (AddAction), with Documentación when the caller gives UrlDocumentation.
+''' Given Columns ("Field:Caption") the grid shows those after check marks (Selection), on which the actions
+''' work; else the columns of the rows read.
 ''' </summary>
 Public MustInherit Class xFrmListado
     Inherits eBookGeneralRibbonForm
