@@ -596,7 +596,7 @@ Namespace Interfaces
 
                                 Row("TipoMovimiento") = "H"
 
-                                If splitDash.Length > 8 Then
+                                If splitDash.Length = 32 Then
                                     If IsValid(splitDash(8)) Then HTManren.Add("DetExtraNumerico1", Val(splitDash(8)))
                                     If IsValid(splitDash(9)) Then HTManren.Add("DetExtraNumerico2", Val(splitDash(9)))
                                     If IsValid(splitDash(10)) Then HTManren.Add("DetExtraNumerico3", Val(splitDash(10)))
@@ -623,12 +623,12 @@ Namespace Interfaces
                                 End If
 
                                 FillRow(Row, Hashtable, CNomina)
-                                ' Overtime days and hours stay as text. The overtime type is
-                                ' padded to two characters and checked against its catalog.
-                                Row("DiasHorasExtra") = IIf(String.IsNullOrWhiteSpace(splitDash(28).Trim), DBNull.Value, splitDash(28))
-                                Row("TipoHorasExtra") = ValidateField(splitDash(29).Trim(), "TipoHorasExtra", splitDash)
-                                Row("HorasExtra") = IIf(String.IsNullOrWhiteSpace(splitDash(30).Trim), DBNull.Value, splitDash(30))
-                                Row("ImportePagadoHorasExtra") = IIf(String.IsNullOrWhiteSpace(splitDash(31).Trim), DBNull.Value, Val(splitDash(31)))
+                                ' The four overtime fields end the line: at 8, or at 28 after the 20 extras. Overtime days and
+                                ' hours stay as text. The overtime type is padded to two characters and checked against its catalog.
+                                Row("DiasHorasExtra") = IIf(String.IsNullOrWhiteSpace(splitDash(splitDash.Length - 4).Trim), DBNull.Value, splitDash(splitDash.Length - 4))
+                                Row("TipoHorasExtra") = ValidateField(splitDash(splitDash.Length - 3).Trim(), "TipoHorasExtra", splitDash)
+                                Row("HorasExtra") = IIf(String.IsNullOrWhiteSpace(splitDash(splitDash.Length - 2).Trim), DBNull.Value, splitDash(splitDash.Length - 2))
+                                Row("ImportePagadoHorasExtra") = IIf(String.IsNullOrWhiteSpace(splitDash(splitDash.Length - 1).Trim), DBNull.Value, Val(splitDash(splitDash.Length - 1)))
                                 BookDataSet.HeaderTable.Rows.Add(Row)
 
                             End If
@@ -664,7 +664,7 @@ Namespace Interfaces
 
                                     Row("TipoMovimiento") = "I"
 
-                                    If splitDash.Length > 8 Then
+                                    If splitDash.Length = 31 Then
                                         If IsValid(splitDash(8)) Then HTManren.Add("DetExtraNumerico1", Val(splitDash(8)))
                                         If IsValid(splitDash(9)) Then HTManren.Add("DetExtraNumerico2", Val(splitDash(9)))
                                         If IsValid(splitDash(10)) Then HTManren.Add("DetExtraNumerico3", Val(splitDash(10)))
@@ -691,11 +691,11 @@ Namespace Interfaces
                                     End If
 
                                     FillRow(Row, Hashtable, CNomina)
-                                    ' The stored type is passed as the rule key. Days and discount
-                                    ' must be text CInt can convert, and decimals are rounded.
-                                    Row("DiasIncapacidad") = ValidateField(splitDash(28).Trim(), "DiasIncapacidad", splitDash, Row("TipoPercepcion_Deduccion"))
-                                    Row("TipoIncapacidad") = ValidateField(splitDash(29).Trim(), "TipoIncapacidad", splitDash, Row("TipoPercepcion_Deduccion"))
-                                    Row("DescuentoIncapacidad") = ValidateField(splitDash(30).Trim(), "DescuentoIncapacidad", splitDash, Row("TipoPercepcion_Deduccion"))
+                                    ' Days, type and discount end the line: at 8, or at 28 after the 20 extras. The stored type is
+                                    ' passed as the rule key. Days and discount must be text CInt can convert, and decimals are rounded.
+                                    Row("DiasIncapacidad") = ValidateField(splitDash(splitDash.Length - 3).Trim(), "DiasIncapacidad", splitDash, Row("TipoPercepcion_Deduccion"))
+                                    Row("TipoIncapacidad") = ValidateField(splitDash(splitDash.Length - 2).Trim(), "TipoIncapacidad", splitDash, Row("TipoPercepcion_Deduccion"))
+                                    Row("DescuentoIncapacidad") = ValidateField(splitDash(splitDash.Length - 1).Trim(), "DescuentoIncapacidad", splitDash, Row("TipoPercepcion_Deduccion"))
 
                                 Else
 
@@ -735,8 +735,8 @@ Namespace Interfaces
                                 Row = BookDataSet.HeaderTable.NewRow()
 
 
-                                ' In the full DS layout the concept fields are at 1 to 5 and the
-                                ' five severance amounts at 28 to 32. The short 6-element layout
+                                ' In the full DS layouts the concept fields are at 1 to 5 and the five severance amounts end
+                                ' the line: at 8 to 12, or at 28 to 32 after the 20 extras. The short 6-element layout
                                 ' carries only those five amounts, at 1 to 5, with a fixed concept
                                 ' and no type or code.
                                 If splitDash.Length > 6 Then
@@ -757,7 +757,7 @@ Namespace Interfaces
 
                                     Row("TipoMovimiento") = "S"
 
-                                    If splitDash.Length > 8 Then
+                                    If splitDash.Length = 33 Then
                                         If IsValid(splitDash(8)) Then HTManren.Add("DetExtraNumerico1", Val(splitDash(8)))
                                         If IsValid(splitDash(9)) Then HTManren.Add("DetExtraNumerico2", Val(splitDash(9)))
                                         If IsValid(splitDash(10)) Then HTManren.Add("DetExtraNumerico3", Val(splitDash(10)))
@@ -783,11 +783,11 @@ Namespace Interfaces
                                     End If
 
                                     FillRow(Row, Hashtable, CNomina)
-                                    Row("SepTotalPagado") = IIf(String.IsNullOrWhiteSpace(splitDash(28).Trim), DBNull.Value, Val(splitDash(28)))
-                                    Row("SepNumAniosServicio") = IIf(String.IsNullOrWhiteSpace(splitDash(29).Trim), DBNull.Value, Val(splitDash(29)))
-                                    Row("SepUltimoSueldoMensOrd") = IIf(String.IsNullOrWhiteSpace(splitDash(30).Trim), DBNull.Value, Val(splitDash(30)))
-                                    Row("SepIngresoAcumulable") = IIf(String.IsNullOrWhiteSpace(splitDash(31).Trim), DBNull.Value, Val(splitDash(31)))
-                                    Row("SepIngresoNoAcumulable") = IIf(String.IsNullOrWhiteSpace(splitDash(32).Trim), DBNull.Value, Val(splitDash(32)))
+                                    Row("SepTotalPagado") = IIf(String.IsNullOrWhiteSpace(splitDash(splitDash.Length - 5).Trim), DBNull.Value, Val(splitDash(splitDash.Length - 5)))
+                                    Row("SepNumAniosServicio") = IIf(String.IsNullOrWhiteSpace(splitDash(splitDash.Length - 4).Trim), DBNull.Value, Val(splitDash(splitDash.Length - 4)))
+                                    Row("SepUltimoSueldoMensOrd") = IIf(String.IsNullOrWhiteSpace(splitDash(splitDash.Length - 3).Trim), DBNull.Value, Val(splitDash(splitDash.Length - 3)))
+                                    Row("SepIngresoAcumulable") = IIf(String.IsNullOrWhiteSpace(splitDash(splitDash.Length - 2).Trim), DBNull.Value, Val(splitDash(splitDash.Length - 2)))
+                                    Row("SepIngresoNoAcumulable") = IIf(String.IsNullOrWhiteSpace(splitDash(splitDash.Length - 1).Trim), DBNull.Value, Val(splitDash(splitDash.Length - 1)))
 
                                 Else
 

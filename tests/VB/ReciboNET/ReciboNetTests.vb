@@ -29,7 +29,7 @@ Public Class ReciboNetFixture
         ReciboNetTests.Configura()
         Dim book As New XSSFWorkbook()
         For Each claves As String In {"c_Banco 002", "c_Estado NLE", "c_PeriodicidadPago 04", "c_RiesgoPuesto 1", "c_TipoContrato 01", "c_TipoDeduccion 002",
-                                      "c_TipoPercepcion 001 019 014", "c_TipoHoras 01", "c_TipoIncapacidad 01", "c_TipoJornada 01", "c_TipoNomina O",
+                                      "c_TipoPercepcion 001 019 014 022", "c_TipoHoras 01", "c_TipoIncapacidad 01", "c_TipoJornada 01", "c_TipoNomina O",
                                       "c_TipoOtroPago 002", "c_TipoRegimen 02", "c_OrigenRecurso IP", "c_RegimenFiscal 601"}
             Dim catalogo As String() = claves.Split(" "c)
             Dim sheet = book.CreateSheet(catalogo(0))
@@ -220,6 +220,43 @@ Public Class ReciboNetTests
         ' What the importer wrote reads back: the seniority in its P form, a text interior number.
         Dim read As CLS_ReciboInfo = New CLS_ReciboDAL().GetEntityObjects(id)(0)
         Assert.Equal({"P5Y10M", "B"}, {read.Antiguedad, read.NoInterior})
+    End Sub
+
+    ''' <summary>
+    ''' Two employees: the short DI, DH and DS layouts the length check accepts beside the long ones, each read at its
+    ''' own positions (the tail fields end the line, after the 20 extras in a long one).
+    ''' </summary>
+    <Fact>
+    Public Sub TxtShortAndLongDetailLayoutsAreReadAtTheirOwnPositions()
+        Dim grupo = Function(Rfc As String) IO.File.ReadAllLines(ArchivoTxt(Rfc)).TakeWhile(Function(l) Not l.StartsWith("DP|")).ToArray()
+        Dim file As String = Path.Combine(Folder, "layouts.txt")
+        IO.File.WriteAllLines(file, grupo("PEPJ800101AB1").Concat({
+            Linea(8, "DI", "014", "014", "Incapacidad", "0", "200.00") & "|2|01|200",
+            Linea(8, "DH", "019", "019", "Horas extra", "100.00", "50.00") & "|1|01|2|150.00",
+            Linea(6, "DS", "10000", "5", "3000", "0", "10000"),
+            Linea(8, "DS", "022", "022", "Prima de antiguedad", "4000", "1000") & "|5000|6|3500|0|5000", "FR"}).Concat(grupo("LOMA750505KT4")).Concat({
+            Linea(28, "DI", "014", "014", "Incapacidad", "0", "300.00") & "|3|01|300",
+            Linea(28, "DH", "019", "019", "Horas extra", "200.00", "100.00") & "|2|01|4|300.00",
+            Linea(28, "DS", "022", "022", "Prima de antiguedad", "6000", "1000") & "|7000|7|4000|0|7000", "FR"}))
+        Dim importer As New CLS_InterfaceTxt_12
+        Dim data As CLS_BookDataset = Nothing
+        importer.ImportDocument(file, data)
+        importer.Save(data)
+        Assert.Equal("", importer.ErroMessage)
+
+        Dim rows As DataRow() = Recibos(CInt(data.HeaderTable.Rows(0)("IdBitacora")))
+        Assert.Equal({"I", "H", "S", "S", "I", "H", "S"}, rows.Select(Function(r) r("TipoMovimiento").ToString()).ToArray())
+        Dim lee = Function(Row As DataRow, Columnas As String) Columnas.Split(" "c).Select(Function(c) Val(Row(c).ToString())).ToArray()
+        Const Incapacidad As String = "DiasIncapacidad TipoIncapacidad DescuentoIncapacidad"
+        Const Horas As String = "DiasHorasExtra TipoHorasExtra HorasExtra ImportePagadoHorasExtra"
+        Const Separacion As String = "SepTotalPagado SepNumAniosServicio SepUltimoSueldoMensOrd SepIngresoAcumulable SepIngresoNoAcumulable"
+        Assert.Equal({2.0, 1.0, 200.0}, lee(rows(0), Incapacidad))
+        Assert.Equal({3.0, 1.0, 300.0}, lee(rows(4), Incapacidad))
+        Assert.Equal({1.0, 1.0, 2.0, 150.0}, lee(rows(1), Horas))
+        Assert.Equal({2.0, 1.0, 4.0, 300.0}, lee(rows(5), Horas))
+        Assert.Equal({10000.0, 5.0, 3000.0, 0.0, 10000.0}, lee(rows(2), Separacion))
+        Assert.Equal({5000.0, 6.0, 3500.0, 0.0, 5000.0}, lee(rows(3), Separacion))
+        Assert.Equal({7000.0, 7.0, 4000.0, 0.0, 7000.0}, lee(rows(6), Separacion))
     End Sub
 
     <Fact>
