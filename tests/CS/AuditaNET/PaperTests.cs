@@ -20,32 +20,21 @@ using Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions;
 namespace LORVAVEX.Tests.AuditaNET
 {
     /// <summary>
-    /// The follow-up of the suppliers' payment documents (xANP100017) with the rows it is given.
+    /// The follow-up of the suppliers' payment documents (xANP100017) on the rows of its book, which
+    /// each test fills with its own.
     /// </summary>
     [Collection("AuditaNET")]
     public class PaperTests : IDisposable
     {
         private readonly xANP100017 Form;
-        private readonly DataTable Rows = new DataTable();
+        private readonly List<Action> Ticks = new List<Action>();
         private readonly GridView View;
 
         public PaperTests()
         {
             Settings.SignIn();
-            Rows.Columns.Add("DoctodePago39");
-            Rows.Columns.Add("Notificar", typeof(bool));
-            Rows.Columns.Add("StatusP");
-            Rows.Columns.Add("Vencimiento", typeof(int));
-            for (int i = 1; i <= 6; i++)
-                Rows.Columns.Add("Plantilla" + i, typeof(bool));
-            Rows.Columns.Add("FechaRegistro", typeof(DateTime));
-            Rows.Columns.Add("FechaPago", typeof(DateTime));
-            foreach (string column in new[] { "CCPlanta", "NumeroProveedor", "Nombre", "RFCProveedor", "Factura", "Moneda" })
-                Rows.Columns.Add(column);
-            Rows.Columns.Add("Monto", typeof(decimal));
-            Rows.Columns.Add("MontoPagoFactura", typeof(decimal));
-            foreach (string column in new[] { "UUID", "PVCorreo", "ListaCorreos", "CompanyCode", "ProfitCenter" })
-                Rows.Columns.Add(column);
+            new CLS_ReporteComparativoPaper_BAL().GetReporteComparativo();
+            SqlHelper.ExecuteNonQuery("DELETE FROM ePaper_ReporteComparativo", GLOBAL.CONFIG.SystemConnectionString);
             Form = new xANP100017();
             View = Screens.Field<GridView>(Form, "ReporteComparativogridView");
         }
@@ -55,19 +44,28 @@ namespace LORVAVEX.Tests.AuditaNET
             Form.Dispose();
         }
 
+        /// <summary>
+        /// A payment document's row in the book; the template and Notificar are ticked on the screen once
+        /// it shows it.
+        /// </summary>
         private void Row(string docto, string status, int vencimiento, string factura, string proveedor = "P1", string correo = "proveedor@example.com", int plantilla = 0, bool notificar = false)
         {
-            DataRow row = Rows.Rows.Add(docto, notificar, status, vencimiento, false, false, false, false, false, false, new DateTime(2024, 3, 1), new DateTime(2024, 3, 15),
-                "PL1", proveedor, "Proveedor " + proveedor, "RFC" + proveedor, factura, "MXN", 116.5m, 116.5m, "UUID-" + factura, correo, "", "C100", "PC1");
+            object[] values = { docto, status, vencimiento, new DateTime(2024, 3, 1), new DateTime(2024, 3, 15), "PL1", proveedor, "Proveedor " + proveedor, "RFC" + proveedor,
+                factura, "MXN", 116.5, 116.5, "UUID-" + factura, correo, "", "C100", "PC1" };
+            string[] fields = { "DoctodePago39", "StatusP", "Vencimiento", "FechaRegistro", "FechaPago", "CCPlanta", "NumeroProveedor", "Nombre", "RFCProveedor", "Factura",
+                "Moneda", "Monto", "MontoPagoFactura", "UUID", "PVCorreo", "ListaCorreos", "CompanyCode", "ProfitCenter" };
+            Functions.InsertinBook("ePaper_ReporteComparativo", fields.Select((f, i) => new CLS_FieldValues(f, values[i])).ToList(), null, GLOBAL.CONFIG.SystemConnectionString);
             if (plantilla > 0)
-                row["Plantilla" + plantilla] = true;
+                Ticks.Add(() => Of(factura)["Plantilla" + plantilla] = true);
+            if (notificar)
+                Ticks.Add(() => Of(factura)["Notificar"] = true);
         }
 
         private void Show()
         {
-            Screens.Field<GridControl>(Form, "ReporteComparativogridControl").DataSource = Rows;
             Form.Show();
             Application.DoEvents();
+            Ticks.ForEach(tick => tick());
         }
 
         private int Handle(string factura)
@@ -82,7 +80,7 @@ namespace LORVAVEX.Tests.AuditaNET
 
         private DataRow Of(string factura)
         {
-            return Rows.Rows.Cast<DataRow>().Single(r => r["Factura"].ToString() == factura);
+            return ((DataTable)Screens.Field<GridControl>(Form, "ReporteComparativogridControl").DataSource).Rows.Cast<DataRow>().Single(r => r["Factura"].ToString() == factura);
         }
 
         private void Click(string item, Action<Form> answer = null)
@@ -91,8 +89,8 @@ namespace LORVAVEX.Tests.AuditaNET
         }
 
         /// <summary>
-        /// Marking a checked row marks every valid or rejected row of its payment document to be
-        /// notified, and no other row; the check marks are then cleared.
+        /// Marking with no row checked says so; marking a checked row marks every valid or rejected row
+        /// of its payment document to be notified, and no other row; the check marks are then cleared.
         /// </summary>
         [Fact]
         public void MarkingARowMarksItsPaymentDocumentToNotify()
@@ -102,6 +100,9 @@ namespace LORVAVEX.Tests.AuditaNET
             Row("D1", "C", 12, "F3");
             Row("D2", "V", 12, "F4");
             Show();
+            string message = null;
+            Click("MarcarbarButtonItem", dialog => { message = Screens.Field<string>(dialog, "msgbox_text"); dialog.Close(); });
+            Assert.Equal("No se ha seleccionado ningun complemento", message);
             Check("F1");
 
             Click("MarcarbarButtonItem");
@@ -140,10 +141,10 @@ namespace LORVAVEX.Tests.AuditaNET
         }
 
         /// <summary>
-        /// The notification of a payment document with an escalation template goes to the supplier,
-        /// with the contacts of its level in copy, the amount in words, the invoices paid and the
-        /// rejected ones; it is kept in the outbox and reported as sent, and its rows are no longer
-        /// marked, so sending again mails nothing.
+        /// Each supplier whose payment document is marked with an escalation template gets one
+        /// notification, with the contacts of its level in copy, the amount in words, the invoices paid
+        /// and the rejected ones; it is kept in the outbox and reported as sent, and its rows are no
+        /// longer marked, so sending again mails nothing.
         /// </summary>
         [Fact]
         public void NotificationGoesToTheSupplierWithTheEscalationContactsInCopy()
@@ -157,10 +158,15 @@ namespace LORVAVEX.Tests.AuditaNET
                 Contact("C100", "PC1", 2, "gerente@example.com");
                 Contact("C200", "PC1", 1, "otro@example.com");
             }
-            string docto = KioskoCore.KioskoModule.Unique("D");
-            Row(docto, "V", 12, "F9", plantilla: 6, notificar: true);
-            Row(docto, "R", 12, "F10", plantilla: 6, notificar: true);
+            string docto = KioskoCore.KioskoModule.Unique("D"), otro = KioskoCore.KioskoModule.Unique("D");
+            Row(docto, "V", 12, "F9");
+            Row(docto, "R", 12, "F10");
+            Row(otro, "V", 12, "F12", proveedor: "P2", correo: "proveedor2@example.com");
             Show();
+            Check("F9");
+            Check("F12");
+            Click("Plantilla06barButtonItem");
+            Click("MarcarbarButtonItem");
             DataTable outcome = null;
 
             Click("EnviarbarButtonItem", dialog =>
@@ -169,7 +175,8 @@ namespace LORVAVEX.Tests.AuditaNET
                 dialog.Close();
             });
 
-            Assert.Equal("Correo Enviado", outcome.Rows.Cast<DataRow>().Single()["Estatus"].ToString());
+            Assert.Equal(new[] { "Correo Enviado", "Correo Enviado" }, outcome.Rows.Cast<DataRow>().Select(r => r["Estatus"].ToString()));
+            Assert.Contains("To: proveedor2@example.com", Settings.Mails().Single(m => m.Contains(otro)));
             string mail = Settings.Mails().Single(m => m.Contains(docto));
             Assert.Contains("To: proveedor@example.com", mail);
             Assert.Contains("comprador@example.com, gerente@example.com", mail);
@@ -182,6 +189,7 @@ namespace LORVAVEX.Tests.AuditaNET
             Assert.False((bool)Of("F9")["Notificar"] || (bool)Of("F10")["Notificar"]);
             Click("EnviarbarButtonItem");
             Assert.Single(Settings.Mails(), m => m.Contains(docto));
+            Assert.Single(Settings.Mails(), m => m.Contains(otro));
             Assert.Equal(1, Convert.ToInt32(SqlHelper.ExecuteScalar("SELECT COUNT(*) FROM ePaper_OutBox WHERE DoctoPago39 = '" + docto + "'", GLOBAL.CONFIG.SystemConnectionString)));
         }
 

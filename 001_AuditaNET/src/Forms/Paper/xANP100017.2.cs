@@ -20,9 +20,9 @@ namespace AuditaNET.Forms.Paper
 {
     /// <summary>
     /// Follow-up of the suppliers' payment documents (Docto de Pago39) and their payment
-    /// complements: the rows (ReporteComparativogridView, grouped by supplier) are marked for
-    /// notification, each gets an escalation template (Plantilla 1..6) and the notifications are
-    /// mailed (EnvioNotificaciones), their outcome shown in xANP100021.
+    /// complements: the rows (book ePaper_ReporteComparativo, in ReporteComparativogridView grouped by
+    /// supplier) are marked for notification, each gets an escalation template (Plantilla 1..6) and
+    /// the notifications are mailed (EnvioNotificaciones), their outcome shown in xANP100021.
     /// </summary>
     public partial class xANP100017
     {
@@ -68,6 +68,22 @@ namespace AuditaNET.Forms.Paper
             CrearTablaTempProveedores();
             foreach (string column in new[] { "Exito", "DoctodePago39", "RFC", "Proveedor", "Nivel", "Mensaje", "Accion", "Correo", "Estatus" })
                 dt_Errores.Columns.Add(column, column == "Exito" ? typeof(bool) : typeof(string));
+        }
+
+        /// <summary>
+        /// On opening, the payment documents of the book, each with Notificar and the templates unticked
+        /// and its days due as a whole number.
+        /// </summary>
+        private void xANP100017_Load(object sender, EventArgs e)
+        {
+            DataTable documentos = new CLS_ReporteComparativoPaper_BAL().GetReporteComparativo();
+            DataTable rows = documentos.Clone();
+            rows.Columns["Vencimiento"].DataType = typeof(int);
+            foreach (string column in ReportColumns.Where(c => c == "Notificar" || c.StartsWith("Plantilla")))
+                rows.Columns.Add(column, typeof(bool)).DefaultValue = false;
+            foreach (DataRow documento in documentos.Rows)
+                rows.Rows.Add(documento.ItemArray);
+            ReporteComparativogridControl.DataSource = rows;
         }
 
         private void EnviarbarButtonItem_ItemClick(object sender, ItemClickEventArgs e)
@@ -219,6 +235,7 @@ namespace AuditaNET.Forms.Paper
             this.ClientPanel.Controls.Add(this.ReporteComparativogridControl);
             this.Name = "xANP100017";
             this.Text = "Seguimiento de Doctos de Pago39";
+            this.Load += new EventHandler(this.xANP100017_Load);
             ((System.ComponentModel.ISupportInitialize)(this.ReporteComparativogridView)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.ReporteComparativogridControl)).EndInit();
         }

@@ -39,4 +39,21 @@ namespace LORVAVEX.MINETRA.Satelites.AuditaNET.Core.BusinessLayer.Paper
                 .Rows.Cast<DataRow>().Select(r => r["Correo"].ToString().Trim()).Where(c => c != "").ToList();
         }
     }
+
+    /// <summary>
+    /// The suppliers' payment documents to follow up (book ePaper_ReporteComparativo), one document per
+    /// invoice paid: its payment document (Docto de Pago39), status (V valid, R rejected), days due,
+    /// supplier and addresses. The AuditaNET program's interface fills it.
+    /// </summary>
+    public class CLS_ReporteComparativoPaper_BAL
+    {
+        internal static readonly CLS_AuditaBook Book = new CLS_AuditaBook("ePaper_ReporteComparativo", "Seguimiento de documentos de pago de Paper", "DoctodePago39",
+            "StatusP", "Vencimiento:NUMERO", "FechaRegistro:FECHA", "FechaPago:FECHA", "CCPlanta", "NumeroProveedor", "Nombre", "RFCProveedor", "Factura", "Moneda",
+            "Monto:NUMERO", "MontoPagoFactura:NUMERO", "UUID", "PVCorreo", "ListaCorreos:MEMO", "CompanyCode", "ProfitCenter");
+
+        public DataTable GetReporteComparativo()
+        {
+            return Book.Rows("1 = 1");
+        }
+    }
 }
