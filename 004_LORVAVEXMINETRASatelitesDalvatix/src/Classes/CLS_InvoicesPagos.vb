@@ -65,13 +65,22 @@ Public Class CLS_InvoicesPagos
     End Sub
 
     ''' <summary>
-    ''' Cancels the payments as CLS_Invoices cancels vouchers; asks first when Preguntar.
+    ''' Cancels the payments as CLS_Invoices cancels vouchers; asks first when Preguntar. A payment
+    ''' refused (by the PAC, or already cancelled) stays as it is, and the user is told why.
     ''' </summary>
     Public Sub CancelarPago(ByVal NumDoc As String, ByVal Preguntar As Boolean)
         Dim list As List(Of CLS_ComprobanteInfo) = Pagos(NumDoc)
         If Preguntar AndAlso MessageBox.Show(String.Format("¿Desea cancelar {0} pago(s)?", list.Count), "Pregunta", MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then Exit Sub
         Dim invoices As New CLS_Invoices
-        list.ForEach(AddressOf invoices.CancelComprobante)
+        Dim errors As New List(Of String)
+        For Each info As CLS_ComprobanteInfo In list
+            Try
+                invoices.CancelComprobante(info)
+            Catch ex As Exception
+                errors.Add(String.Format("No se pudo cancelar el pago {0}{1}: {2}", info.FolioSeries, info.FolioNumber, ex.Message))
+            End Try
+        Next
+        If errors.Count > 0 Then MessageBox.Show(String.Join(Environment.NewLine, errors), "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Warning)
     End Sub
 
     ''' <summary>

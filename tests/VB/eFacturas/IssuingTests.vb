@@ -115,6 +115,25 @@ Public Class IssuingTests
     End Sub
 
     ''' <summary>
+    ''' MOD_General.CancelarPago: a stamped payment is cancelled through the PAC; cancelling it again, or one
+    ''' the PAC refuses, tells the user why and records nothing.
+    ''' </summary>
+    <Fact>
+    Public Sub RefusedPaymentCancellationTellsTheReason()
+        Dim payment As CLS_ComprobanteInfo = Stamping.Issued(Serie)
+        Dim unknown As CLS_ComprobanteInfo = Voucher(20, Today)
+        Dim ask As String = "Pregunta: ¿Desea cancelar 1 pago(s)?"
+        Assert.Equal({ask}, Answering(Sub() Perform("CancelarPago", payment.Id.ToString(), payment.UUID)))
+        Assert.True(Stored(payment).IsCancelled)
+
+        Assert.Equal({ask, String.Format("Aviso: No se pudo cancelar el pago {0}7: La factura {0}7 ya está cancelada.", Tag)},
+                     Answering(Sub() Perform("CancelarPago", payment.Id.ToString(), payment.UUID)))
+        Assert.Equal({ask, String.Format("Aviso: No se pudo cancelar el pago {0}20: PAC: El UUID {1} no fue timbrado por este PAC.", Tag, unknown.UUID.ToUpperInvariant())},
+                     Answering(Sub() Perform("CancelarPago", unknown.Id.ToString(), unknown.UUID)))
+        Assert.False(Stored(unknown).IsCancelled)
+    End Sub
+
+    ''' <summary>
     ''' B. Resellado: the ticked voucher is sealed again with the certificate now active and stamped again;
     ''' it keeps its number and folio and takes a new UUID, which its pre-invoice records.
     ''' </summary>

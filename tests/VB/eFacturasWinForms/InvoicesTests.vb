@@ -28,10 +28,11 @@ Public Class InvoicesTests
     End Sub
 
     ''' <summary>
-    ''' A payment voucher stamped by the PAC is cancelled once; only one not stamped can be deleted.
+    ''' A payment voucher stamped by the PAC is cancelled (a refused one: IssuingTests); only one not stamped
+    ''' can be deleted.
     ''' </summary>
     <Fact>
-    Public Sub PaymentIsCancelledOnceAndOnlyAnUnstampedOneIsDeleted()
+    Public Sub PaymentIsCancelledAndOnlyAnUnstampedOneIsDeleted()
         [GLOBAL].CONFIG = New BusinessLayer.CLS_Config99("Lorvavex")
         [GLOBAL].CONFIG.Read()
         [GLOBAL].gUsuario = New Classes.CLS_USUARIO With {.Login = "prueba"}
@@ -49,7 +50,6 @@ Public Class InvoicesTests
         Dim cancelled As CLS_ComprobanteInfo = bal.GetComprobante(New CLS_ComprobanteInfo With {.Id = stamped})
         Assert.True(cancelled.IsCancelled)
         Assert.Equal(Today, cancelled.CancelledOn.Date)
-        Assert.ThrowsAny(Of Exception)(Sub() pagos.CancelarPago(stamped.ToString(), False))
 
         Assert.ThrowsAny(Of Exception)(Sub() pagos.SuprimirPago(String.Format("{0},{1}", pending, stamped), False))
         Assert.NotNull(bal.GetComprobante(New CLS_ComprobanteInfo With {.Id = pending}))
