@@ -161,7 +161,8 @@ Public Class RibbonJobsTests
 
     ''' <summary>
     ''' Pagos Emitidos, Pagos Recibidos, Retenciones Emitidas and Retenciones: missing, the views open
-    ''' nothing and Retenciones says so; the table verification makes them over their books.
+    ''' nothing and Retenciones says so; the table verification makes them over their books, the payments'
+    ''' views listing the vouchers of type P only.
     ''' </summary>
     <Fact>
     Public Sub TableVerificationMakesThePaymentsAndWithholdingsViews()
@@ -174,15 +175,29 @@ Public Class RibbonJobsTests
         Assert.Equal({": No ha seleccionado ningún registro."}, Run("RetencionesFormButton"))
 
         VerifyTables()
+        Dim invoice As CLS_ComprobanteInfo = Voucher(41, Today)
+        Dim payment As CLS_ComprobanteInfo = Voucher(42, Today)
+        payment.CFDXML = payment.CFDXML.Replace(" Total=", " TipoDeComprobante=""P"" Total=")
+        Call New CLS_ComprobanteBAL().Save(payment)
+        Dim received As New Dictionary(Of String, String)
+        For Each tipo As String In {"P", "I"}
+            received(tipo) = Guid.NewGuid().ToString().ToUpperInvariant()
+            Call New CLS_ComprobanteBAL().ImportCFD(String.Format("<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" Version=""3.3"" Fecha=""2020-01-01T10:00:00"" TipoDeComprobante=""{0}""><cfdi:Complemento>" &
+                "<tfd:TimbreFiscalDigital xmlns:tfd=""http://www.sat.gob.mx/TimbreFiscalDigital"" UUID=""{1}"" /></cfdi:Complemento></cfdi:Comprobante>", tipo, received(tipo)), CLS_ComprobanteInfo.eCFDDirection.Recibidas)
+        Next
 
         Dim books As New CLS_Book
+        Dim shown As New List(Of List(Of String))
         For Each item As String() In {({"PagosEmitidasFormButton", "eFact_Cfds"}), ({"PagosRecibidosFormButton", "eFact_ReceivedCFD"}),
                                       ({"RetencionesEmitidasFormButton", "eFact_Retenciones"})}
             Run(item(0))
             Dim viewer As eBook.Forms.xEBC560012_old = Opened(Of eBook.Forms.xEBC560012_old)()
             Assert.Equal(books.GetId(item(1)), viewer.SubSet.SourceId)
+            shown.Add(Column(Member(Of GridView)(viewer, "SubSetGridView"), "UUID"))
             viewer.Close()
         Next
+        Assert.Equal({True, False}, {shown(0).Contains(payment.UUID), shown(0).Contains(invoice.UUID)})
+        Assert.Equal({True, False}, {shown(1).Contains(received("P")), shown(1).Contains(received("I"))})
         Dim integrador As Integer = 0
         Run("RetencionesFormButton", Sub(screen) integrador = CType(screen, eBook.Forms.xEBC860010).CtrL_SeguimientoEmpresas1.idConfigIntegrador)
         Assert.Equal(books.GetId("eFact_Retenciones"), New CLS_IntegradorConfigBAL().GetEntityObject(integrador).BookId)

@@ -58,25 +58,26 @@ Namespace BusinessLayer.AssemblyStructures
 
         ''' <summary>
         ''' The installation: the module's books, then what the main menu opens over them when missing:
-        ''' the subsets of the payments issued and received and of the withholdings issued, and the
-        ''' withholdings' integrator.
+        ''' the subsets of the payments issued and received (the vouchers of type P only) and of the
+        ''' withholdings issued, and the withholdings' integrator.
         ''' </summary>
         Public Overrides Function ExecuteAssemblyBookStructure() As Integer
             Dim result As Integer = MyBase.ExecuteAssemblyBookStructure()
             Dim books As New CLS_Book
             Dim retenciones As Integer = books.GetId("eFact_Retenciones")
-            VerifySubset("RecepcionPagoSubset", "Pagos emitidos", books.GetId(CLS_ComprobanteBAL.IssuedKey))
-            VerifySubset("RecepcionPagoRecibidosSubset", "Pagos recibidos", books.GetId(CLS_ComprobanteBAL.ReceivedKey))
+            Const pagos As String = "CFDXML LIKE '%TipoDeComprobante=""P""%'"
+            VerifySubset("RecepcionPagoSubset", "Pagos emitidos", books.GetId(CLS_ComprobanteBAL.IssuedKey), pagos)
+            VerifySubset("RecepcionPagoRecibidosSubset", "Pagos recibidos", books.GetId(CLS_ComprobanteBAL.ReceivedKey), pagos)
             VerifySubset("SubSet-RetencionGeneradaView", "Retenciones emitidas", retenciones)
             Call New CLS_IntegradorConfigBAL().GetOrCreate("eIntegradorRetenciones", retenciones)
             Return result
         End Function
 
-        Private Shared Sub VerifySubset(ByVal Code As String, ByVal Title As String, ByVal BookId As Integer)
+        Private Shared Sub VerifySubset(ByVal Code As String, ByVal Title As String, ByVal BookId As Integer, Optional ByVal Filter As String = "")
             Dim subsets As New CLS_SubSet
             If subsets.GetSubSetConfiguration(Code) Is Nothing Then
                 subsets.Save(New CLS_SubsetInfo With {.Code = Code, .Title = Title, .SourceType = CLS_SubsetInfo.eSubSetSourceType.Book, .SourceId = BookId,
-                                                      .DisplayExcelButton = True, .DisplayPreviewButton = True})
+                                                      .Filter = Filter, .DisplayExcelButton = True, .DisplayPreviewButton = True})
             End If
         End Sub
 
