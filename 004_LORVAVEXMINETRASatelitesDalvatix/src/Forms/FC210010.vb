@@ -4,9 +4,9 @@ Imports LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer
 ''' <summary>
 ''' "Nueva Operación" (menus A. Nueva Factura [CA] and I. Nueva Prefactura [130110]): picks the
 ''' series (cboSerie, its value the series' Id); Serie is the chosen one and OperationBook the book
-''' of its pre-invoices (0 while none is chosen). Aceptar on an ordinary series then shows that book
-''' on a new document (a payment series' pre-invoice is made by xFEC590010); the dialog ends OK
-''' when the document was saved.
+''' of its pre-invoices (0 while none is chosen). Aceptar on an ordinary series then starts a new
+''' pre-invoice of the series dated today, as xFEC130110 does, and shows that book on it (a payment
+''' series' pre-invoice is made by xFEC590010); the dialog ends OK when the document was saved.
 ''' </summary>
 Public Class FC210010
     Inherits LORVAVEX.PROCNASA.Forms.Generic.xFrmSimpleComboSelector
@@ -41,7 +41,8 @@ Public Class FC210010
         Try
             Dim tipo As CLS_TipoComprobanteInfo = New CLS_TipoComprobanteBAL().GetTipoComprobante(Serie.OperationType)
             If tipo IsNot Nothing AndAlso tipo.TipoOperacion = TipoOperacion.Pagos Then Exit Sub
-            Using editor As New WinForms.eBook.xEBC110014 With {.BookId = OperationBook, .OnlyOneDocument = True}
+            Dim numero As Integer = New CLS_OperacionBAL().Save(Serie, New CLS_OperacionInfo With {.FechaFactura = Date.Today})
+            Using editor As New WinForms.eBook.xEBC110014 With {.BookId = OperationBook, .OnlyOneDocument = True, .DocumentNumber = numero}
                 DialogResult = editor.ShowDialog()
             End Using
         Catch ex As Exception

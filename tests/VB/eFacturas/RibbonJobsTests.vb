@@ -116,16 +116,26 @@ Public Class RibbonJobsTests
     End Function
 
     ''' <summary>
-    ''' Nueva Factura on an ordinary series: the series' operation book opens on a new document, saved
-    ''' there; cancelled, nothing opens.
+    ''' Nueva Factura on an ordinary series: the series' operation book opens on a new pre-invoice of the
+    ''' series dated today, saved there and pending in Pendientes Emitir under its series; cancelled,
+    ''' nothing opens.
     ''' </summary>
     <Fact>
     Public Sub NewInvoiceShowsTheSeriesOperationBook()
         Dim serie As CLS_SerieInfo = DalvatixTests.NewSerie(Tag, Operations)
         Assert.Single(Run("rbbtnNueva", Sub(dialog) dialog.CancelButton.PerformClick()))
 
-        Assert.Equal({0, 0}, NewDocument("rbbtnNueva", serie, "NVA" & Tag & "A1"))
-        Assert.Single(PreInvoices(Operations, "NVA" & Tag & "A1"))
+        Dim made As Integer() = NewDocument("rbbtnNueva", serie, "NVA" & Tag & "A1")
+        Dim saved As CLS_OperacionInfo = Assert.Single(PreInvoices(Operations, "NVA" & Tag & "A1"))
+        Assert.Equal({made(1).ToString(), Tag, Today.ToString()}, {saved.Id.ToString(), saved.FolioSerie, saved.FechaFactura.ToString()})
+        Dim company As Integer = Stamping.Ready(Folder)
+        Try
+            Run("rbbtnPendienteEmitir")
+            Dim view As GridView = Opened(Of xFEC500110)().ListadoGridView
+            Assert.Equal({made(1).ToString()}, Rows(view).Where(Function(h) CStr(view.GetRowCellValue(h, "FolioSerie")) = Tag).Select(Function(h) CStr(view.GetRowCellValue(h, "NUM_DOC"))))
+        Finally
+            Stamping.Done(Folder, company)
+        End Try
     End Sub
 
     ''' <summary>
