@@ -14,8 +14,8 @@ Public Class FC210030
     ''' <summary>
     ''' Starts the payment of the pre-invoices Operaciones as a new pre-invoice of the first series
     ''' whose voucher type is a payment: the receptor of the first one, a line per paid pre-invoice
-    ''' (its series, folio and total) and their sum as total. Pago is the new pre-invoice; True once
-    ''' it is saved.
+    ''' (its series, folio and total; Identificacion the UUID of its invoice) and their sum as total.
+    ''' Pago is the new pre-invoice; True once it is saved.
     ''' </summary>
     Public Function GenerarPago(ByVal Operaciones As List(Of CLS_OperacionInfo), ByRef Pago As CLS_OperacionInfo) As Boolean
         Try
@@ -28,7 +28,7 @@ Public Class FC210030
             If serie Is Nothing Then Throw New Exception("No existe una serie de pagos.")
             Pago = New CLS_OperacionInfo With {.FechaFactura = Date.Today, .Receptor = Operaciones(0).Receptor}
             For Each op As CLS_OperacionInfo In Operaciones
-                Pago.Detalle.Add(New CLS_OperacionDetalleInfo With {.Cantidad = 1, .ValorUnitario = op.TotalImporte, .Importe = op.TotalImporte,
+                Pago.Detalle.Add(New CLS_OperacionDetalleInfo With {.Cantidad = 1, .ValorUnitario = op.TotalImporte, .Importe = op.TotalImporte, .Identificacion = op.UUID,
                                                                   .Descripcion = String.Format("Pago de la factura {0}{1}", op.FolioSerie, op.FolioNumber)})
                 Pago.TotalImporte += op.TotalImporte
             Next

@@ -1,4 +1,5 @@
 Imports System.Globalization
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.Tipos
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks
 Imports CFDI = LORVAVEX.MINETRA.Satelites.Dalvatix.EntityObjects.cfdv3_3
@@ -13,8 +14,9 @@ Namespace BusinessLayer
         ''' as receptor, the series and its next folio, the lines not excluded from the CFD with their IVA
         ''' and withholdings), sealed with the active certificate and stamped by the PAC, is stored as
         ''' issued with its lines and QR code; the pre-invoice is marked issued and the series moves to its
-        ''' next folio. A pre-invoice already issued, without lines or without the customer's RFC is
-        ''' refused, as is any when there is no active certificate. Returns the voucher.
+        ''' next folio. A series whose voucher type is a payment issues a payment instead (NuevoPago). A
+        ''' pre-invoice already issued, without lines or without the customer's RFC is refused, as is any
+        ''' when there is no active certificate. Returns the voucher.
         ''' </summary>
         Public Function Emitir(ByVal Serie As CLS_SerieInfo, ByVal OperationId As Integer) As CLS_ComprobanteInfo
             Dim operaciones As New CLS_OperacionBAL With {.ConnectionString = ConnectionString}
@@ -29,7 +31,10 @@ Namespace BusinessLayer
             If compania Is Nothing OrElse compania.Rfc.Trim() = "" Then Throw New Exception("Faltan los datos fiscales de la compañía (RFC).")
             Dim folio As Long = If(Serie.NextFolio > 0, Serie.NextFolio, Serie.FirstFolio)
 
-            Dim info As CLS_ComprobanteInfo = SellarYTimbrar(XDocument.Parse(NuevoCFDI(op, lineas, Serie.Serie, folio, compania, certificado).ToXml()), certificado)
+            Dim comprobante As CFDI.Comprobante = NuevoCFDI(op, lineas, Serie.Serie, folio, compania, certificado)
+            Dim tipo As CLS_TipoComprobanteInfo = New CLS_TipoComprobanteBAL With {.ConnectionString = ConnectionString}.GetTipoComprobante(Serie.OperationType)
+            Dim documento As XDocument = If(tipo IsNot Nothing AndAlso tipo.TipoOperacion = TipoOperacion.Pagos, NuevoPago(comprobante, op, lineas), XDocument.Parse(comprobante.ToXml()))
+            Dim info As CLS_ComprobanteInfo = SellarYTimbrar(documento, certificado)
             info.OperationId = op.Id
             info.OperationBookId = op.BookId
             info.SerieId = Serie.Id
@@ -139,6 +144,53 @@ Namespace BusinessLayer
             comprobante.DescuentoSpecified = comprobante.Descuento <> 0
             comprobante.Total = comprobante.SubTotal - comprobante.Descuento + comprobante.Impuestos.TotalImpuestosTrasladados - comprobante.Impuestos.TotalImpuestosRetenidos
             Return comprobante
+        End Function
+
+        ''' <summary>
+        ''' The CFDI 3.3 payment (type P, not yet sealed) of a payment's pre-invoice, made of the voucher
+        ''' NuevoCFDI made of it (issuer, receptor with use P01, series, folio, date, certificate): amounts
+        ''' of 0 in currency XXX, the one concept "Pago" and no taxes; its complement Pagos 1.0 holds one
+        ''' payment (the pre-invoice's date, payment form and currency; the sum of the lines) and, per
+        ''' line, the issued invoice it pays, named by the UUID the line's Identificacion holds: its UUID
+        ''' (IdDocumento), series, folio, currency and payment method, its total as the balance before and
+        ''' the line's amount as paid. A line that names no issued invoice is refused.
+        ''' </summary>
+        Private Function NuevoPago(ByVal Comprobante As CFDI.Comprobante, ByVal Op As CLS_OperacionInfo, ByVal Lineas As List(Of CLS_OperacionDetalleInfo)) As XDocument
+            Dim pagos As XNamespace = "http://www.sat.gob.mx/Pagos"
+            Dim pago As XElement = Nodo(pagos + "Pago", "FechaPago", Op.FechaFactura.ToString("yyyy-MM-ddTHH:mm:ss", CultureInfo.InvariantCulture), "FormaDePagoP", Opcional(Op.FormaPago),
+                                        "MonedaP", Comprobante.Moneda, "Monto", 0D)
+            Dim total As Decimal = 0D
+            For Each l As CLS_OperacionDetalleInfo In Lineas
+                Dim factura As CLS_ComprobanteInfo = If(l.Identificacion.Trim() = "", Nothing, GetComprobante(l.Identificacion.Trim()))
+                If factura Is Nothing Then Throw New Exception(String.Format("El concepto ""{0}"" del pago {1} no nombra el UUID de una factura emitida.", l.Descripcion, Op.Id))
+                Dim pagado As Decimal = Monto(If(l.Importe <> 0, l.Importe, l.Cantidad * l.ValorUnitario))
+                pago.Add(Nodo(pagos + "DoctoRelacionado", "IdDocumento", factura.UUID, "Serie", Opcional(factura.FolioSeries), "Folio", factura.FolioNumber,
+                              "MonedaDR", If(factura.Moneda = "", "MXN", factura.Moneda), "MetodoDePagoDR", If(Opcional(Attr(XDocument.Parse(factura.CFDXML).Root, "MetodoPago")), "PPD"),
+                              "NumParcialidad", 1, "ImpSaldoAnt", Monto(factura.Total), "ImpPagado", pagado, "ImpSaldoInsoluto", Monto(factura.Total) - pagado))
+                total += pagado
+            Next
+            pago.SetAttributeValue("Monto", total)
+            With Comprobante
+                .SchemaLocation &= " " & pagos.NamespaceName & " http://www.sat.gob.mx/sitio_internet/cfd/Pagos/Pagos10.xsd"
+                .TipoDeComprobante = "P" : .Moneda = "XXX" : .SubTotal = 0 : .Total = 0 : .Impuestos = Nothing : .Receptor.UsoCFDI = "P01"
+                .FormaPago = Nothing : .MetodoPago = Nothing : .CondicionesDePago = Nothing : .TipoCambioSpecified = False : .DescuentoSpecified = False
+                .Conceptos = New List(Of CFDI.ComprobanteConcepto) From {New CFDI.ComprobanteConcepto With {.ClaveProdServ = "84111506", .Cantidad = 1, .ClaveUnidad = "ACT", .Descripcion = "Pago"}}
+            End With
+            Dim documento As XDocument = XDocument.Parse(Comprobante.ToXml())
+            documento.Root.Add(New XElement(documento.Root.Name.Namespace + "Complemento",
+                                            New XElement(pagos + "Pagos", New XAttribute(XNamespace.Xmlns + "pago10", pagos), New XAttribute("Version", "1.0"), pago)))
+            Return documento
+        End Function
+
+        ''' <summary>
+        ''' An element with the attributes of the pairs (name, value); a value Nothing is left out.
+        ''' </summary>
+        Private Shared Function Nodo(ByVal Name As XName, ByVal ParamArray Pares() As Object) As XElement
+            Dim element As New XElement(Name)
+            For i As Integer = 0 To Pares.Length - 2 Step 2
+                element.SetAttributeValue(CStr(Pares(i)), Pares(i + 1))
+            Next
+            Return element
         End Function
 
         ''' <summary>

@@ -1,11 +1,13 @@
 Imports System.Security.Cryptography
 Imports System.Security.Cryptography.X509Certificates
 Imports System.Xml.Linq
+Imports <xmlns:cfdi="http://www.sat.gob.mx/cfd/3">
 Imports DevExpress.XtraGrid.Views.Grid
 Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.Tipos
 Imports LORVAVEX.MINETRA.Satelites.Dalvatix
 Imports LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer
 Imports LORVAVEX.MINETRA.Satelites.Dalvatix.eFacturasWinForms
@@ -112,6 +114,37 @@ Public Class IssuingTests
         Dim again As List(Of String) = Click(screen, "bbtnCancelarFactura")
         Assert.Contains(String.Format("Aviso: La factura {0}7 ya está cancelada.", Tag), again)
         Assert.Contains("Información: Se cancelaron 0 factura(s).", again)
+    End Sub
+
+    ''' <summary>
+    ''' A payment of two issued invoices (MOD_General.PerformPagarFactura), issued from Pendientes Emitir, is
+    ''' stamped as a CFDI of type P whose Pagos 1.0 complement names both invoices (UUID, series, folio) with
+    ''' the amounts its lines pay; the invoices stay of type I.
+    ''' </summary>
+    <Fact>
+    Public Sub PaymentOfTwoInvoicesIsStampedAsAPaymentVoucher()
+        Dim rfc As String = "PAG" & Tag & "A1"
+        Functions.InsertinBook("eClient", New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", rfc), New CLS_FieldValues("CveCtaContable", "105-01")}, Nothing)
+        Dim paid As CLS_ComprobanteInfo() = {1D, 2D}.Select(Function(q) New CLS_ComprobanteBAL().Emitir(Serie, Stamping.PreInvoice(Serie, rfc, Stamping.Line(Tag, q, 50D)))).ToArray()
+        Call New CLS_TipoOperacionBAL().VerifyDefaultCFDTypes()
+        Dim tipos As New BusinessLayer.CLS_TipoComprobanteBAL
+        DalvatixTests.NewSerie("P" & Tag, Serie.BookId, tipos.GetTipoComprobanteByClave("P").Id)
+        Assert.Equal({"Mensaje: Pago generado correctamente"}, Answering(Sub() Perform("PerformPagarFactura", "7,8", Tag & "," & Tag)))
+        Click(Main, "rbbtnPendienteEmitir")
+        Dim screen As xFEC500110 = Opened(Of xFEC500110)()
+        Assert.Equal(1, Tick(screen.ListadoGridView, "Rfc", rfc))
+        Assert.Contains("Información: Se emitieron 1 factura(s).", Click(screen, "bbtnEmitir"))
+
+        Dim pagos As CLS_SerieInfo = New CLS_SerieBAL().GetSeries().First(Function(s) tipos.GetTipoComprobante(s.OperationType) IsNot Nothing AndAlso
+                                                                                     tipos.GetTipoComprobante(s.OperationType).TipoOperacion = TipoOperacion.Pagos)
+        Dim payment As CLS_ComprobanteInfo = New CLS_ComprobanteBAL().GetComprobante(PreInvoices(pagos.BookId, rfc).Last().UUID)
+        Dim root As XElement = XDocument.Parse(payment.CFDXML).Root
+        Assert.Equal({"P", "0", "XXX", "P01", "I"}, {root.@TipoDeComprobante, root.@Total, root.@Moneda, root.<cfdi:Receptor>.@UsoCFDI, XDocument.Parse(paid(0).CFDXML).Root.@TipoDeComprobante})
+        Dim pago As XElement = root.Descendants(XName.Get("Pago", "http://www.sat.gob.mx/Pagos")).Single()
+        Assert.Equal("174.00", pago.@Monto)
+        Assert.Equal(paid.Select(Function(i) String.Join("|", i.UUID, Tag, i.FolioNumber, i.Total.ToString("0.00", Globalization.CultureInfo.InvariantCulture))),
+                     pago.Elements().Select(Function(d) String.Join("|", d.@IdDocumento, d.@Serie, d.@Folio, d.@ImpPagado)))
+        Stamping.Verifies(payment.CFDXML)
     End Sub
 
     ''' <summary>
@@ -240,10 +273,11 @@ Friend Module Stamping
     End Function
 
     ''' <summary>
-    ''' A pre-invoice of the series for the customer of that RFC (16 % IVA) with the lines; its number.
+    ''' A pre-invoice of the series for the customer of that RFC (16 % IVA) with the lines and their total; its number.
     ''' </summary>
     Friend Function PreInvoice(ByVal serie As CLS_SerieInfo, ByVal rfc As String, ParamArray lines() As CLS_OperacionDetalleInfo) As Integer
-        Dim operation As New CLS_OperacionInfo With {.FechaFactura = Today, .TasaIva = 16, .FormaPago = "01", .MetodoPago = "PUE", .UsoCFDI = "G03"}
+        Dim operation As New CLS_OperacionInfo With {.FechaFactura = Today, .TasaIva = 16, .FormaPago = "01", .MetodoPago = "PUE", .UsoCFDI = "G03",
+                                                     .TotalImporte = lines.Sum(Function(l) l.Cantidad * l.ValorUnitario) * 1.16D}
         operation.Receptor.Rfc = rfc
         operation.Receptor.RazonSocial = "Cliente " & serie.Serie
         operation.Receptor.Email = "cliente@example.com"
