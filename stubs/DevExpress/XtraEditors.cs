@@ -12,6 +12,20 @@ namespace DevExpress.XtraEditors
 
     public class XtraForm : Form
     {
+        bool activated;
+
+        /// <summary>
+        /// Mono raises Activated only when a window manager activates the window, and Xvfb has none: a form that nothing
+        /// has activated by the time it is shown is activated then, before Shown, as on .NET.
+        /// </summary>
+        protected override void OnActivated(EventArgs e) { activated = true; base.OnActivated(e); }
+
+        protected override void OnShown(EventArgs e)
+        {
+            if (!activated) OnActivated(e);
+            base.OnShown(e);
+        }
+
         /// <summary>
         /// As on .NET, disposing a form shown modal ends its dialog (Cancel unless a result was set). Mono's dialog, when
         /// its form is destroyed with no result, would leave the windows it disabled disabled: the result is set first.

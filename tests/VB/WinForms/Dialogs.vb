@@ -31,25 +31,6 @@ Friend Module Dialogs
     End Function
 
     ''' <summary>
-    ''' Shows a screen and activates it as the window manager does (Xvfb has none, so a window shown
-    ''' modeless is not activated by itself).
-    ''' </summary>
-    Friend Sub ShowActive(ByVal screen As Form)
-        screen.Show()
-        Activate(screen)
-        Application.DoEvents()
-    End Sub
-
-    Friend Function ShowDialogActive(ByVal screen As Form) As DialogResult
-        AddHandler screen.Shown, Sub() Activate(screen)
-        Return screen.ShowDialog()
-    End Function
-
-    Private Sub Activate(ByVal screen As Form)
-        GetType(Form).GetMethod("OnActivated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(screen, {EventArgs.Empty})
-    End Sub
-
-    ''' <summary>
     ''' Raises a control's event as the user's input does (OnClick, OnKeyUp...).
     ''' </summary>
     Friend Sub Raise(ByVal target As Control, ByVal method As String, ByVal e As EventArgs)

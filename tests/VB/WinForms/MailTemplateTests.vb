@@ -50,7 +50,8 @@ Public Class MailTemplateTests
 
     Private Function OpenAdmin() As xEBC570011
         Dim admin As New xEBC570011 With {.ProgramSec = "UserCode", .IdSec = Sec}
-        ShowActive(admin)
+        admin.Show()
+        Application.DoEvents()
         Return admin
     End Function
 
@@ -235,7 +236,7 @@ Public Class MailTemplateTests
     Public Sub PickerReturnsTheOnlyTemplateOrTheSelectedOne()
         NewTemplate("Unica " & Sec)
         Using picker As New xEBC580011 With {.ProgramSec = "UserCode", .IdSec = Sec}
-            Assert.Equal(DialogResult.OK, ShowDialogActive(picker))
+            Assert.Equal(DialogResult.OK, picker.ShowDialog())
             Assert.Equal("Unica " & Sec, picker.EmailTemplate.Name)
         End Using
 
@@ -251,7 +252,7 @@ Public Class MailTemplateTests
                         Member(Of BarItem)(picker, "selectBarButtonItem").PerformClick()
                     End Sub
                 timer.Start()
-                result = ShowDialogActive(picker)
+                result = picker.ShowDialog()
             End Using
             Assert.Equal(DialogResult.OK, result)
             Assert.Equal("Segunda " & Sec, picker.EmailTemplate.Name)
