@@ -365,6 +365,7 @@ namespace DevExpress.XtraEditors
             dropDown.Items.Add(new ToolStripControlHost(list) { AutoSize = false, Size = new Size(200, 150) });
             open.Click += (s, e) =>
             {
+                ShowValue(); // ticks the items the value names, which may have been added after it
                 list.Items.Clear();
                 foreach (var item in Properties.Items) list.Items.Add(item.Value, item.CheckState == CheckState.Checked);
                 dropDown.Show(this, new Point(0, Height));

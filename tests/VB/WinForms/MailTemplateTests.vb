@@ -29,7 +29,7 @@ Public Class MailTemplateTests
     Public Sub New()
         SignIn()
         Dim result As Boolean
-        Dim book As CLS_BookStructure = BookFrameworkTests.LinesBook(BookKey, "Nombre", "Correo")
+        Dim book As CLS_BookStructure = BookFrameworkTests.LinesBook(BookKey, "Nombre", "Correo", "CorreoCobranza")
         Call New CLS_Book().VerifyBookStruct(book, result)
         Sec = New CLS_SubSet().Save(New CLS_SubsetInfo With {.Code = "SubSet-" & BookKey, .Title = BookKey, .SourceType = CLS_SubsetInfo.eSubSetSourceType.Book, .SourceId = book.Book.Id})
         Templates()
@@ -38,10 +38,10 @@ Public Class MailTemplateTests
         SqlHelper.ExecuteNonQuery("INSERT INTO dbClientConfiguration (ClientName, SmtpServer, SmtpPort, SmtpSSL) VALUES ('Pruebas', '127.0.0.1', " & Environment.GetEnvironmentVariable("SMTP_PORT") & ", 0)", estuder)
     End Sub
 
-    Private Function NewTemplate(ByVal name As String) As Integer
+    Private Function NewTemplate(ByVal name As String, Optional ByVal recipients As String = "@Correo") As Integer
         Return New CLS_EmailTemplate().Save(New CLS_EmailTemplateInfo With {.Name = name, .ProgramSec = "UserCode", .IdSec = Sec, .EmailSender = "ventas@lorvavex.example",
                                                                           .DisplayName = "Ventas", .Subject = "Asunto " & name, .Body = "<p>Cuerpo</p>",
-                                                                          .Destinatarios = New List(Of String) From {"@Correo"}})
+                                                                          .Destinatarios = New List(Of String) From {recipients}})
     End Function
 
     Private Function Templates() As List(Of CLS_EmailTemplateInfo)
@@ -53,6 +53,22 @@ Public Class MailTemplateTests
         admin.Show()
         Application.DoEvents()
         Return admin
+    End Function
+
+    ''' <summary>
+    ''' Editar on the administration's focused template: edit fills the editor, which is then saved;
+    ''' the messages said.
+    ''' </summary>
+    Private Shared Function EditFocused(ByVal admin As xEBC570011, ByVal edit As Action(Of xFrmMailTemplate)) As List(Of String)
+        Return WithDialogs(Sub() Member(Of BarItem)(admin, "EditBarButtonItem").PerformClick(),
+            Sub(dialog)
+                If TypeOf dialog Is xFrmMailTemplate Then
+                    edit(CType(dialog, xFrmMailTemplate))
+                    Member(Of BarItem)(dialog, "SaveBarButtonItem").PerformClick()
+                Else
+                    dialog.Close()
+                End If
+            End Sub)
     End Function
 
     ''' <summary>
@@ -134,18 +150,11 @@ Public Class MailTemplateTests
         Using admin As xEBC570011 = OpenAdmin()
             Dim attached As List(Of String) = Nothing
             Dim recipients As String = Nothing
-            Dim messages As List(Of String) = WithDialogs(Sub() Member(Of BarItem)(admin, "EditBarButtonItem").PerformClick(),
-                Sub(dialog)
-                    If TypeOf dialog Is xFrmMailTemplate Then
-                        Dim editor As xFrmMailTemplate = CType(dialog, xFrmMailTemplate)
-                        attached = Member(Of CTL_MailFilesAttached)(editor, "CtL_MailFilesAttached1").FilesPath
-                        recipients = Member(Of DevExpress.XtraEditors.CheckedComboBoxEdit)(editor, "ComboBoxEdit1").Text
-                        editor.Subject = "Asunto cambiado"
-                        Member(Of BarItem)(editor, "SaveBarButtonItem").PerformClick()
-                    Else
-                        dialog.Close()
-                    End If
-                End Sub)
+            Dim messages As List(Of String) = EditFocused(admin, Sub(editor)
+                                                                     attached = Member(Of CTL_MailFilesAttached)(editor, "CtL_MailFilesAttached1").FilesPath
+                                                                     recipients = Member(Of DevExpress.XtraEditors.CheckedComboBoxEdit)(editor, "ComboBoxEdit1").Text
+                                                                     editor.Subject = "Asunto cambiado"
+                                                                 End Sub)
             Assert.Equal({"Plantilla de correo grabada correctamente."}, messages)
             Assert.Equal("precios", File.ReadAllText(attached.Single()))
             Assert.Equal("@Correo", recipients)
@@ -156,6 +165,24 @@ Public Class MailTemplateTests
             Assert.Empty(Templates())
             Assert.Equal(0, Member(Of GridView)(admin, "TemplateGridView").RowCount)
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' Editar ticks the template's recipients (two ticked in the editor are stored as one line) when
+    ''' their list opens: opening and closing it unchanged and saving keeps both.
+    ''' </summary>
+    <Fact>
+    Public Sub AdminEditKeepsTheRecipientsThroughTheirList()
+        Dim id As Integer = NewTemplate("Dos destinatarios " & Sec, "@Correo, @CorreoCobranza")
+        Using admin As xEBC570011 = OpenAdmin()
+            Dim messages As List(Of String) = EditFocused(admin, Sub(editor)
+                                                                     Dim recipients As DevExpress.XtraEditors.CheckedComboBoxEdit = Member(Of DevExpress.XtraEditors.CheckedComboBoxEdit)(editor, "ComboBoxEdit1")
+                                                                     recipients.Controls.OfType(Of Button)().Single().PerformClick()
+                                                                     Member(Of ToolStripDropDown)(recipients, "dropDown").Close()
+                                                                 End Sub)
+            Assert.Equal({"Plantilla de correo grabada correctamente."}, messages)
+        End Using
+        Assert.Equal({"@Correo, @CorreoCobranza"}, Templates().Single(Function(t) t.Id = id).Destinatarios)
     End Sub
 
     ''' <summary>
@@ -193,7 +220,7 @@ Public Class MailTemplateTests
             Assert.Equal("Pedido de Ana", editor.Subject)
             Assert.Equal("Hola Ana", editor.EmailBody)
             Assert.Contains("@Nombre", Member(Of DevExpress.XtraEditors.Repository.RepositoryItemComboBox)(editor, "VariablesRepositoryItemComboBox").Items.Cast(Of Object)().Select(Function(i) i.ToString()))
-            Assert.Equal({"@Correo"}, Member(Of DevExpress.XtraEditors.CheckedComboBoxEdit)(editor, "ComboBoxEdit1").Properties.Items.Cast(Of DevExpress.XtraEditors.Controls.CheckedListBoxItem)().Select(Function(i) i.Value.ToString()).ToArray())
+            Assert.Equal({"@Correo", "@CorreoCobranza"}, Member(Of DevExpress.XtraEditors.CheckedComboBoxEdit)(editor, "ComboBoxEdit1").Properties.Items.Cast(Of DevExpress.XtraEditors.Controls.CheckedListBoxItem)().Select(Function(i) i.Value.ToString()).ToArray())
             Member(Of BarEditItem)(editor, "VariablesBarEditItem").EditValue = "@Clave"
             Assert.Equal("Hola Ana @Clave", editor.EmailBody)
         End Using
