@@ -222,8 +222,6 @@ Public Class InvoiceProcessesTests
         Dim said As List(Of String) = Answering(AddressOf Member(Of BarItem)(Main, "ReconstruirPrefacturaBarButtonItem").PerformClick,
             look:=Sub(screen)
                     Try
-                      ' A modal window is activated by the window manager, which the test display lacks.
-                      GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(screen, {EventArgs.Empty})
                       Dim view As GridView = MayOf2014(screen)
                       If ticked Then Tick(view, "FolioSeries", Tag)
                       Member(Of BarItem)(screen, "ReconstruirBarLargeButtonItem").PerformClick()
