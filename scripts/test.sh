@@ -11,4 +11,6 @@ cd "$ROOT"
 export TMPDIR="$ROOT/run/tmp"
 rm -rf "$TMPDIR" && mkdir -p "$TMPDIR"
 # -m:1: the test assemblies share the databases, so they run one after the other
-xvfb-run -a dotnet test LORVAVEX.sln --no-build -nologo -m:1 "$@"
+# -noreset: Xvfb does not reset each time its last client leaves (one test process ends before the next starts);
+# now and then a test process could not open the display ("Could not open display") without it
+xvfb-run -a -s "-screen 0 1280x1024x24 -noreset" dotnet test LORVAVEX.sln --no-build -nologo -m:1 "$@"
