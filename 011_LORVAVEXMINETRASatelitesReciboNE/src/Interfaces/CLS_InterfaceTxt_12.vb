@@ -622,7 +622,7 @@ Namespace Interfaces
 
                                 End If
 
-                                FillRow(Row, Hashtable, CNomina)
+                                FillRow(Row, Hashtable, HTManren, CNomina)
                                 ' The four overtime fields end the line: at 8, or at 28 after the 20 extras. Overtime days and
                                 ' hours stay as text. The overtime type is padded to two characters and checked against its catalog.
                                 Row("DiasHorasExtra") = IIf(String.IsNullOrWhiteSpace(splitDash(splitDash.Length - 4).Trim), DBNull.Value, splitDash(splitDash.Length - 4))
@@ -630,6 +630,7 @@ Namespace Interfaces
                                 Row("HorasExtra") = IIf(String.IsNullOrWhiteSpace(splitDash(splitDash.Length - 2).Trim), DBNull.Value, splitDash(splitDash.Length - 2))
                                 Row("ImportePagadoHorasExtra") = IIf(String.IsNullOrWhiteSpace(splitDash(splitDash.Length - 1).Trim), DBNull.Value, Val(splitDash(splitDash.Length - 1)))
                                 BookDataSet.HeaderTable.Rows.Add(Row)
+                                HTManren = New Hashtable()
 
                             End If
 
@@ -690,12 +691,13 @@ Namespace Interfaces
 
                                     End If
 
-                                    FillRow(Row, Hashtable, CNomina)
+                                    FillRow(Row, Hashtable, HTManren, CNomina)
                                     ' Days, type and discount end the line: at 8, or at 28 after the 20 extras. The stored type is
-                                    ' passed as the rule key. Days and discount must be text CInt can convert, and decimals are rounded.
-                                    Row("DiasIncapacidad") = ValidateField(splitDash(splitDash.Length - 3).Trim(), "DiasIncapacidad", splitDash, Row("TipoPercepcion_Deduccion"))
+                                    ' passed as the rule key. Days and discount must be text CInt can convert, and decimals are rounded;
+                                    ' a blank one is stored as DBNull (IIf evaluates both arguments, so ValidateField still logs it).
+                                    Row("DiasIncapacidad") = IIf(String.IsNullOrWhiteSpace(splitDash(splitDash.Length - 3).Trim()), DBNull.Value, ValidateField(splitDash(splitDash.Length - 3).Trim(), "DiasIncapacidad", splitDash, Row("TipoPercepcion_Deduccion")))
                                     Row("TipoIncapacidad") = ValidateField(splitDash(splitDash.Length - 2).Trim(), "TipoIncapacidad", splitDash, Row("TipoPercepcion_Deduccion"))
-                                    Row("DescuentoIncapacidad") = ValidateField(splitDash(splitDash.Length - 1).Trim(), "DescuentoIncapacidad", splitDash, Row("TipoPercepcion_Deduccion"))
+                                    Row("DescuentoIncapacidad") = IIf(String.IsNullOrWhiteSpace(splitDash(splitDash.Length - 1).Trim()), DBNull.Value, ValidateField(splitDash(splitDash.Length - 1).Trim(), "DescuentoIncapacidad", splitDash, Row("TipoPercepcion_Deduccion")))
 
                                 Else
 
@@ -714,9 +716,9 @@ Namespace Interfaces
                                     Row("ImporteExento") = IIf(String.IsNullOrWhiteSpace(splitDash(4).Trim), DBNull.Value, Val(splitDash(4)))
                                     Row("TipoMovimiento") = "I"
 
-                                    Row("DiasIncapacidad") = ValidateField(splitDash(2).Trim(), "DiasIncapacidad", splitDash, Row("TipoPercepcion_Deduccion"))
+                                    Row("DiasIncapacidad") = IIf(String.IsNullOrWhiteSpace(splitDash(2).Trim()), DBNull.Value, ValidateField(splitDash(2).Trim(), "DiasIncapacidad", splitDash, Row("TipoPercepcion_Deduccion")))
                                     Row("TipoIncapacidad") = ValidateField(splitDash(3).Trim(), "TipoIncapacidad", splitDash, Row("TipoPercepcion_Deduccion"))
-                                    Row("DescuentoIncapacidad") = ValidateField(splitDash(4).Trim(), "DescuentoIncapacidad", splitDash, Row("TipoPercepcion_Deduccion"))
+                                    Row("DescuentoIncapacidad") = IIf(String.IsNullOrWhiteSpace(splitDash(4).Trim()), DBNull.Value, ValidateField(splitDash(4).Trim(), "DescuentoIncapacidad", splitDash, Row("TipoPercepcion_Deduccion")))
 
 
                                     FillRow(Row, Hashtable, CNomina)
@@ -724,6 +726,7 @@ Namespace Interfaces
                                 End If
 
                                 BookDataSet.HeaderTable.Rows.Add(Row)
+                                HTManren = New Hashtable()
 
                             End If
 
@@ -782,7 +785,7 @@ Namespace Interfaces
 
                                     End If
 
-                                    FillRow(Row, Hashtable, CNomina)
+                                    FillRow(Row, Hashtable, HTManren, CNomina)
                                     Row("SepTotalPagado") = IIf(String.IsNullOrWhiteSpace(splitDash(splitDash.Length - 5).Trim), DBNull.Value, Val(splitDash(splitDash.Length - 5)))
                                     Row("SepNumAniosServicio") = IIf(String.IsNullOrWhiteSpace(splitDash(splitDash.Length - 4).Trim), DBNull.Value, Val(splitDash(splitDash.Length - 4)))
                                     Row("SepUltimoSueldoMensOrd") = IIf(String.IsNullOrWhiteSpace(splitDash(splitDash.Length - 3).Trim), DBNull.Value, Val(splitDash(splitDash.Length - 3)))
@@ -804,6 +807,7 @@ Namespace Interfaces
                                 End If
 
                                 BookDataSet.HeaderTable.Rows.Add(Row)
+                                HTManren = New Hashtable()
 
                             End If
 

@@ -192,12 +192,12 @@ Public Class ReciboNetTests
     End Sub
 
     ''' <summary>
-    ''' Imports and saves the test's TXT file; returns its log id.
+    ''' Imports and saves a TXT file (the test's own when none is given); returns its log id.
     ''' </summary>
-    Private Function ImportaTxt() As Integer
+    Private Function ImportaTxt(Optional ByVal File As String = Nothing) As Integer
         Dim importer As New CLS_InterfaceTxt_12
         Dim data As CLS_BookDataset = Nothing
-        importer.ImportDocument(ArchivoTxt("PEPJ800101AB1"), data)
+        importer.ImportDocument(If(File, ArchivoTxt("PEPJ800101AB1")), data)
         importer.Save(data)
         Assert.Equal("", importer.ErroMessage)
         Return CInt(data.HeaderTable.Rows(0)("IdBitacora"))
@@ -238,13 +238,7 @@ Public Class ReciboNetTests
             Linea(28, "DI", "014", "014", "Incapacidad", "0", "300.00") & "|3|01|300",
             Linea(28, "DH", "019", "019", "Horas extra", "200.00", "100.00") & "|2|01|4|300.00",
             Linea(28, "DS", "022", "022", "Prima de antiguedad", "6000", "1000") & "|7000|7|4000|0|7000", "FR"}))
-        Dim importer As New CLS_InterfaceTxt_12
-        Dim data As CLS_BookDataset = Nothing
-        importer.ImportDocument(file, data)
-        importer.Save(data)
-        Assert.Equal("", importer.ErroMessage)
-
-        Dim rows As DataRow() = Recibos(CInt(data.HeaderTable.Rows(0)("IdBitacora")))
+        Dim rows As DataRow() = Recibos(ImportaTxt(file))
         Assert.Equal({"I", "H", "S", "S", "I", "H", "S"}, rows.Select(Function(r) r("TipoMovimiento").ToString()).ToArray())
         Dim lee = Function(Row As DataRow, Columnas As String) Columnas.Split(" "c).Select(Function(c) Val(Row(c).ToString())).ToArray()
         Const Incapacidad As String = "DiasIncapacidad TipoIncapacidad DescuentoIncapacidad"
@@ -257,6 +251,38 @@ Public Class ReciboNetTests
         Assert.Equal({10000.0, 5.0, 3000.0, 0.0, 10000.0}, lee(rows(2), Separacion))
         Assert.Equal({5000.0, 6.0, 3500.0, 0.0, 5000.0}, lee(rows(3), Separacion))
         Assert.Equal({7000.0, 7.0, 4000.0, 0.0, 7000.0}, lee(rows(6), Separacion))
+    End Sub
+
+    ''' <summary>
+    ''' Long DS, DI and DH lines keep their own extras (a DP after them has none), and a DI whose incapacity days are
+    ''' left empty is logged with the code's message instead of stopping on the numeric column.
+    ''' </summary>
+    <Fact>
+    Public Sub TxtDetailExtrasStayOnTheirRowAndBlankIncapacityDaysAreLogged()
+        Dim grupo As String() = IO.File.ReadAllLines(ArchivoTxt("PEPJ800101AB1")).TakeWhile(Function(l) Not l.StartsWith("DP|")).ToArray()
+        Dim extras = Function(Line As String, Numero As String, Observacion As String)
+                         Dim fields As String() = Line.Split("|"c)
+                         fields(8) = Numero : fields(18) = Observacion
+                         Return String.Join("|", fields)
+                     End Function
+        Dim file As String = Path.Combine(Folder, "extras.txt")
+        IO.File.WriteAllLines(file, grupo.Concat({
+            extras(Linea(28, "DS", "022", "022", "Prima de antiguedad", "4000", "1000"), "9.5", "obs sep") & "|5000|6|3500|0|5000",
+            Linea(9, "DP", "001", "001", "Sueldo", "900.00", "100.00"),
+            extras(Linea(28, "DI", "014", "014", "Incapacidad", "0", "300.00"), "1.5", "obs inc") & "|3|01|300",
+            extras(Linea(28, "DH", "019", "019", "Horas extra", "200.00", "100.00"), "2.5", "obs horas") & "|2|01|4|300.00", "FR"}))
+        Dim rows As DataRow() = Recibos(ImportaTxt(file))
+        Assert.Equal({"S", "P", "I", "H"}, rows.Select(Function(r) r("TipoMovimiento").ToString()).ToArray())
+        Assert.Equal({9.5, 0.0, 1.5, 2.5}, rows.Select(Function(r) Val(r("DetExtraNumerico1").ToString())).ToArray())
+        Assert.Equal({"obs sep", "", "obs inc", "obs horas"}, rows.Select(Function(r) r("DetObservaciones1").ToString()).ToArray())
+
+        file = Path.Combine(Folder, "sindias.txt")
+        IO.File.WriteAllLines(file, grupo.Concat({Linea(8, "DI", "014", "014", "Incapacidad", "0", "200.00") & "||01|200", "FR"}))
+        Dim importer As New CLS_InterfaceTxt_12
+        Dim data As CLS_BookDataset = Nothing
+        importer.ImportDocument(file, data)
+        Assert.Contains("Verificar el campo DiasIncapacidad", importer.ErroMessage)
+        Assert.True(New CLS_BitacoraBAL().GetentityObject(CInt(data.HeaderTable.Rows(0)("IdBitacora"))).HasError)
     End Sub
 
     <Fact>
