@@ -468,9 +468,11 @@ namespace DevExpress.XtraGrid.Views.Grid
             if (appearance.Font != null) e.CellStyle.Font = appearance.Font;
         }
 
-        /// <summary>A click on a button or link cell presses the column editor's button or opens its link.</summary>
+        /// <summary>A click on a check box cell ends its edit at once (Mono's grid marks it dirty only when left); one on a
+        /// button or link cell presses the column editor's button or opens its link.</summary>
         void CellContentClick(object sender, DataGridViewCellEventArgs e)
         {
+            if (Table.CurrentCell is DataGridViewCheckBoxCell) Table.EndEdit();
             var column = ColumnAt(e.ColumnIndex);
             if (column == null || e.RowIndex < 0) return;
             FocusedRowHandle = e.RowIndex;
