@@ -237,24 +237,14 @@ namespace DevExpress.XtraGrid.Views.Base
 
 namespace DevExpress.XtraGrid.Views.Grid.ViewInfo
 {
-    public class GridRowInfo
-    {
-        internal GridRowInfo(int rowHandle) { RowHandle = rowHandle; }
-        public int RowHandle { get; }
-    }
-
-    /// <summary>The rows a view shows (here all its visible rows, in order).</summary>
+    /// <summary>A view's drawing information; the screens only import its namespace.</summary>
     public class GridViewInfo
     {
-        internal GridViewInfo(IEnumerable<GridRowInfo> rows) { RowsInfo = rows.ToList(); }
-        public List<GridRowInfo> RowsInfo { get; }
     }
 }
 
 namespace DevExpress.XtraGrid.Views.Grid
 {
-    using DevExpress.XtraGrid.Views.Grid.ViewInfo;
-
     public class RowStyleEventArgs : EventArgs
     {
         public RowStyleEventArgs(int rowHandle, AppearanceObject appearance) { RowHandle = rowHandle; Appearance = appearance; }
@@ -606,8 +596,6 @@ namespace DevExpress.XtraGrid.Views.Grid
             var g = Groups.FirstOrDefault(x => x.Handle == groupRowHandle);
             return g != null && childIndex >= 0 && childIndex < g.Rows.Count ? g.Rows[childIndex] : GridControl.InvalidRowHandle;
         }
-
-        public GridViewInfo GetViewInfo() => new GridViewInfo(VisibleHandles.Select(h => new GridRowInfo(h)));
 
         /// <summary>The row added by AddNewRow and not yet posted, if any.</summary>
         object NewRow

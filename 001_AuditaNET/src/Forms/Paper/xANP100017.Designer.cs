@@ -16,9 +16,9 @@ namespace AuditaNET.Forms.Paper
             bool IsChecked = f.Checked;
             int maximoVencimiento = 0;
             DialogResult msjResult = DialogResult.None; bool ya_se_avisó = false; 
-            foreach (DevExpress.XtraGrid.Views.Grid.ViewInfo.GridRowInfo row in ((DevExpress.XtraGrid.Views.Grid.ViewInfo.GridViewInfo)gv.GetViewInfo()).RowsInfo)
+            for (int rowIndex = 0; rowIndex < gv.DataRowCount; rowIndex++)
             {
-                int currentRowHandle = row.RowHandle;
+                int currentRowHandle = rowIndex;
 
                 if (gv.IsDataRow(currentRowHandle))
                 {
@@ -99,9 +99,9 @@ namespace AuditaNET.Forms.Paper
             bool IsChecked = f.Checked;
             int maximoVencimiento = 0; string mensaje = string.Empty;
             DialogResult msjResult = DialogResult.None; bool ya_se_avisó = false;
-            foreach (DevExpress.XtraGrid.Views.Grid.ViewInfo.GridRowInfo row in ((DevExpress.XtraGrid.Views.Grid.ViewInfo.GridViewInfo)gv.GetViewInfo()).RowsInfo)
+            for (int rowIndex = 0; rowIndex < gv.DataRowCount; rowIndex++)
             {
-                int currentRowHandle = row.RowHandle;
+                int currentRowHandle = rowIndex;
 
                 if (gv.IsDataRow(currentRowHandle))
                 {
@@ -178,9 +178,9 @@ namespace AuditaNET.Forms.Paper
             int fHandle = gv.FocusedRowHandle;
             string val = gv.GetRowCellValue(fHandle, IDDocumento).ToString();
             bool IsChecked = f.Checked;
-            foreach (DevExpress.XtraGrid.Views.Grid.ViewInfo.GridRowInfo row in ((DevExpress.XtraGrid.Views.Grid.ViewInfo.GridViewInfo)gv.GetViewInfo()).RowsInfo)
+            for (int rowIndex = 0; rowIndex < gv.DataRowCount; rowIndex++)
             {
-                int currentRowHandle = row.RowHandle;
+                int currentRowHandle = rowIndex;
 
                 if (gv.IsDataRow(currentRowHandle))
                 {
@@ -217,9 +217,9 @@ namespace AuditaNET.Forms.Paper
             int fHandle = gv.FocusedRowHandle;
             string val = gv.GetRowCellValue(fHandle, IDDocumento).ToString();
             bool IsChecked = f.Checked;
-            foreach (DevExpress.XtraGrid.Views.Grid.ViewInfo.GridRowInfo row in ((DevExpress.XtraGrid.Views.Grid.ViewInfo.GridViewInfo)gv.GetViewInfo()).RowsInfo)
+            for (int rowIndex = 0; rowIndex < gv.DataRowCount; rowIndex++)
             {
-                int currentRowHandle = row.RowHandle;
+                int currentRowHandle = rowIndex;
 
                 if (gv.IsDataRow(currentRowHandle))
                 {
@@ -259,9 +259,9 @@ namespace AuditaNET.Forms.Paper
             bool IsChecked = f.Checked;
             int maximoVencimiento = 0;
             DialogResult msjResult = DialogResult.None; bool ya_se_avisó = false;
-            foreach (DevExpress.XtraGrid.Views.Grid.ViewInfo.GridRowInfo row in ((DevExpress.XtraGrid.Views.Grid.ViewInfo.GridViewInfo)gv.GetViewInfo()).RowsInfo)
+            for (int rowIndex = 0; rowIndex < gv.DataRowCount; rowIndex++)
             {
-                int currentRowHandle = row.RowHandle;
+                int currentRowHandle = rowIndex;
 
                 if (gv.IsDataRow(currentRowHandle))
                 {
