@@ -508,6 +508,8 @@ namespace AuditaNET.Forms.Paper
 					splashScreenManager1.CloseWaitForm();
 					this.Cursor = Cursors.Default;
 				}
+				dt.Clear();
+				dt_Errores.Clear();
 				MessageBox.Show(err.ToString(), "Envio de Notificaciones", MessageBoxButtons.OK);
 			}
 
@@ -793,6 +795,7 @@ namespace AuditaNET.Forms.Paper
 							// level-1 and level-2 contacts (6).
 							if(Plantilla == "Plantilla 1" || Plantilla  == "Plantilla 2")
 							{
+								CorreoNivel1 = string.Empty;
 								Nivel = 0;
 							}
 
