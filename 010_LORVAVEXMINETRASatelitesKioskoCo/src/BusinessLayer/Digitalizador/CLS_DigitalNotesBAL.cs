@@ -35,7 +35,7 @@ namespace LORVAVEX.MINETRA.Satelites.KioskoCore.BusinessLayer.Digitalizador
         /// </summary>
         public System.Data.DataTable GetDocumentNotesTable(CLS_DigitalDocumentsInfo DigitalDocumentInfo)
         {
-            _DigitalNoteDAL = new LORVAVEX.MINETRA.Satelites.KioskoCore.DataLayer.Digitalizador.CLS_DigitalNotesDAL();
+            _DigitalNoteDAL = new LORVAVEX.MINETRA.Satelites.KioskoCore.DataLayer.Digitalizador.CLS_DigitalNotesDAL() { ConnectionString = _DigitalNoteDAL.ConnectionString };
             return _DigitalNoteDAL.GetDocumentNotesTable(DigitalDocumentInfo);
         }
 
@@ -44,7 +44,7 @@ namespace LORVAVEX.MINETRA.Satelites.KioskoCore.BusinessLayer.Digitalizador
         /// </summary>
         public int AddNote(CLS_DigitalDocumentsInfo DigitalDocumentInfo)
         {
-            _DigitalNoteDAL = new LORVAVEX.MINETRA.Satelites.KioskoCore.DataLayer.Digitalizador.CLS_DigitalNotesDAL();
+            _DigitalNoteDAL = new LORVAVEX.MINETRA.Satelites.KioskoCore.DataLayer.Digitalizador.CLS_DigitalNotesDAL() { ConnectionString = _DigitalNoteDAL.ConnectionString };
             return _DigitalNoteDAL.AddNote(DigitalDocumentInfo);
         }
 
