@@ -467,7 +467,7 @@ namespace LORVAVEX.MINETRA.Satelites.KioskoCore.DataLayer.Digitalizador
                 Query += " FROM " + HeaderTableName + " A";
                 Query += " LEFT OUTER JOIN " + DoctosTiposTableName + " B on (b.ClaveDocto = a.ClaveDocto and b.ClavePadre = '" + SqlText(ClavePadre) + "' and b.num_doc > 0)";
                 Query += " WHERE a.ClavePropietario = '" + SqlText(ClavePropietario) + "'";
-                Query += " AND convert(numeric(18,0),a.NoControl) = convert(numeric(18,0),'" + SqlText(NoControl) + "')";
+                Query += " AND convert(numeric(18,0),dbo.fGetNumericValueString(IsNull(a.NoControl,'0'))) = convert(numeric(18,0),dbo.fGetNumericValueString(IsNull('" + SqlText(NoControl) + "','0')))";
                 Query += " AND a.ClavePadre = '" + SqlText(ClavePadre) + "'";
                 Query += " AND a.ClaveDocto IS NOT NULL";
                 Query += " AND a.num_doc > 0";
