@@ -48,10 +48,10 @@ namespace LORVAVEX.Tests.AuditaNET
         /// A payment document's row in the book; the template and Notificar are ticked on the screen once
         /// it shows it.
         /// </summary>
-        private void Row(string docto, string status, int vencimiento, string factura, string proveedor = "P1", string correo = "proveedor@example.com", int plantilla = 0, bool notificar = false)
+        private void Row(string docto, string status, int vencimiento, string factura, string proveedor = "P1", string correo = "proveedor@example.com", int plantilla = 0, bool notificar = false, string contactos = "")
         {
             object[] values = { docto, status, vencimiento, new DateTime(2024, 3, 1), new DateTime(2024, 3, 15), "PL1", proveedor, "Proveedor " + proveedor, "RFC" + proveedor,
-                factura, "MXN", 116.5, 116.5, "UUID-" + factura, correo, "", "C100", "PC1" };
+                factura, "MXN", 116.5, 116.5, "UUID-" + factura, correo, contactos, "C100", "PC1" };
             string[] fields = { "DoctodePago39", "StatusP", "Vencimiento", "FechaRegistro", "FechaPago", "CCPlanta", "NumeroProveedor", "Nombre", "RFCProveedor", "Factura",
                 "Moneda", "Monto", "MontoPagoFactura", "UUID", "PVCorreo", "ListaCorreos", "CompanyCode", "ProfitCenter" };
             Functions.InsertinBook("ePaper_ReporteComparativo", fields.Select((f, i) => new CLS_FieldValues(f, values[i])).ToList(), null, GLOBAL.CONFIG.SystemConnectionString);
@@ -217,6 +217,49 @@ namespace LORVAVEX.Tests.AuditaNET
             Assert.Equal("Correo no Enviado", result["Estatus"].ToString());
             Assert.Equal("El Proveedor no posee Email.", result["Mensaje"].ToString());
             Assert.DoesNotContain(Settings.Mails(), m => m.Contains(docto));
+        }
+
+        /// <summary>
+        /// A supplier-only template goes to the supplier's address even when its first row lists
+        /// escalation contacts.
+        /// </summary>
+        [Fact]
+        public void SupplierOnlyTemplateLeavesTheListedContactsOut()
+        {
+            Settings.MailServer();
+            Template("Plantilla 2", "Recordatorio", "@tabla");
+            string docto = KioskoCore.KioskoModule.Unique("D");
+            Row(docto, "V", 6, "F13", correo: "proveedor3@example.com", plantilla: 2, notificar: true, contactos: "jefe@example.com");
+            Show();
+
+            Click("EnviarbarButtonItem");
+
+            string mail = Settings.Mails().Single(m => m.Contains(docto));
+            Assert.Contains("To: proveedor3@example.com", mail);
+            Assert.DoesNotContain("jefe@example.com", mail);
+        }
+
+        /// <summary>
+        /// When a send stops at a supplier's address that can't be mailed, sending again mails only
+        /// what is still marked: the notification already sent is not sent twice.
+        /// </summary>
+        [Fact]
+        public void SendingAgainAfterAFailedSendDoesNotRepeatWhatWasSent()
+        {
+            Settings.MailServer();
+            Template("Plantilla 2", "Recordatorio", "@tabla");
+            string docto = KioskoCore.KioskoModule.Unique("D"), otro = KioskoCore.KioskoModule.Unique("D");
+            Row(docto, "V", 6, "F14", plantilla: 2, notificar: true);
+            Row(otro, "V", 6, "F15", proveedor: "P2", correo: "proveedor2.example.com", plantilla: 2, notificar: true);
+            Show();
+            List<string> messages = new List<string>();
+            Action<Form> answer = dialog => { messages.Add(Screens.Field<string>(dialog, "msgbox_text")); dialog.Close(); };
+
+            Click("EnviarbarButtonItem", answer);
+            Click("EnviarbarButtonItem", answer);
+
+            Assert.Equal(2, messages.Count(m => m.Contains("CLS_Email.SendEmailMessage:")));
+            Assert.Single(Settings.Mails(), m => m.Contains(docto));
         }
 
         /// <summary>
