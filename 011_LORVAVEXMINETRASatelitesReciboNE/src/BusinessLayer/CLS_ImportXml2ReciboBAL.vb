@@ -64,7 +64,7 @@ Namespace BusinessLayer
             Try
 
                 Dim Found As Boolean = True
-                Dim Drel As DataTable = Nothing
+                Dim TimbreFiscal As DataTable = Nothing
 
                 Try
 
@@ -79,8 +79,8 @@ Namespace BusinessLayer
                         nRow("FileName") = FilePath.Split("\"c).Last
 
                         Dim xmlDoc As DataSet = New DataSet()
-                        Dim BacBAL As New CLS_ComprobanteBAL
-                        Dim BacInfo As New CLS_ComprobanteInfo
+                        Dim ComprobanteBAL As New CLS_ComprobanteBAL
+                        Dim ComprobanteInfo As New CLS_ComprobanteInfo
                         xmlDoc = New DataSet()
                         ' ReadXml infers one table per element name, with attributes as columns.
                         ' Lookups such as Tables("Nomina") and Tables("TimbreFiscalDigital")
@@ -93,7 +93,7 @@ Namespace BusinessLayer
 
 
                             'Obtenemos el archivo Recibo 3.3
-                            Dim atRecibo As New CLS_ReciboBAL
+                            Dim ReciboBAL As New CLS_ReciboBAL
                             Dim recibosTable As New DataTable
                             Dim xmlComprobante33 As cfdv3_3.Comprobante = cfdv3_3.Comprobante.LoadFromFile(FilePath)
 
@@ -123,7 +123,7 @@ Namespace BusinessLayer
                                 ' The Receptor table is located through GetIndexFromDataSet by
                                 ' table and column name, not by name alone. The employee number
                                 ' comes from the Receptor table that has a NumEmpleado column.
-                                Dim indexEmpleadoBkup32 As Integer = BacBAL.GetIndexFromDataSet(xmlDoc, "Receptor", "NumEmpleado")
+                                Dim indexReceptor As Integer = ComprobanteBAL.GetIndexFromDataSet(xmlDoc, "Receptor", "NumEmpleado")
 
                                 nRow("Serie") = xmlComprobante33.Serie
                                 nRow("Folio") = xmlComprobante33.Folio
@@ -132,14 +132,14 @@ Namespace BusinessLayer
                                 nRow("InvoiceDate") = xmlDoc.Tables("Nomina").Rows(0).Item("FechaPago")
                                 nRow("EmisorRFC") = xmlComprobante33.Emisor.Rfc
                                 nRow("ReceptorRFC") = xmlComprobante33.Receptor.Rfc
-                                nRow("NumEmpleado") = xmlDoc.Tables(indexEmpleadoBkup32).Rows(0).Item("NumEmpleado")
+                                nRow("NumEmpleado") = xmlDoc.Tables(indexReceptor).Rows(0).Item("NumEmpleado")
                                 nRow("SubTotal") = xmlComprobante33.SubTotal
                                 nRow("TotalAmount") = xmlComprobante33.Total
 
                                 ' Tables(name) gives Nothing when the file has no such element.
                                 ' For 3.3 a missing stamp rejects the file.
-                                Drel = xmlDoc.Tables("TimbreFiscalDigital")
-                                If Drel IsNot Nothing Then
+                                TimbreFiscal = xmlDoc.Tables("TimbreFiscalDigital")
+                                If TimbreFiscal IsNot Nothing Then
 
                                     ''Obtenemos el comprobante
                                     'Validamos si la serie esta configurada para el proyecto actual
@@ -147,7 +147,7 @@ Namespace BusinessLayer
                                     ' The duplicate key is serie followed by folio, for example
                                     ' "A" and "123" give "A123". With an empty serie the key is
                                     ' just the folio.
-                                    recibosTable = atRecibo.GetRecibosBySeriesFolios(cSerieFolio)
+                                    recibosTable = ReciboBAL.GetRecibosBySeriesFolios(cSerieFolio)
                                     Found = True
 
                                 Else
@@ -202,12 +202,12 @@ Namespace BusinessLayer
                                 nRow("SubTotal") = xmlNomina.subTotal
                                 nRow("TotalAmount") = xmlNomina.total
 
-                                Drel = xmlDoc.Tables("TimbreFiscalDigital")
-                                If Drel IsNot Nothing Then
+                                TimbreFiscal = xmlDoc.Tables("TimbreFiscalDigital")
+                                If TimbreFiscal IsNot Nothing Then
 
                                     ''Obtenemos el comprobante
                                     'Validamos si la serie esta configurada para el proyecto actual
-                                    BacInfo = BacBAL.GetComprobante(xmlDoc.Tables("TimbreFiscalDigital").Rows(0).Item("UUID"))
+                                    ComprobanteInfo = ComprobanteBAL.GetComprobante(xmlDoc.Tables("TimbreFiscalDigital").Rows(0).Item("UUID"))
                                     Found = True
 
                                 Else
@@ -215,13 +215,13 @@ Namespace BusinessLayer
                                     ' An unstamped 3.2 voucher is not rejected. It is looked up by
                                     ' serie, folio and payment date instead, which requires
                                     ' InvoiceDate to be assigned before this point.
-                                    BacInfo = BacBAL.GetComprobanteBySerieFolioFecha(xmlNomina.serie, xmlNomina.folio, CDate(nRow("InvoiceDate")))
+                                    ComprobanteInfo = ComprobanteBAL.GetComprobanteBySerieFolioFecha(xmlNomina.serie, xmlNomina.folio, CDate(nRow("InvoiceDate")))
                                     Found = False
                                 End If
 
                                 ' An Id greater than zero means a matching voucher is already
                                 ' stored.
-                                If BacInfo IsNot Nothing AndAlso BacInfo.Id > 0 Then
+                                If ComprobanteInfo IsNot Nothing AndAlso ComprobanteInfo.Id > 0 Then
                                     Throw New Exception("Ya existe el comprobante en la base de datos.")
                                 End If
 
@@ -266,7 +266,7 @@ Namespace BusinessLayer
             Try
 
                 Dim nomina As New NominaEntity
-                Dim bat As New CLS_ComprobanteBAL
+                Dim ComprobanteBAL As New CLS_ComprobanteBAL
                 Dim CompNomina As DataSet
 
                 ' An empty or missing file name throws with the access-path message.
@@ -285,16 +285,16 @@ Namespace BusinessLayer
 
                             'Receptor
 
-                            If CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "Antiguedad")).Columns.Contains("Antiguedad") Then
+                            If CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "Antiguedad")).Columns.Contains("Antiguedad") Then
 
                                 ' CInt needs a numeric value. A value it cannot convert aborts the
                                 ' whole import.
-                                .Antiguedad = CInt(CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "Antiguedad")).Rows(0).Item("Antiguedad"))
+                                .Antiguedad = CInt(CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "Antiguedad")).Rows(0).Item("Antiguedad"))
                             End If
 
 
-                            If CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "Banco")).Columns.Contains("Banco") Then
-                                .Banco = CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "Banco")).Rows(0).Item("Banco")
+                            If CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "Banco")).Columns.Contains("Banco") Then
+                                .Banco = CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "Banco")).Rows(0).Item("Banco")
                             End If
 
                             'Nomina
@@ -304,13 +304,13 @@ Namespace BusinessLayer
                             End If
 
 
-                            If CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "Curp")).Columns.Contains("Curp") Then
-                                .Curp = CStr(CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "Curp")).Rows(0).Item("Curp"))
+                            If CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "Curp")).Columns.Contains("Curp") Then
+                                .Curp = CStr(CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "Curp")).Rows(0).Item("Curp"))
                             End If
 
 
-                            If CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "Departamento")).Columns.Contains("Departamento") Then
-                                .Departamento = CStr(CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "Departamento")).Rows(0).Item("Departamento"))
+                            If CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "Departamento")).Columns.Contains("Departamento") Then
+                                .Departamento = CStr(CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "Departamento")).Rows(0).Item("Departamento"))
                             End If
 
                             If CompNomina.Tables("Nomina").Columns.Contains("FechaFinalPago") Then
@@ -327,8 +327,8 @@ Namespace BusinessLayer
                                 .FechaPago = CDate(CompNomina.Tables("Nomina").Rows(0).Item("FechaPago"))
                             End If
 
-                            If CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "FechaInicioRelLaboral")).Columns.Contains("FechaInicioRelLaboral") Then
-                                .FechaInicioRelLaboral = CDate(CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "FechaInicioRelLaboral")).Rows(0).Item("FechaInicioRelLaboral"))
+                            If CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "FechaInicioRelLaboral")).Columns.Contains("FechaInicioRelLaboral") Then
+                                .FechaInicioRelLaboral = CDate(CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "FechaInicioRelLaboral")).Rows(0).Item("FechaInicioRelLaboral"))
                             Else
                                 ' When FechaInicioRelLaboral is absent, FechaPago is used as a
                                 ' fallback. FechaPago must therefore be read before this line.
@@ -339,54 +339,54 @@ Namespace BusinessLayer
                             End If
 
 
-                            If CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "NumEmpleado")).Columns.Contains("NumEmpleado") Then
-                                .NumEmpleado = CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "NumEmpleado")).Rows(0).Item("NumEmpleado")
+                            If CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "NumEmpleado")).Columns.Contains("NumEmpleado") Then
+                                .NumEmpleado = CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "NumEmpleado")).Rows(0).Item("NumEmpleado")
                             End If
 
 
-                            If CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "NumSeguridadSocial")).Columns.Contains("NumSeguridadSocial") Then
-                                .NumSeguridadSocial = CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "NumSeguridadSocial")).Rows(0).Item("NumSeguridadSocial")
+                            If CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "NumSeguridadSocial")).Columns.Contains("NumSeguridadSocial") Then
+                                .NumSeguridadSocial = CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "NumSeguridadSocial")).Rows(0).Item("NumSeguridadSocial")
                             End If
 
-                            If CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "PeriodicidadPago")).Columns.Contains("PeriodicidadPago") Then
-                                .PeriodicidadPago = CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "PeriodicidadPago")).Rows(0).Item("PeriodicidadPago")
+                            If CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "PeriodicidadPago")).Columns.Contains("PeriodicidadPago") Then
+                                .PeriodicidadPago = CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "PeriodicidadPago")).Rows(0).Item("PeriodicidadPago")
                             End If
 
-                            If CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "Puesto")).Columns.Contains("Puesto") Then
-                                .Puesto = CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "Puesto")).Rows(0).Item("Puesto")
+                            If CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "Puesto")).Columns.Contains("Puesto") Then
+                                .Puesto = CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "Puesto")).Rows(0).Item("Puesto")
                             End If
 
-                            If CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Emisor", "RegistroPatronal")).Columns.Contains("RegistroPatronal") Then
+                            If CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Emisor", "RegistroPatronal")).Columns.Contains("RegistroPatronal") Then
                                 ' RegistroPatronal is read from an Emisor table, located the same
                                 ' way as the Receptor tables.
-                                .RegistroPatronal = CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Emisor", "RegistroPatronal")).Rows(0).Item("RegistroPatronal")
+                                .RegistroPatronal = CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Emisor", "RegistroPatronal")).Rows(0).Item("RegistroPatronal")
                             End If
 
 
-                            If CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "RiesgoPuesto")).Columns.Contains("RiesgoPuesto") Then
-                                .RiesgoPuesto = CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "RiesgoPuesto")).Rows(0).Item("RiesgoPuesto")
+                            If CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "RiesgoPuesto")).Columns.Contains("RiesgoPuesto") Then
+                                .RiesgoPuesto = CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "RiesgoPuesto")).Rows(0).Item("RiesgoPuesto")
                             End If
 
 
-                            If CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "SalarioBaseCotApor")).Columns.Contains("SalarioBaseCotApor") Then
-                                .SalarioBaseCotApoor = CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "SalarioBaseCotApor")).Rows(0).Item("SalarioBaseCotApor")
+                            If CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "SalarioBaseCotApor")).Columns.Contains("SalarioBaseCotApor") Then
+                                .SalarioBaseCotApoor = CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "SalarioBaseCotApor")).Rows(0).Item("SalarioBaseCotApor")
                             End If
 
 
-                            If CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "SalarioDiarioIntegrado")).Columns.Contains("SalarioDiarioIntegrado") Then
-                                .SalarioDiarioIntegrado = CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "SalarioDiarioIntegrado")).Rows(0).Item("SalarioDiarioIntegrado")
+                            If CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "SalarioDiarioIntegrado")).Columns.Contains("SalarioDiarioIntegrado") Then
+                                .SalarioDiarioIntegrado = CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "SalarioDiarioIntegrado")).Rows(0).Item("SalarioDiarioIntegrado")
                             End If
 
-                            If CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "TipoContrato")).Columns.Contains("TipoContrato") Then
-                                .TipoContrato = CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "TipoContrato")).Rows(0).Item("TipoContrato")
+                            If CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "TipoContrato")).Columns.Contains("TipoContrato") Then
+                                .TipoContrato = CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "TipoContrato")).Rows(0).Item("TipoContrato")
                             End If
 
-                            If CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "TipoJornada")).Columns.Contains("TipoJornada") Then
-                                .TipoJornada = CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "TipoJornada")).Rows(0).Item("TipoJornada")
+                            If CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "TipoJornada")).Columns.Contains("TipoJornada") Then
+                                .TipoJornada = CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "TipoJornada")).Rows(0).Item("TipoJornada")
                             End If
 
-                            If CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "TipoRegimen")).Columns.Contains("TipoRegimen") Then
-                                .TipoRegimen = CInt(CompNomina.Tables(bat.GetIndexFromDataSet(CompNomina, "Receptor", "TipoRegimen")).Rows(0).Item("TipoRegimen"))
+                            If CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "TipoRegimen")).Columns.Contains("TipoRegimen") Then
+                                .TipoRegimen = CInt(CompNomina.Tables(ComprobanteBAL.GetIndexFromDataSet(CompNomina, "Receptor", "TipoRegimen")).Rows(0).Item("TipoRegimen"))
                             End If
 
                             'Obteniendo Datos de la deduccion
@@ -600,7 +600,7 @@ Namespace BusinessLayer
                 Dim BAL As CLS_ReciboBAL
 
 
-                Dim BacInfo As CLS_ComprobanteInfo = CType(CreateComprobante(Comprobante, FilePath), CLS_ComprobanteInfo)
+                Dim ComprobanteInfo As CLS_ComprobanteInfo = CType(CreateComprobante(Comprobante, FilePath), CLS_ComprobanteInfo)
 
                 'DEDUCCIONES
                 If Nomina.DeduccionesEntity IsNot Nothing AndAlso Nomina.DeduccionesEntity.DeduccionEntity.Count > 0 Then
@@ -622,8 +622,8 @@ Namespace BusinessLayer
                         deduccionRow("ImporteExento") = deduccion.ImporteExento
                         deduccionRow("ImporteGravado") = deduccion.ImporteGravado
 
-                        deduccionRow("ComprobanteBookId") = BacInfo.ComprobanteBookId
-                        deduccionRow("ComprobanteId") = BacInfo.Id
+                        deduccionRow("ComprobanteBookId") = ComprobanteInfo.ComprobanteBookId
+                        deduccionRow("ComprobanteId") = ComprobanteInfo.Id
                         ' Rows are written already marked as processed.
                         deduccionRow("Procesado") = 1
 
@@ -647,8 +647,8 @@ Namespace BusinessLayer
                         percepcionRow("ImporteExento") = percepcion.ImporteExento
                         percepcionRow("ImporteGravado") = percepcion.ImporteGravado
 
-                        percepcionRow("ComprobanteBookId") = BacInfo.ComprobanteBookId
-                        percepcionRow("ComprobanteId") = BacInfo.Id
+                        percepcionRow("ComprobanteBookId") = ComprobanteInfo.ComprobanteBookId
+                        percepcionRow("ComprobanteId") = ComprobanteInfo.Id
                         percepcionRow("Procesado") = 1
 
                         bOOKDS.HeaderTable.Rows.Add(percepcionRow)
@@ -676,8 +676,8 @@ Namespace BusinessLayer
                         horaRow("ImportePagadoHorasExtra") = horaextra.ImportePagado
                         horaRow("TipoHorasExtra") = horaextra.TipoHoras
 
-                        horaRow("ComprobanteBookId") = BacInfo.ComprobanteBookId
-                        horaRow("ComprobanteId") = BacInfo.Id
+                        horaRow("ComprobanteBookId") = ComprobanteInfo.ComprobanteBookId
+                        horaRow("ComprobanteId") = ComprobanteInfo.Id
                         horaRow("Procesado") = 1
 
                         bOOKDS.HeaderTable.Rows.Add(horaRow)
@@ -698,8 +698,8 @@ Namespace BusinessLayer
                         incapaceRow("DescuentoIncapacidad") = incapacidad.Descuento
                         incapaceRow("DiasIncapacidad") = incapacidad.DiasIncapacidad
                         incapaceRow("TipoIncapacidad") = incapacidad.TipoIncapacidad
-                        incapaceRow("ComprobanteBookId") = BacInfo.ComprobanteBookId
-                        incapaceRow("ComprobanteId") = BacInfo.Id
+                        incapaceRow("ComprobanteBookId") = ComprobanteInfo.ComprobanteBookId
+                        incapaceRow("ComprobanteId") = ComprobanteInfo.Id
                         incapaceRow("Procesado") = 1
 
 
@@ -762,7 +762,7 @@ Namespace BusinessLayer
                 Dim BAL As CLS_ReciboBAL
 
 
-                Dim BacInfo As CLS_ComprobanteInfo = CType(CreateComprobante33(Comprobante, FilePath), CLS_ComprobanteInfo)
+                Dim ComprobanteInfo As CLS_ComprobanteInfo = CType(CreateComprobante33(Comprobante, FilePath), CLS_ComprobanteInfo)
 
                 'DEDUCCIONES
                 If Nomina.DeduccionesEntity IsNot Nothing AndAlso Nomina.DeduccionesEntity.DeduccionEntity.Count > 0 Then
@@ -780,8 +780,8 @@ Namespace BusinessLayer
                         deduccionRow("ImporteExento") = deduccion.ImporteExento
                         deduccionRow("ImporteGravado") = deduccion.ImporteGravado
 
-                        deduccionRow("ComprobanteBookId") = BacInfo.ComprobanteBookId
-                        deduccionRow("ComprobanteId") = BacInfo.Id
+                        deduccionRow("ComprobanteBookId") = ComprobanteInfo.ComprobanteBookId
+                        deduccionRow("ComprobanteId") = ComprobanteInfo.Id
                         deduccionRow("Procesado") = 1
 
                         bOOKDS.HeaderTable.Rows.Add(deduccionRow)
@@ -804,8 +804,8 @@ Namespace BusinessLayer
                         percepcionRow("ImporteExento") = percepcion.ImporteExento
                         percepcionRow("ImporteGravado") = percepcion.ImporteGravado
 
-                        percepcionRow("ComprobanteBookId") = BacInfo.ComprobanteBookId
-                        percepcionRow("ComprobanteId") = BacInfo.Id
+                        percepcionRow("ComprobanteBookId") = ComprobanteInfo.ComprobanteBookId
+                        percepcionRow("ComprobanteId") = ComprobanteInfo.Id
                         percepcionRow("Procesado") = 1
 
                         bOOKDS.HeaderTable.Rows.Add(percepcionRow)
@@ -831,8 +831,8 @@ Namespace BusinessLayer
                         horaRow("ImportePagadoHorasExtra") = horaextra.ImportePagado
                         horaRow("TipoHorasExtra") = horaextra.TipoHoras
 
-                        horaRow("ComprobanteBookId") = BacInfo.ComprobanteBookId
-                        horaRow("ComprobanteId") = BacInfo.Id
+                        horaRow("ComprobanteBookId") = ComprobanteInfo.ComprobanteBookId
+                        horaRow("ComprobanteId") = ComprobanteInfo.Id
                         horaRow("Procesado") = 1
 
                         bOOKDS.HeaderTable.Rows.Add(horaRow)
@@ -853,8 +853,8 @@ Namespace BusinessLayer
                         incapaceRow("DescuentoIncapacidad") = incapacidad.Descuento
                         incapaceRow("DiasIncapacidad") = incapacidad.DiasIncapacidad
                         incapaceRow("TipoIncapacidad") = incapacidad.TipoIncapacidad
-                        incapaceRow("ComprobanteBookId") = BacInfo.ComprobanteBookId
-                        incapaceRow("ComprobanteId") = BacInfo.Id
+                        incapaceRow("ComprobanteBookId") = ComprobanteInfo.ComprobanteBookId
+                        incapaceRow("ComprobanteId") = ComprobanteInfo.Id
                         incapaceRow("Procesado") = 1
 
 

@@ -79,8 +79,8 @@ Namespace BusinessLayer
                 Dim configPACBAL As New Satelites.Dalvatix.BusinessLayer.CLS_ConfiguracionPacBAL
                 Call Satelites.Dalvatix.BusinessLayer.CLS_ConfiguracionPacBAL.DefaultValue()
 
-                Dim sat_EstadosBAL As New Satelites.Dalvatix.Business.CLS_SATBancosBAL
-                Call sat_EstadosBAL.VerifyData()
+                Dim sat_Bancos As New Satelites.Dalvatix.Business.CLS_SATBancosBAL
+                Call sat_Bancos.VerifyData()
 
                 Dim sat_Estados As New Satelites.Dalvatix.Business.CLS_SATEstadosBAL
                 Call sat_Estados.VerifyData()
@@ -217,50 +217,50 @@ Namespace BusinessLayer
 
             booksStructures.Add(Satelites.Dalvatix.BusinessLayer.CLS_ConfiguracionPacBAL.GetBookStructure(m_AssemblyName))
 
-            Dim sat_EstadosBancos As New Satelites.Dalvatix.Business.CLS_SATBancosBAL
-            booksStructures.Add(sat_EstadosBancos.GetBookStructure(m_AssemblyName))
+            Dim sat_Bancos As New Satelites.Dalvatix.Business.CLS_SATBancosBAL
+            booksStructures.Add(sat_Bancos.GetBookStructure(m_AssemblyName))
 
-            Dim sat_EstadosEstados As New Satelites.Dalvatix.Business.CLS_SATEstadosBAL
-            booksStructures.Add(sat_EstadosEstados.GetBookStructure(m_AssemblyName))
+            Dim sat_Estados As New Satelites.Dalvatix.Business.CLS_SATEstadosBAL
+            booksStructures.Add(sat_Estados.GetBookStructure(m_AssemblyName))
 
-            Dim sat_OrigenRecursoEstados As New Satelites.Dalvatix.Business.CLS_SATOrigenRecursoBAL
-            booksStructures.Add(sat_OrigenRecursoEstados.GetBookStructure(m_AssemblyName))
+            Dim sat_OrigenRecurso As New Satelites.Dalvatix.Business.CLS_SATOrigenRecursoBAL
+            booksStructures.Add(sat_OrigenRecurso.GetBookStructure(m_AssemblyName))
 
-            Dim sat_PeriodicidadPagoEstados As New Satelites.Dalvatix.Business.CLS_SATPeriodicidadPagoBAL
-            booksStructures.Add(sat_PeriodicidadPagoEstados.GetBookStructure(m_AssemblyName))
+            Dim sat_PeriodicidadPago As New Satelites.Dalvatix.Business.CLS_SATPeriodicidadPagoBAL
+            booksStructures.Add(sat_PeriodicidadPago.GetBookStructure(m_AssemblyName))
 
-            Dim sat_RegimenFiscalEstados As New Satelites.Dalvatix.Business.CLS_SATRegimenFiscalBAL
-            booksStructures.Add(sat_RegimenFiscalEstados.GetBookStructure(m_AssemblyName))
+            Dim sat_RegimenFiscal As New Satelites.Dalvatix.Business.CLS_SATRegimenFiscalBAL
+            booksStructures.Add(sat_RegimenFiscal.GetBookStructure(m_AssemblyName))
 
-            Dim sat_TipoContratoEstados As New Satelites.Dalvatix.Business.CLS_SATTipoContratoBAL
-            booksStructures.Add(sat_TipoContratoEstados.GetBookStructure(m_AssemblyName))
+            Dim sat_TipoContrato As New Satelites.Dalvatix.Business.CLS_SATTipoContratoBAL
+            booksStructures.Add(sat_TipoContrato.GetBookStructure(m_AssemblyName))
 
-            Dim sat_TipoDeduccionEstados As New Satelites.Dalvatix.Business.CLS_SATTipoDeduccionBAL
-            booksStructures.Add(sat_TipoDeduccionEstados.GetBookStructure(m_AssemblyName))
+            Dim sat_TipoDeduccion As New Satelites.Dalvatix.Business.CLS_SATTipoDeduccionBAL
+            booksStructures.Add(sat_TipoDeduccion.GetBookStructure(m_AssemblyName))
 
-            Dim sat_TipoHorasEstados As New Satelites.Dalvatix.Business.CLS_SATTipoHorasBAL
-            booksStructures.Add(sat_TipoHorasEstados.GetBookStructure(m_AssemblyName))
+            Dim sat_TipoHoras As New Satelites.Dalvatix.Business.CLS_SATTipoHorasBAL
+            booksStructures.Add(sat_TipoHoras.GetBookStructure(m_AssemblyName))
 
-            Dim sat_TipoIncapacidadEstados As New Satelites.Dalvatix.Business.CLS_SATTipoIncapacidadBAL
-            booksStructures.Add(sat_TipoIncapacidadEstados.GetBookStructure(m_AssemblyName))
+            Dim sat_TipoIncapacidad As New Satelites.Dalvatix.Business.CLS_SATTipoIncapacidadBAL
+            booksStructures.Add(sat_TipoIncapacidad.GetBookStructure(m_AssemblyName))
 
-            Dim sat_TipoJornadaEstados As New Satelites.Dalvatix.Business.CLS_SATTipoJornadaBAL
-            booksStructures.Add(sat_TipoJornadaEstados.GetBookStructure(m_AssemblyName))
+            Dim sat_TipoJornada As New Satelites.Dalvatix.Business.CLS_SATTipoJornadaBAL
+            booksStructures.Add(sat_TipoJornada.GetBookStructure(m_AssemblyName))
 
-            Dim sat_TipoNominaEstados As New Satelites.Dalvatix.Business.CLS_SATTipoNominaBAL
-            booksStructures.Add(sat_TipoNominaEstados.GetBookStructure(m_AssemblyName))
+            Dim sat_TipoNomina As New Satelites.Dalvatix.Business.CLS_SATTipoNominaBAL
+            booksStructures.Add(sat_TipoNomina.GetBookStructure(m_AssemblyName))
 
-            Dim sat_TipoOtroPagoEstados As New Satelites.Dalvatix.Business.CLS_SATTipoOtroPagoBAL
-            booksStructures.Add(sat_TipoOtroPagoEstados.GetBookStructure(m_AssemblyName))
+            Dim sat_TipoOtroPago As New Satelites.Dalvatix.Business.CLS_SATTipoOtroPagoBAL
+            booksStructures.Add(sat_TipoOtroPago.GetBookStructure(m_AssemblyName))
 
-            Dim sat_TipoPercepcionEstados As New Satelites.Dalvatix.Business.CLS_SATTipoPercepcionBAL
-            booksStructures.Add(sat_TipoPercepcionEstados.GetBookStructure(m_AssemblyName))
+            Dim sat_TipoPercepcion As New Satelites.Dalvatix.Business.CLS_SATTipoPercepcionBAL
+            booksStructures.Add(sat_TipoPercepcion.GetBookStructure(m_AssemblyName))
 
-            Dim sat_TipoRegimenEstados As New Satelites.Dalvatix.Business.CLS_SATTipoRegimenBAL
-            booksStructures.Add(sat_TipoRegimenEstados.GetBookStructure(m_AssemblyName))
+            Dim sat_TipoRegimen As New Satelites.Dalvatix.Business.CLS_SATTipoRegimenBAL
+            booksStructures.Add(sat_TipoRegimen.GetBookStructure(m_AssemblyName))
 
-            Dim sat_RiesgoPuestoEstados As New Satelites.Dalvatix.Business.CLS_SATRiesgoPuestoBAL
-            booksStructures.Add(sat_RiesgoPuestoEstados.GetBookStructure(m_AssemblyName))
+            Dim sat_RiesgoPuesto As New Satelites.Dalvatix.Business.CLS_SATRiesgoPuestoBAL
+            booksStructures.Add(sat_RiesgoPuesto.GetBookStructure(m_AssemblyName))
 
             booksStructures.Add((New CoreFoundation.ebook.BusinessLayer.Dalvatix.CLS_CuentaPagoBAL()).GetBookStructure(m_AssemblyName))
 

@@ -14,17 +14,17 @@ Namespace Interfaces
 
                 Dim DT As DataTable = DS.Tables(0)
 
-                Dim Col01 As DataColumn = New DataColumn("ClaveNomina")
-                DT.Columns.Add(Col01)
+                Dim ColClaveNomina As DataColumn = New DataColumn("ClaveNomina")
+                DT.Columns.Add(ColClaveNomina)
 
-                Dim Col02 As DataColumn = New DataColumn("ErrorMessage")
-                DT.Columns.Add(Col02)
+                Dim ColErrorMessage As DataColumn = New DataColumn("ErrorMessage")
+                DT.Columns.Add(ColErrorMessage)
 
-                Dim Col03 As DataColumn = New DataColumn("ComprobanteId")
-                DT.Columns.Add(Col03)
+                Dim ColComprobanteId As DataColumn = New DataColumn("ComprobanteId")
+                DT.Columns.Add(ColComprobanteId)
 
-                Dim Col04 As DataColumn = New DataColumn("ComprobanteBookId")
-                DT.Columns.Add(Col04)
+                Dim ColComprobanteBookId As DataColumn = New DataColumn("ComprobanteBookId")
+                DT.Columns.Add(ColComprobanteBookId)
 
                 BookDataSet = LoadExcelFile(DT, ExcelPath)
 

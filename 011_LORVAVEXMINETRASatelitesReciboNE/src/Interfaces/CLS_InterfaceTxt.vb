@@ -929,18 +929,18 @@ Namespace Interfaces
         Private Function FillValues(ByVal Value As String) As String
             ' Left-pads with zeros to at least three characters: "7" gives "007", "12" gives
             ' "012", "" gives "000", and "1234" is left unchanged. A null value throws.
-            Dim ValueXs = String.Empty
+            Dim NValue = String.Empty
 
-            ValueXs = Value.Trim()
+            NValue = Value.Trim()
 
             'Enteros
-            If ValueXs.Length < 3 Then
+            If NValue.Length < 3 Then
                 Do
-                    ValueXs = String.Format("0{0}", ValueXs)
-                Loop While ValueXs.Length < 3
+                    NValue = String.Format("0{0}", NValue)
+                Loop While NValue.Length < 3
             End If
 
-            Return ValueXs
+            Return NValue
         End Function
 
         ''' <summary>

@@ -1012,17 +1012,17 @@ Namespace Interfaces
         ''' </summary>
         Private Function FillValues(Value As String) As String
 
-            Dim tip As String = String.Empty
+            Dim NValue As String = String.Empty
 
-            tip = Value.Trim()
+            NValue = Value.Trim()
 
-            If tip.Length < 3 Then
-                Do While tip.Length < 3
-                    tip = String.Format("0{0}", tip)
+            If NValue.Length < 3 Then
+                Do While NValue.Length < 3
+                    NValue = String.Format("0{0}", NValue)
                 Loop
             End If
 
-            Return tip
+            Return NValue
         End Function
 
         ''' <summary>
