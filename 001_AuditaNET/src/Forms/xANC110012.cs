@@ -139,10 +139,10 @@ namespace AuditaNET.Forms
                     // de Nómina", nothing is exported and no message is shown.
                     if ((TempGridCheckMarkSelection != null) && TempGridCheckMarkSelection.SelectedCount > 0)
                     {
-                        Dalvatix.Entity.CLS_gMaestraInfo gfiscaltcInfo = TempGridCheckMarkSelection.GetSelectedRow(0) as Dalvatix.Entity.CLS_gMaestraInfo;
+                        Dalvatix.Entity.CLS_gMaestraInfo maestraInfo = TempGridCheckMarkSelection.GetSelectedRow(0) as Dalvatix.Entity.CLS_gMaestraInfo;
                         var lReportBAL = new LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_ReportBAL();
                         var lexportaBAL = new CLS_ExportarEspirit_BAL();
-                        if (string.Equals(gfiscaltcInfo.Origen.Trim(), "Recibos de Nómina".Trim()))
+                        if (string.Equals(maestraInfo.Origen.Trim(), "Recibos de Nómina".Trim()))
                         {
                             LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL gCompaniaBAL = new LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL();
                             LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_CompaniaInfo CompaniaInfo = gCompaniaBAL.GetCompaniaInfo();
@@ -161,13 +161,13 @@ namespace AuditaNET.Forms
                             idBitacora = EspiritBAL.RegistraBitacora(0, this.CurrentSettings.SatelliteName, "Exportando Comprobantes Año : " + iAno.ToString() + "  Mes : " + sPeriodo, TempGridCheckMarkSelection.SelectedCount, StringConexionEspirit);
                             for (int i = 0; i < TempGridCheckMarkSelection.SelectedCount; i++)
                             {
-                                gfiscaltcInfo = TempGridCheckMarkSelection.GetSelectedRow(i) as Dalvatix.Entity.CLS_gMaestraInfo;
-                                strIDn = gfiscaltcInfo.ID.ToString();
+                                maestraInfo = TempGridCheckMarkSelection.GetSelectedRow(i) as Dalvatix.Entity.CLS_gMaestraInfo;
+                                strIDn = maestraInfo.ID.ToString();
                                 // Progress is shown 1-based. The third of 40 selected rows shows
                                 // "(3 / 40)".
-                                splashScreenManager1.SetWaitFormDescription("Exportando a Espirit ID : " + gfiscaltcInfo.ID.ToString() + "  (" + (i + 1).ToString() + " / " + TempGridCheckMarkSelection.SelectedCount + ")");
+                                splashScreenManager1.SetWaitFormDescription("Exportando a Espirit ID : " + maestraInfo.ID.ToString() + "  (" + (i + 1).ToString() + " / " + TempGridCheckMarkSelection.SelectedCount + ")");
                                 Application.DoEvents();
-                                Dalvatix.Entity.CLS_gComprobanteInfo ComprobanteInfo = this.CurrentSettings.ComprobanteBAL.GetEntityObject(gfiscaltcInfo.ID);
+                                Dalvatix.Entity.CLS_gComprobanteInfo ComprobanteInfo = this.CurrentSettings.ComprobanteBAL.GetEntityObject(maestraInfo.ID);
                                 // When the stored receipt has no issuer name, the company name
                                 // from the local company record is used for the export.
                                 if (string.IsNullOrEmpty(ComprobanteInfo.EmisorRazonSocial))
@@ -185,17 +185,17 @@ namespace AuditaNET.Forms
                                 // the temp transfer.
                                 if (lista_recibosdenomina != null)
                                 {
-                                    foreach (Dalvatix.Entity.CLS_ReciboInfo repo in lista_recibosdenomina)
+                                    foreach (Dalvatix.Entity.CLS_ReciboInfo recibo in lista_recibosdenomina)
                                     {
                                         if (primeravez)
                                         {
-                                            ClavePeriodo = EspiritBAL.ValidaTipoComprobanteXML(ComprobanteInfo, repo, StringConexionEspirit);
+                                            ClavePeriodo = EspiritBAL.ValidaTipoComprobanteXML(ComprobanteInfo, recibo, StringConexionEspirit);
                                             primeravez = false;
                                         }
                                         // RecibosInfo ends up holding the last record of the list.
                                         // That record is what TraspasaNominaPasoTmpXML receives.
-                                        RecibosInfo = repo;
-                                        EspiritBAL.ImportarRegistrosEspiritXML(ComprobanteInfo, repo, StringConexionEspirit, ClavePeriodo, this.CurrentSettings.TipoMigracion);
+                                        RecibosInfo = recibo;
+                                        EspiritBAL.ImportarRegistrosEspiritXML(ComprobanteInfo, recibo, StringConexionEspirit, ClavePeriodo, this.CurrentSettings.TipoMigracion);
                                     }
                                     EspiritBAL.TraspasaNominaPasoTmpXML(ComprobanteInfo, RecibosInfo, StringConexionEspirit);
                                 }
@@ -382,9 +382,9 @@ namespace AuditaNET.Forms
                 this.Cursor = Cursors.WaitCursor;
                 try
                 {
-                    int idBitacora = 0;
+                    int totalEmpleados = 0;
                     int icontador = 1;
-                    int idCatalogos = 0;
+                    int idBitacora = 0;
                     var lXMLEmployeeBAL = new CLS_EmployeeSAT_BAL();
                     DataTable Tabla = lXMLEmployeeBAL.GetCountEmployees();
                     if (Tabla != null)
@@ -392,18 +392,17 @@ namespace AuditaNET.Forms
                         if (Tabla.Rows.Count > 0)
                         {
                             DataRow RenglonAct = Tabla.Rows[0];
-                            // idBitacora here holds the expected employee total, read from the
-                            // NumEmpleado column of the count query, not a log id. If the count
-                            // table is null or empty it stays 0, the loop never runs, and an empty
-                            // log entry is still written.
-                            idBitacora =Convert.ToInt32(RenglonAct["NumEmpleado"]);
+                            // The expected employee total is read from the NumEmpleado column of
+                            // the count query. If the count table is null or empty it stays 0, the
+                            // loop never runs, and an empty log entry is still written.
+                            totalEmpleados =Convert.ToInt32(RenglonAct["NumEmpleado"]);
                         }
                     }
                     CLS_ImportarXMLEspiritBAL EspiritBAL = new CLS_ImportarXMLEspiritBAL();
                     LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL gCompaniaBAL = new LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL();
                     LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_CompaniaInfo CompaniaInfo = gCompaniaBAL.GetCompaniaInfo();
-                    idCatalogos = EspiritBAL.RegistraBitacora(0, this.CurrentSettings.SatelliteName, "Exportando Trabajador", idBitacora, StringConexionEspirit);
-                    while (icontador <= idBitacora)
+                    idBitacora = EspiritBAL.RegistraBitacora(0, this.CurrentSettings.SatelliteName, "Exportando Trabajador", totalEmpleados, StringConexionEspirit);
+                    while (icontador <= totalEmpleados)
                     {
                         // Every pass asks for the same top 500 with no offset. Progress relies on
                         // MarcaEmployeeEspirit marking each exported row.
@@ -412,7 +411,7 @@ namespace AuditaNET.Forms
                         {
                             // An empty or null batch forces icontador past the total, which ends
                             // the loop even if fewer employees than counted were exported.
-                            icontador = idBitacora + 1;
+                            icontador = totalEmpleados + 1;
                         }
                         if (TablaEmpleados != null)
                         {
@@ -422,7 +421,7 @@ namespace AuditaNET.Forms
                                 foreach (DataRow RenglonAct in TablaEmpleados.Rows)
                                  
                                 {
-                                    splashScreenManager1.SetWaitFormDescription("Exportando Trabajador: " + RenglonAct["NumEmpleado"].ToString() + "  (" + icontador + " / " + idBitacora + ")");
+                                    splashScreenManager1.SetWaitFormDescription("Exportando Trabajador: " + RenglonAct["NumEmpleado"].ToString() + "  (" + icontador + " / " + totalEmpleados + ")");
                                     Application.DoEvents();
                                     EspiritBAL.ImportarRegistrosTrabajadores(RenglonAct, CompaniaInfo, StringConexionEspirit);
                                     lXMLEmployeeBAL.MarcaEmployeeEspirit(RenglonAct["NumEmpleado"].ToString());
@@ -434,13 +433,13 @@ namespace AuditaNET.Forms
                             }
                             else
                             {
-                                icontador=idBitacora+1;
+                                icontador=totalEmpleados+1;
                             }
                         }
                     }                  
                     // The closing log entry is written with the fixed name "AuditaNet" instead of
                     // CurrentSettings.SatelliteName, which opened it.
-                    idCatalogos = EspiritBAL.RegistraBitacora(idCatalogos, "AuditaNet", "Exportando Trabajador", idBitacora, StringConexionEspirit);
+                    idBitacora = EspiritBAL.RegistraBitacora(idBitacora, "AuditaNet", "Exportando Trabajador", totalEmpleados, StringConexionEspirit);
                 }
                 catch (Exception ex)
                 {
@@ -470,39 +469,39 @@ namespace AuditaNET.Forms
                 this.Cursor = Cursors.WaitCursor;
                 try
                 {
-                    int idBitacora = 0;
+                    int totalCatalogos = 0;
                     int icontador = 1;
-                    int idCatalogos = 0;
+                    int idBitacora = 0;
                     var lXMLEmployeeBAL = new CLS_EmployeeSAT_BAL();
                     DataTable Tabla = lXMLEmployeeBAL.GetCatalogos();
                     if (Tabla!=null)
                     {
                         if (Tabla.Rows.Count>0)
                         {
-                            // For catalogues, idBitacora is just the row count used for progress
+                            // For catalogues, the total is the row count, used for progress
                             // and the log.
-                            idBitacora = Tabla.Rows.Count;
+                            totalCatalogos = Tabla.Rows.Count;
                             CLS_ImportarXMLEspiritBAL EspiritBAL = new CLS_ImportarXMLEspiritBAL();
                             LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL gCompaniaBAL = new LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL();
                             LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_CompaniaInfo CompaniaInfo = gCompaniaBAL.GetCompaniaInfo();
-                            idCatalogos=EspiritBAL.RegistraBitacora(0, this.CurrentSettings.SatelliteName,"Exportando Catalogos", idBitacora, StringConexionEspirit);
+                            idBitacora=EspiritBAL.RegistraBitacora(0, this.CurrentSettings.SatelliteName,"Exportando Catalogos", totalCatalogos, StringConexionEspirit);
 
                             if (!splashScreenManager1.IsSplashFormVisible) splashScreenManager1.ShowWaitForm();
                             foreach (DataRow RenglonAct in Tabla.Rows)
                             {
-                                splashScreenManager1.SetWaitFormDescription("Exportando Catalogos (" + icontador + " / " + idBitacora + ")");
+                                splashScreenManager1.SetWaitFormDescription("Exportando Catalogos (" + icontador + " / " + totalCatalogos + ")");
                                 Application.DoEvents();
                                 EspiritBAL.ImportarRegistrosCatalogos(RenglonAct, CompaniaInfo, StringConexionEspirit);
                                 icontador = icontador + 1;
                             }
-                            idCatalogos = EspiritBAL.RegistraBitacora(idCatalogos, this.CurrentSettings.SatelliteName,"Exportando Catalogos", idBitacora, StringConexionEspirit);
+                            idBitacora = EspiritBAL.RegistraBitacora(idBitacora, this.CurrentSettings.SatelliteName,"Exportando Catalogos", totalCatalogos, StringConexionEspirit);
                             // icontador is reset before each key table so each progress display
                             // starts at 1.
                             icontador = 1;
                             // The key tables are read from the target after the catalogues are
                             // written there. Each table gets its own opened and closed log entry.
                             DataTable TablaClaveEmpresa = EspiritBAL.GetEspiritClaveEmpresa(StringConexionEspirit);
-                            idCatalogos = EspiritBAL.RegistraBitacora(0, this.CurrentSettings.SatelliteName,"Importando Claves Empresa", TablaClaveEmpresa.Rows.Count, StringConexionEspirit);
+                            idBitacora = EspiritBAL.RegistraBitacora(0, this.CurrentSettings.SatelliteName,"Importando Claves Empresa", TablaClaveEmpresa.Rows.Count, StringConexionEspirit);
                             foreach (DataRow RenglonAct in TablaClaveEmpresa.Rows)
                             {
                                 splashScreenManager1.SetWaitFormDescription("Importando Claves Empresa (" + icontador + " / " + TablaClaveEmpresa.Rows.Count + ")");
@@ -510,10 +509,10 @@ namespace AuditaNET.Forms
                                 lXMLEmployeeBAL.ImportaClaveEmpresa(RenglonAct);
                                 icontador = icontador + 1;
                             }
-                            idCatalogos = EspiritBAL.RegistraBitacora(idCatalogos, this.CurrentSettings.SatelliteName,"Importando Claves Empresa", TablaClaveEmpresa.Rows.Count, StringConexionEspirit);
+                            idBitacora = EspiritBAL.RegistraBitacora(idBitacora, this.CurrentSettings.SatelliteName,"Importando Claves Empresa", TablaClaveEmpresa.Rows.Count, StringConexionEspirit);
                             icontador = 1;
                             DataTable TablaClaveSucursal = EspiritBAL.GetEspiritClaveSucursal(StringConexionEspirit);
-                            idCatalogos = EspiritBAL.RegistraBitacora(0, this.CurrentSettings.SatelliteName, "Importando Claves Sucursal", TablaClaveSucursal.Rows.Count, StringConexionEspirit);
+                            idBitacora = EspiritBAL.RegistraBitacora(0, this.CurrentSettings.SatelliteName, "Importando Claves Sucursal", TablaClaveSucursal.Rows.Count, StringConexionEspirit);
                             foreach (DataRow RenglonAct in TablaClaveSucursal.Rows)
                             {
                                 splashScreenManager1.SetWaitFormDescription("Importando Claves Sucursal (" + icontador + " / " + TablaClaveSucursal.Rows.Count + ")");
@@ -521,10 +520,10 @@ namespace AuditaNET.Forms
                                 lXMLEmployeeBAL.ImportaClaveSucursal(RenglonAct);
                                 icontador = icontador + 1;
                             }
-                            idCatalogos = EspiritBAL.RegistraBitacora(idCatalogos, this.CurrentSettings.SatelliteName, "Importando Claves Sucursal", TablaClaveSucursal.Rows.Count, StringConexionEspirit);
+                            idBitacora = EspiritBAL.RegistraBitacora(idBitacora, this.CurrentSettings.SatelliteName, "Importando Claves Sucursal", TablaClaveSucursal.Rows.Count, StringConexionEspirit);
                             icontador = 1;
                             DataTable TablaClaveDeptoPuesto = EspiritBAL.GetEspiritClaveDeptoPuesto(StringConexionEspirit);
-                            idCatalogos = EspiritBAL.RegistraBitacora(0, this.CurrentSettings.SatelliteName, "Importando Claves Depto / Puesto", TablaClaveDeptoPuesto.Rows.Count, StringConexionEspirit);
+                            idBitacora = EspiritBAL.RegistraBitacora(0, this.CurrentSettings.SatelliteName, "Importando Claves Depto / Puesto", TablaClaveDeptoPuesto.Rows.Count, StringConexionEspirit);
                             foreach (DataRow RenglonAct in TablaClaveDeptoPuesto.Rows)
                             {
                                 splashScreenManager1.SetWaitFormDescription("Importando Claves Depto / Puesto (" + icontador + " / " + TablaClaveDeptoPuesto.Rows.Count + ")");
@@ -532,7 +531,7 @@ namespace AuditaNET.Forms
                                 lXMLEmployeeBAL.ImportaClaveDeptoPuesto(RenglonAct);
                                 icontador = icontador + 1;
                             }
-                            idCatalogos = EspiritBAL.RegistraBitacora(idCatalogos, this.CurrentSettings.SatelliteName, "Importando Claves Depto / Puesto", TablaClaveDeptoPuesto.Rows.Count, StringConexionEspirit);
+                            idBitacora = EspiritBAL.RegistraBitacora(idBitacora, this.CurrentSettings.SatelliteName, "Importando Claves Depto / Puesto", TablaClaveDeptoPuesto.Rows.Count, StringConexionEspirit);
                         }
                     }
                 }

@@ -89,8 +89,8 @@ namespace LORVAVEX.MINETRA.Satelites.KioskoCore.BusinessLayer
 
             // The connection string is captured when each helper is created, so ConnectionString
             // must be set before calling Save.
-            CLS_Book lbl = new CLS_Book() { ConnectionString = ConnectionString };
-            CLS_BookInfo lBookInfo = lbl.GetBook(BookName);
+            CLS_Book lBook = new CLS_Book() { ConnectionString = ConnectionString };
+            CLS_BookInfo lBookInfo = lBook.GetBook(BookName);
             CLS_Book_Document book_d = new CLS_Book_Document(lBookInfo, ConnectionString);
 
             // The pair CveComercio plus NoControl identifies an invoice: a value above zero means

@@ -62,12 +62,12 @@ namespace LORVAVEX.MINETRA.Satelites.KioskoCore.BusinessLayer
 
             //Digitalizador
 
-            LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer.AssemblyStructures.CLS_Digitalizador dpCls = new Dalvatix.BusinessLayer.AssemblyStructures.CLS_Digitalizador(m_AssemblyName);
-            lReturn.Add(dpCls.GetDigitalConfiguracionBookStructure(m_AssemblyName));
-            lReturn.Add(dpCls.GetDigitalDocumentosBookStructure(m_AssemblyName));
-            lReturn.Add(dpCls.GetDocumentosPadreBookStructure(m_AssemblyName));
-            lReturn.Add(dpCls.GetNotasObservacionesBookStructure(m_AssemblyName));
-            lReturn.Add(dpCls.GetTipoDocumentosBookStructure(m_AssemblyName));
+            LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer.AssemblyStructures.CLS_Digitalizador lDigitalizador = new Dalvatix.BusinessLayer.AssemblyStructures.CLS_Digitalizador(m_AssemblyName);
+            lReturn.Add(lDigitalizador.GetDigitalConfiguracionBookStructure(m_AssemblyName));
+            lReturn.Add(lDigitalizador.GetDigitalDocumentosBookStructure(m_AssemblyName));
+            lReturn.Add(lDigitalizador.GetDocumentosPadreBookStructure(m_AssemblyName));
+            lReturn.Add(lDigitalizador.GetNotasObservacionesBookStructure(m_AssemblyName));
+            lReturn.Add(lDigitalizador.GetTipoDocumentosBookStructure(m_AssemblyName));
 
             return lReturn;
         }
