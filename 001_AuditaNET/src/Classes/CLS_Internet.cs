@@ -20,8 +20,7 @@ namespace AuditaNET.Classes
         public static bool isConnectedtoInternet()
         {
             int outval = 0;
-            bool at = InternetGetConnectedState(out outval, 0);
-            return at;
+            return InternetGetConnectedState(out outval, 0);
 
         }
 

@@ -319,17 +319,13 @@ namespace AuditaNET.Forms
         }
         private bool VerificaConexionEspirit(string StringConexionEspirit)
         {
-            bool regresa;
             CLS_ExportarEspirit_BAL ExportarEspirit_BAL = new CLS_ExportarEspirit_BAL();
-            regresa = ExportarEspirit_BAL.VerificaConexionEspirit(StringConexionEspirit);
-            return regresa;
+            return ExportarEspirit_BAL.VerificaConexionEspirit(StringConexionEspirit);
         }
         private bool CompruebaBaseVaciaEspirit(string StringConexionEspirit)
         {
-            bool regresa;
             CLS_ExportarEspirit_BAL ExportarEspirit_BAL = new CLS_ExportarEspirit_BAL();
-            regresa = ExportarEspirit_BAL.CompruebaBaseVaciaEspirit(StringConexionEspirit);
-            return regresa;
+            return ExportarEspirit_BAL.CompruebaBaseVaciaEspirit(StringConexionEspirit);
         }
         /// <summary>
         /// Exports catalogues first and then employees, in that order, bracketed by the same "C"

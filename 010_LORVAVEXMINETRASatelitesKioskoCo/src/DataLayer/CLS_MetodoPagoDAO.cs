@@ -34,9 +34,7 @@ namespace LORVAVEX.MINETRA.Satelites.KioskoCore.DataLayer
             // constant, so no caller input enters the query text.
             string sql = string.Format("select Clave, Descripcion from {0} where NUM_DOC > 0", HeaderTableName);
 
-            DataTable DtMetodos = SqlHelper.ExecuteDatatable(sql, ConnectionString);
-
-            return DtMetodos;
+            return SqlHelper.ExecuteDatatable(sql, ConnectionString);
         }
         #endregion
     }

@@ -774,8 +774,7 @@ Namespace DataLayer
         Public Function SetCancelledRecibo(ByVal ComprobanteId As Integer, ByVal ComprobanteBookId As Integer, ByVal RFC As String) As Integer
             Try
                 Dim Sql As String = String.Format("Update eRecibos Set IsCanceled = 1, ClaveNomina = '', IsCancelledInGuardata = 1 where ComprobanteId = {0} and ComprobanteBookId = {1} and RFC = '{2}' and num_Doc >0 select @@RowCount", ComprobanteId, ComprobanteBookId, SqlText(RFC))
-                Dim Result As Integer = LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteScalar(Sql, Me.ConnectionString)
-                Return Result
+                Return LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteScalar(Sql, Me.ConnectionString)
             Catch ex As Exception
                 ' Any failure returns Nothing, which becomes 0 for an Integer result. A caller
                 ' cannot tell a failed statement from one that matched no rows.
@@ -789,8 +788,7 @@ Namespace DataLayer
         Public Function SetIsInGuardata(ByVal ComprobanteId As Integer, ByVal ComprobanteBookId As Integer) As Integer
             Try
                 Dim Sql As String = String.Format("Update eRecibos Set IsInGuardata = 1 where ComprobanteId = {0} and ComprobanteBookId = {1} and num_Doc >0 select @@RowCount", ComprobanteId, ComprobanteBookId)
-                Dim Result As Integer = LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteScalar(Sql, Me.ConnectionString)
-                Return Result
+                Return LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteScalar(Sql, Me.ConnectionString)
             Catch ex As Exception
                 Throw New System.Exception(ex.Message)
             End Try
@@ -802,8 +800,7 @@ Namespace DataLayer
         Public Function UpdateEmail(ByVal ComprobanteId As Integer, ByVal ComprobanteBookId As Integer, ByVal Email As String) As Integer
             Try
                 Dim Sql As String = String.Format("Update eRecibos Set Email = '{0}' where ComprobanteId = {1} and ComprobanteBookId = {2} and num_Doc >0 select @@RowCount", SqlText(Email), ComprobanteId, ComprobanteBookId)
-                Dim Result As Integer = LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteScalar(Sql, Me.ConnectionString)
-                Return Result
+                Return LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteScalar(Sql, Me.ConnectionString)
             Catch ex As Exception
                 Throw New System.Exception(ex.Message)
             End Try
@@ -878,8 +875,7 @@ Namespace DataLayer
                     .AppendLine("FROM CFDI")
                     .AppendLine(String.Format("WHERE (EMISORRFC = '{0}') AND (FOLIO LIKE '%{1}%') ", SqlText(RFC), SqlText(Folio.Trim)))
                 End With
-                Dim dt As DataTable = LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(sql.ToString, LORVAVEX.PROCNASA.GLOBAL.CONFIG.CONN_STRING_CFD, 999999)
-                Return dt
+                Return LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(sql.ToString, LORVAVEX.PROCNASA.GLOBAL.CONFIG.CONN_STRING_CFD, 999999)
             Catch ex As Exception
                 Throw New System.Exception(ex.Message)
             End Try
@@ -892,8 +888,7 @@ Namespace DataLayer
         Public Function GetRecibosTimbrados(ByVal Tipo As String, ByVal Empresa As String, ByVal Sucursal As String, ByVal TipoNomina As String, ByVal Periodo As String, Optional ByVal FechaInicio As String = "", Optional ByVal FechaFinal As String = "") As DataTable
             Try
                 Dim sql As String = String.Format("exec RPT_USP_GetRecibosTimbrados '{0}','{1}','{2}','{3}','{4}','{5}','{6}'", SqlText(Tipo), SqlText(Empresa), SqlText(Sucursal), SqlText(TipoNomina), SqlText(Periodo), SqlText(FechaInicio), SqlText(FechaFinal))
-                Dim dt As DataTable = LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(sql.ToString, Me.ConnectionString, 999999)
-                Return dt
+                Return LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(sql.ToString, Me.ConnectionString, 999999)
             Catch ex As Exception
                 Throw New System.Exception(ex.Message)
             End Try
@@ -905,8 +900,7 @@ Namespace DataLayer
         Public Function GetRecibosIdGuardata() As Integer
             Try
                 Dim sql As String = String.Format("SELECT idGuardataProject FROM RECIBOGENERALCONFIG")
-                Dim Id As Integer = LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteScalar(sql.ToString, Me.ConnectionString)
-                Return Id
+                Return LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteScalar(sql.ToString, Me.ConnectionString)
             Catch ex As Exception
                 Throw New System.Exception(ex.Message)
             End Try
@@ -918,11 +912,10 @@ Namespace DataLayer
         ''' ArgumentException.
         ''' </summary>
         Private Function IsValid2Continue(ByVal Propertie As String, ByVal Row As DataRow) As Boolean
-            Dim Res As Boolean = False
             If Not IsDBNull(Row(Propertie)) AndAlso Not String.IsNullOrWhiteSpace(Row(Propertie)) Then
                 Return True
             End If
-            Return Res
+            Return False
         End Function
 
     End Class

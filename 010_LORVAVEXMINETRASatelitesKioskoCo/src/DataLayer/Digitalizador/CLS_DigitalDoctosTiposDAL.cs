@@ -202,8 +202,7 @@ namespace LORVAVEX.MINETRA.Satelites.KioskoCore.DataLayer.Digitalizador
                     // Same num_doc > 0 rule as FindBy, but with no ordering. The raw DataTable is
                     // returned without mapping to entities.
                     String sql = String.Format("select * from {0} where num_doc > 0;", tableName);
-                    System.Data.DataTable tbl = SqlHelper.ExecuteDatatable(sql, ConnectionString);
-                    return tbl;
+                    return SqlHelper.ExecuteDatatable(sql, ConnectionString);
                 }
                 else
                     throw new Exception(string.Format("No encontré la tabla de encabezado del book {0}", BookName));
