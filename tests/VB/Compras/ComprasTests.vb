@@ -86,7 +86,7 @@ Public Class ComprasTests
 #End Region
 
     ''' <summary>
-    ''' Jobs 1-2: the launcher's calls install the module's books, seed rows, subsets, menu tree,
+    ''' The launcher's calls install the module's books, seed rows, subsets, menu tree,
     ''' alert and ribbon; a second verification adds no second menu or ribbon.
     ''' </summary>
     <Fact>
@@ -113,7 +113,7 @@ Public Class ComprasTests
     End Sub
 
     ''' <summary>
-    ''' Job 3: the article view is made from the eProduct template with the module's validations and
+    ''' The article view is made from the eProduct template with the module's validations and
     ''' helps, and its subset lists it.
     ''' </summary>
     <Fact>
@@ -128,7 +128,7 @@ Public Class ComprasTests
     End Sub
 
     ''' <summary>
-    ''' Job 4: the settings row is seeded (with its adjustment supplier), saved and read back, and its
+    ''' The settings row is seeded (with its adjustment supplier), saved and read back, and its
     ''' fields point at their helps and bindings.
     ''' </summary>
     <Fact>
@@ -150,7 +150,7 @@ Public Class ComprasTests
     End Sub
 
     ''' <summary>
-    ''' Job 5: the priorities are seeded, a new one is saved, and their help is made once.
+    ''' The priorities are seeded, a new one is saved, and their help is made once.
     ''' </summary>
     <Fact>
     Public Sub PrioritiesAreSeededSavedAndHaveOneHelp()
@@ -164,7 +164,7 @@ Public Class ComprasTests
     End Sub
 
     ''' <summary>
-    ''' Job 6: the eight document types are seeded and read, and a filter by type is made once.
+    ''' The eight document types are seeded and read, and a filter by type is made once.
     ''' </summary>
     <Fact>
     Public Sub DocumentTypesAreSeededReadAndFiltered()
@@ -179,7 +179,7 @@ Public Class ComprasTests
     End Sub
 
     ''' <summary>
-    ''' Job 7: a document is saved with its lines (taking its type's next folio), read back by number
+    ''' A document is saved with its lines (taking its type's next folio), read back by number
     ''' and by filter, rewritten with other lines, and replicated.
     ''' </summary>
     <Fact>
@@ -207,7 +207,7 @@ Public Class ComprasTests
     End Sub
 
     ''' <summary>
-    ''' Job 8: the statuses are seeded, written and read.
+    ''' The statuses are seeded, written and read.
     ''' </summary>
     <Fact>
     Public Sub StatusesAreSeededWrittenAndRead()
@@ -218,7 +218,7 @@ Public Class ComprasTests
     End Sub
 
     ''' <summary>
-    ''' Job 9: a supplier's price of an article is written, changed and found by filter.
+    ''' A supplier's price of an article is written, changed and found by filter.
     ''' </summary>
     <Fact>
     Public Sub PriceListIsWrittenChangedAndFound()
@@ -234,7 +234,7 @@ Public Class ComprasTests
     End Sub
 
     ''' <summary>
-    ''' Job 10: authorizing a purchase requisition puts its authorized lines on a purchase order of
+    ''' Authorizing a purchase requisition puts its authorized lines on a purchase order of
     ''' their supplier (totals with IVA and IEPS) and marks them; a line still to authorize keeps the
     ''' requisition open, and authorizing again makes nothing.
     ''' </summary>
@@ -312,7 +312,7 @@ Public Class ComprasTests
     End Function
 
     ''' <summary>
-    ''' Job 11: filling a requisition issues the stock it can (an inventory document priced at the
+    ''' Filling a requisition issues the stock it can (an inventory document priced at the
     ''' article's average cost), asks purchasing and the warehouse for the rest, and links them to it.
     ''' </summary>
     <Fact>
@@ -361,7 +361,7 @@ Public Class ComprasTests
     End Sub
 
     ''' <summary>
-    ''' Job 12: the installation registers the reports that the menu's report options open;
+    ''' The installation registers the reports that the menu's report options open;
     ''' registering them again recreates their procedures and rewrites each report (SQL, folio
     ''' question with its help, design attached) but one marked to be kept; the procedures give the
     ''' document and the purchase orders of a period (final date first).
@@ -395,7 +395,7 @@ Public Class ComprasTests
     End Sub
 
     ''' <summary>
-    ''' Job 13: opening the day sets the purchasing date; closing it makes the open documents of the
+    ''' Opening the day sets the purchasing date; closing it makes the open documents of the
     ''' day definitive and moves the date on.
     ''' </summary>
     <Fact>
@@ -438,7 +438,7 @@ Public Class ComprasTests
     End Function
 
     ''' <summary>
-    ''' Job 14: the subsets made at installation list the documents of their view's type, the open ones
+    ''' The subsets made at installation list the documents of their view's type, the open ones
     ''' (Activos) or those the day close made definitive (Históricos).
     ''' </summary>
     <Fact>
@@ -455,7 +455,7 @@ Public Class ComprasTests
     End Sub
 
     ''' <summary>
-    ''' Job 15: adding through a subset opens the book editor on the subset's view: a purchase order
+    ''' Adding through a subset opens the book editor on the subset's view: a purchase order
     ''' starts with its document type, the article's currency is hidden and an article without its
     ''' mandatory fields is not saved.
     ''' </summary>
