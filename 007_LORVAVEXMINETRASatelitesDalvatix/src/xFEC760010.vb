@@ -28,7 +28,7 @@ Public Class xFEC760010
 #End Region
 
 #Region "Eventos"
-    Private Sub xFEC540110_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub xFEC760010_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.LoadUserPermissions()
         ' Every grid action reads the checked rows through this object, so it must exist before
         ' any button is used.
@@ -85,7 +85,7 @@ Public Class xFEC760010
         timeFecha.EditValue = DateTime.Today
     End Sub
 
-    Private Sub xFEC540110_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub xFEC760010_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         SaveDevexpressLayout(Me, GridView1)
     End Sub
 

@@ -22,7 +22,7 @@ Public Class xFEC780010
     Private dtOPERACIONES As DataTable
     Private Product_HeaderTableName As String = ""
 
-    Private Sub xFEC750013_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub xFEC780010_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             Dim cBook As New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Book
             Dim cBookInfo As New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.CLS_BookInfo
@@ -56,7 +56,7 @@ Public Class xFEC780010
         End Try
     End Sub
 
-    Private Sub xFEC750013_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub xFEC780010_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Call SaveDevexpressLayout(Me, GridView1)
     End Sub
 

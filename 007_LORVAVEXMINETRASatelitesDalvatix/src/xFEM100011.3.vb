@@ -323,7 +323,7 @@ Partial Public Class xFEM100011
         End If
     End Sub
 
-    Private Sub BarButtonItem1_ItemClick(sender As System.Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles eFacturasWatcherBarButtonItem.ItemClick
+    Private Sub eFacturasWatcherBarButtonItem_ItemClick(sender As System.Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles eFacturasWatcherBarButtonItem.ItemClick
         ' Using disposes the dialog when ShowDialog returns, so every click builds a new instance.
         Using frm As New xFEC650010
             frm.ShowDialog()
@@ -451,7 +451,7 @@ Partial Public Class xFEM100011
         perfromMailTemplateRulers()
     End Sub
 
-    Private Sub BarButtonItem1_ItemClick_1(sender As System.Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles BarButtonItem1.ItemClick
+    Private Sub BarButtonItem1_ItemClick(sender As System.Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles BarButtonItem1.ItemClick
         Using frm As New xFEC860010
             frm.ShowDialog()
         End Using
