@@ -2592,7 +2592,7 @@ Module MOD_General
             ' throws on the missing index.
             Dim filaLista() As String = Folio.Split(",")
             Dim filaListaSerie() As String = Serie.Split(",")
-            Dim reng As CLS_OperacionBAL
+            Dim operacionBal As CLS_OperacionBAL
             Dim opeinfo As New CLS_OperacionInfo()
             Dim listaOperaciones As List(Of CLS_OperacionInfo)
 
@@ -2606,14 +2606,14 @@ Module MOD_General
             listaOperaciones = New List(Of CLS_OperacionInfo)
 
             For indx As Integer = 0 To filaLista.Count - 1
-                reng = New CLS_OperacionBAL
+                operacionBal = New CLS_OperacionBAL
                 compInfo = comp_bal.GetComprobanteBySerieFolio(filaListaSerie(indx), filaLista(indx))
 
                 If Not compInfo Is Nothing Then
 
                     _serieInfo = _serieBal.GetSeriesBySerie(filaListaSerie(indx))
 
-                    opeinfo = reng.GetOperacionByComprobante(_serieInfo, compInfo.OperationBookId, compInfo.OperationId)
+                    opeinfo = operacionBal.GetOperacionByComprobante(_serieInfo, compInfo.OperationBookId, compInfo.OperationId)
 
                     If Not opeinfo Is Nothing Then
 

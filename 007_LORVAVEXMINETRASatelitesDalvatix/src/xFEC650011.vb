@@ -41,11 +41,11 @@ Public Class xFEC650011
     Private Sub bbtnGuardar_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles bbtnGuardar.ItemClick
         Try
 
-            Dim dtClientes As DataTable = GridControl1.DataSource
-            If (Not dtClientes Is Nothing AndAlso dtClientes.Rows.Count > 0) Then
+            Dim dtGrid As DataTable = GridControl1.DataSource
+            If (Not dtGrid Is Nothing AndAlso dtGrid.Rows.Count > 0) Then
                 ' Saving uses only the file named in the first grid row. It reads that workbook
                 ' from disk again, so the grid values themselves are not what gets saved.
-                Dim FileExcel As String = dtClientes.Rows(0)("FileExcel").ToString()
+                Dim FileExcel As String = dtGrid.Rows(0)("FileExcel").ToString()
                 SaveDataToPrefacturaMinetra(FileExcel)
                 MessageBox.Show("Informacion se guardo de forma correcta.", "Presione el botón para continuar", MessageBoxButtons.OK)
             End If

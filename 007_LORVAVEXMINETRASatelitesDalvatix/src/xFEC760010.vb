@@ -278,7 +278,7 @@ Public Class xFEC760010
             Dim BOProjectLocal As New LORVAVEX.MINETRA.CoreFoundation.Chk_Net.BusinessLayer.CLS_Project
             Dim projectsList As List(Of LORVAVEX.MINETRA.CoreFoundation.CHK_NET.EntityObjects.CLS_ProjectInfo) = BOProjectLocal.DeserializeProjects
 
-            Dim serieHasta As String = ""
+            Dim detalleBookKey As String = ""
             Dim dvFacturas As New DataView
             Dim serie As String = ""
             Dim folio As String = ""
@@ -289,22 +289,22 @@ Public Class xFEC760010
             Dim ConectionString As String = ""
             Dim CLI_COD_CONEXION As String = ""
             Dim fecha As String = ""
-            Dim nombreComprobante As String = "S"
+            Dim manejaExistencia As String = "S"
             Dim existenciaAlm As Double = 0
             Dim dtExistencia As New DataTable
-            Dim PRV_COD_ART As String = ""
-            Dim ImporteConDescuento As Double = 0
-            Dim Catalogo As String = ""
-            Dim PorcIva As Double = 0
-            Dim MontoPago As Double = 0
-            Dim DescuentoTotal As Double = 0
-            Dim REL_IMPUESTO As Double = 0
+            Dim clave As String = ""
+            Dim cantidad As Double = 0
+            Dim descripcion As String = ""
+            Dim valorUnitario As Double = 0
+            Dim importe As Double = 0
+            Dim porcIva As Double = 0
+            Dim porcIeps As Double = 0
             Dim valorIva As Double = 0
             Dim ValorIEPS As Double = 0
-            Dim Ref_Complementto_final As Double = 0
-            Dim No_PedidoRel As Double = 0
-            Dim PorcIEPS As Double = 0
-            Dim DescuentoCabecero As Double = 0
+            Dim subtotal As Double = 0
+            Dim iva As Double = 0
+            Dim ieps As Double = 0
+            Dim total As Double = 0
             Dim documento As String = ""
             Dim DescripcionDepartamento As String = ""
             Dim RFCReceptor As String = ""
@@ -322,7 +322,7 @@ Public Class xFEC760010
                     Id_doc = dtComprobante.Rows(i)("NUM_DOC").ToString
                     ' Builds the second argument for GetEntityObjectsDetalle from the series, e.g.
                     ' "A" gives "eFact_SA09".
-                    serieHasta = "eFact_S" & serie & "09"
+                    detalleBookKey = "eFact_S" & serie & "09"
                     AlmacenINFO = BOAlmacen.GetAlmacenInfo("SerieFactura= '" & serie.Replace("'", "''") & "' ")
                     Dim BOCom As New LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer.CLS_ComprobanteBAL
                     Dim ComprobanteInfoTemp As New CLS_ComprobanteInfo
@@ -345,7 +345,7 @@ Public Class xFEC760010
                         DescripcionDepartamento = AlmacenINFO.Departamento
                         documento = AlmacenINFO.Documento
                     End If
-                    ComprDetINFO = BOCompr.GetEntityObjectsDetalle(Id_doc, serieHasta)
+                    ComprDetINFO = BOCompr.GetEntityObjectsDetalle(Id_doc, detalleBookKey)
                     If ComprDetINFO IsNot Nothing AndAlso ComprDetINFO.Count > 0 Then
                         If AlmacenINFO IsNot Nothing Then
                             For Each proyectoINFO In projectsList
@@ -359,16 +359,15 @@ Public Class xFEC760010
                                     Dim _configObject As LORVAVEX.PROCNASA.BusinessLayer.CLS_Config99
                                     _configObject = BOProjectLocal.GetConnectionStringsObject(proyectoINFO)
 
-                                    PRV_COD_ART = ComprDetINFO(0).Clave.ToString
-                                    ImporteConDescuento = CDbl(ComprDetINFO(0).Cantidad.ToString)
-                                    Catalogo = ComprDetINFO(0).Descripcion.ToString
-                                    PorcIva = CDbl(ComprDetINFO(0).valorUnitario.ToString)
-                                    ' ImporteConDescuento holds the line quantity and PorcIva
-                                    ' holds the unit value. MontoPago is their product, e.g. 3 ×
-                                    ' 12.50 = 37.50, and it ends up in the Importe column.
-                                    MontoPago = ImporteConDescuento * PorcIva
+                                    clave = ComprDetINFO(0).Clave.ToString
+                                    cantidad = CDbl(ComprDetINFO(0).Cantidad.ToString)
+                                    descripcion = ComprDetINFO(0).Descripcion.ToString
+                                    valorUnitario = CDbl(ComprDetINFO(0).valorUnitario.ToString)
+                                    ' importe is cantidad × valorUnitario, e.g. 3 × 12.50 = 37.50,
+                                    ' and it ends up in the Importe column.
+                                    importe = cantidad * valorUnitario
                                     'Ver si tengo los articulos en existencia
-                                    Dim str As String = "clave = '" & PRV_COD_ART.Replace("'", "''") & "' "
+                                    Dim str As String = "clave = '" & clave.Replace("'", "''") & "' "
                                     dtExistencia = BOAlmacen.GetExistenciaArticulo(str, _configObject.CONN_STRING_BOOK)
                                     If dtExistencia IsNot Nothing AndAlso dtExistencia.Rows.Count > 0 Then
                                         existenciaAlm = dtExistencia.Rows(0)(0).ToString
@@ -376,10 +375,10 @@ Public Class xFEC760010
                                         ' item to be checked and staged. Any other value leaves
                                         ' the item out of both the shortage report and the
                                         ' documents.
-                                        nombreComprobante = dtExistencia.Rows(0)(1).ToString
+                                        manejaExistencia = dtExistencia.Rows(0)(1).ToString
 
                                         'Validar si el articulo tiene inventario
-                                        If nombreComprobante = "S" Then
+                                        If manejaExistencia = "S" Then
 
                                             'sumar cantidades en tabla temporal de domumentos (salidas)
                                             dvDocumentos = dtDocumentos.DefaultView
@@ -393,11 +392,11 @@ Public Class xFEC760010
                                             ' 10, so the item is reported as a shortage and not
                                             ' staged. When no rows match, Compute returns DBNull,
                                             ' whose text is empty, so the sum stays 0.
-                                            cantidades = dvDocumentos.Table.Compute("SUM(Cantidad)", "Serie= '" & serie & "' AND Clave= '" & PRV_COD_ART & "' ")
+                                            cantidades = dvDocumentos.Table.Compute("SUM(Cantidad)", "Serie= '" & serie & "' AND Clave= '" & clave & "' ")
                                             If cantidades IsNot Nothing AndAlso cantidades.ToString <> "" Then
                                                 CantidadArticulosEnDocumento = cantidades
                                             End If
-                                            CantidadArticulosEnDocumento = CantidadArticulosEnDocumento + ImporteConDescuento
+                                            CantidadArticulosEnDocumento = CantidadArticulosEnDocumento + cantidad
 
                                             'validar si la cantidad que pido es mayor a la existente
                                             If CantidadArticulosEnDocumento > existenciaAlm Then
@@ -408,7 +407,7 @@ Public Class xFEC760010
                                                 ' Each shortage adds a row with the item, stock,
                                                 ' requested quantity and series plus folio.
                                                 ' btnBandera_ItemClick shows these rows.
-                                                dtErroneos.Rows.Add(PRV_COD_ART & " - " & Catalogo, existenciaAlm, ImporteConDescuento, serie & folio)
+                                                dtErroneos.Rows.Add(clave & " - " & descripcion, existenciaAlm, cantidad, serie & folio)
 
                                             Else
 
@@ -420,16 +419,16 @@ Public Class xFEC760010
                                                 ' values must keep the order of the columns declared
                                                 ' in the Load handler. GenerarDocumentos reads them
                                                 ' back by name.
-                                                DescuentoTotal = CDbl(dtExistencia.Rows(0)(2).ToString)
-                                                REL_IMPUESTO = CDbl(dtExistencia.Rows(0)(3).ToString)
-                                                valorIva = ImporteConDescuento * (DescuentoTotal / 100 * PorcIva)
-                                                ValorIEPS = ImporteConDescuento * (REL_IMPUESTO / 100 * PorcIva)
+                                                porcIva = CDbl(dtExistencia.Rows(0)(2).ToString)
+                                                porcIeps = CDbl(dtExistencia.Rows(0)(3).ToString)
+                                                valorIva = cantidad * (porcIva / 100 * valorUnitario)
+                                                ValorIEPS = cantidad * (porcIeps / 100 * valorUnitario)
 
                                                 'Crear Tabla temporal para enviar datos a Facturar
                                                 dtDocumentos.Rows.Add(i, serie, CLI_COD_CONEXION, serie & folio, fecha, _
-                                                PRV_COD_ART, ImporteConDescuento, Catalogo, PorcIva, MontoPago, _
-                                                DescuentoTotal, REL_IMPUESTO, valorIva, ValorIEPS, Ref_Complementto_final, _
-                                                No_PedidoRel, PorcIEPS, DescuentoCabecero, _
+                                                clave, cantidad, descripcion, valorUnitario, importe, _
+                                                porcIva, porcIeps, valorIva, ValorIEPS, subtotal, _
+                                                iva, ieps, total, _
                                                 _configObject.CONN_STRING_BOOK, DescripcionDepartamento, documento, RFCReceptor, RazonSocial)
                                                 'Creamos etiqueta para informar datos.
                                                 btnBandera.Caption = "Listo para generar documentos"
@@ -468,8 +467,8 @@ Public Class xFEC760010
                 Dim REL_CANTIDAD As Double = 0
                 Dim PRV_DESCRIP As String = ""
                 Dim REL_PRECIO As Double = 0
-                Dim bi As Double = 0
-                Dim REL_NCTO_FAC As Double = 0
+                Dim importeLinea As Double = 0
+                Dim porcIva As Double = 0
                 Dim REL_IMPUESTO As Double = 0
                 Dim REL_VALOR_IMP As Double = 0
                 Dim REL_VALOR_ICM As Double = 0
@@ -482,17 +481,17 @@ Public Class xFEC760010
                 Dim totalImporte As Double = 0
                 Dim TotalIva As Double = 0
                 Dim TotalICM As Double = 0
-                Dim importe As Double = 0
+                Dim granTotal As Double = 0
 
                 Dim folios As New List(Of String)
-                Dim folio, u As String
+                Dim folio, ultimoFolio As String
                 'Creamos la cabecera
 
                 For t As Integer = 0 To dtDocumentos.Rows.Count - 1
                     totalImporte = 0
                     TotalIva = 0
                     TotalICM = 0
-                    importe = 0
+                    granTotal = 0
 
                     anteriorSerie = dtDocumentos.Rows(t)("Serie").ToString
                     anteriorFolio = dtDocumentos.Rows(t)("SerieFolio").ToString()
@@ -526,8 +525,8 @@ Public Class xFEC760010
                         PRV_DESCRIP = dtDocumentos.Rows(i)("Descripcion").ToString
                         REL_CANTIDAD = CDbl(dtDocumentos.Rows(i)("Cantidad").ToString)
                         REL_PRECIO = CDbl(dtDocumentos.Rows(i)("Precio").ToString)
-                        bi = CDbl(dtDocumentos.Rows(i)("Importe").ToString)
-                        REL_NCTO_FAC = CDbl(dtDocumentos.Rows(i)("PorcIVA").ToString)
+                        importeLinea = CDbl(dtDocumentos.Rows(i)("Importe").ToString)
+                        porcIva = CDbl(dtDocumentos.Rows(i)("PorcIVA").ToString)
                         REL_IMPUESTO = CDbl(dtDocumentos.Rows(i)("PorcIEPS").ToString)
                         REL_VALOR_IMP = CDbl(dtDocumentos.Rows(i)("ValorIVA").ToString)
                         REL_VALOR_ICM = CDbl(dtDocumentos.Rows(i)("ValorIEPS").ToString)
@@ -537,26 +536,26 @@ Public Class xFEC760010
                         DetInfo.Codigo = REL_CLAVE
                         DetInfo.Descripcion = PRV_DESCRIP
                         DetInfo.PorcIEPS = REL_IMPUESTO
-                        DetInfo.PorcIVA = REL_NCTO_FAC
+                        DetInfo.PorcIVA = porcIva
                         DetInfo.PrecioUnitario = REL_PRECIO
-                        DetInfo.SubTotal = bi
+                        DetInfo.SubTotal = importeLinea
                         DetInfo.ValorIEPS = REL_VALOR_ICM
                         DetInfo.ValorIVA = REL_VALOR_IMP
                         DocINFO.Detalle.Add(DetInfo)
 
-                        totalImporte = totalImporte + bi
+                        totalImporte = totalImporte + importeLinea
                         TotalIva = TotalIva + REL_VALOR_IMP
                         TotalICM = TotalICM + REL_VALOR_ICM
                     Next
                     ' GranTotal adds both taxes to the summed line amounts, e.g. 37.50 + 6.00 +
                     ' 0.00 = 43.50. TotalGeneral and TotalSubTotal both keep the amounts without
                     ' tax.
-                    importe = totalImporte + TotalIva + TotalICM
+                    granTotal = totalImporte + TotalIva + TotalICM
                     DocINFO.TotalGeneral = totalImporte
                     DocINFO.TotalSubTotal = totalImporte
                     DocINFO.TotalImpuestos = TotalIva
                     DocINFO.IEPS = TotalICM
-                    DocINFO.GranTotal = importe
+                    DocINFO.GranTotal = granTotal
 
                     DocINFO.RFCCliente = anteriorRFC
                     DocINFO.RSCliente = anteriorRazonSocial
@@ -564,16 +563,16 @@ Public Class xFEC760010
                     folios.Add(BODoc.Save(DocINFO, CLI_COD_CONEXION).ToString)
                 Next
                 folio = ""
-                u = ""
+                ultimoFolio = ""
                 If folios.Count > 0 Then
                     ' Each Save returns the new document's folio. The message shows the first and
                     ' last folio in save order.
                     folio = folios.ElementAt(0).ToString
-                    u = folios.ElementAt(folios.Count - 1).ToString
+                    ultimoFolio = folios.ElementAt(folios.Count - 1).ToString
                     If folios.Count = 1 Then
                         MsgBox("Documento(s) Generado(s) Correctamente." & vbNewLine & "Folio " & folio)
                     Else 'si hay mas de un documento
-                        MsgBox("Documento(s) Generado(s) Correctamente." & vbNewLine & "Folios del " & folio & " hasta " & u)
+                        MsgBox("Documento(s) Generado(s) Correctamente." & vbNewLine & "Folios del " & folio & " hasta " & ultimoFolio)
                     End If
                     ' Querying again resets the shortage flag. The new documents carry the folio
                     ' in Observaciones2, so the invoices just processed drop out of the list.
@@ -603,8 +602,8 @@ Public Class xFEC760010
         Dim View As DevExpress.XtraGrid.Views.Grid.GridView = sender
         ' Negative row handles belong to group and special rows, which carry no isCancelled value.
         If e.RowHandle >= 0 Then
-            Dim category As Boolean = View.GetRowCellValue(e.RowHandle, View.Columns("isCancelled"))
-            If category = True Then
+            Dim isCancelled As Boolean = View.GetRowCellValue(e.RowHandle, View.Columns("isCancelled"))
+            If isCancelled = True Then
                 e.Appearance.BackColor = Color.Salmon
                 e.Appearance.BackColor2 = Color.SeaShell
             End If
@@ -759,7 +758,7 @@ Public Class xFEC760010
     Private Sub PagarFacturaBarLargeButtonItem_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles bbtnPagarFactura.ItemClick
         Dim cant As Integer
         Dim isSaved As Boolean = False
-        Dim strSql As String
+        Dim folioSerie As String
         Dim tmpComprobanteId As Integer
         Dim tmpComprobanteBookId As Integer
         Dim tmpCompEmail As String
@@ -785,7 +784,7 @@ Public Class xFEC760010
                     'UniqueId
                     tmpComprobanteId = CType(TryCast(TempGridCheckMarksSelection.GetSelectedRow(iCancel), DataRowView).Item("num_doc"), Integer)
                     tmpComprobanteBookId = CType(TryCast(TempGridCheckMarksSelection.GetSelectedRow(iCancel), DataRowView).Item("BookId"), Integer)
-                    strSql = TryCast(TempGridCheckMarksSelection.GetSelectedRow(iCancel), DataRowView).Item("FolioSeries").ToString
+                    folioSerie = TryCast(TempGridCheckMarksSelection.GetSelectedRow(iCancel), DataRowView).Item("FolioSeries").ToString
                     tmpCompEmail = CType(IIf(IsDBNull(TryCast(TempGridCheckMarksSelection.GetSelectedRow(iCancel), DataRowView).Item("Email")) _
                                                  , "", TryCast(TempGridCheckMarksSelection.GetSelectedRow(iCancel), DataRowView).Item("Email")), String)
 

@@ -62,12 +62,12 @@ Public Class xFEP140010
             bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor
 
-            Dim oConfiguraOdbc As New CLS_IoXMLBAL
+            Dim ioXmlBal As New CLS_IoXMLBAL
             Dim _CLS_AddendaBAL As New CLS_AddendaBAL
             Dim retVal As Integer = 0
             Dim totalReconstruidas As Integer = 0
 
-            Dim FechaIni As String = ""
+            Dim codigo As String = ""
             Dim Costo As Decimal = 0
 
 
@@ -101,7 +101,7 @@ Public Class xFEP140010
                         ' Both removals run before CFDXML is read below, so the DataSet is built
                         ' from the object after these calls.
                         _CLS_AddendaBAL.RemoveAddendaNode(oCLS_ComprobanteInfo)
-                        oConfiguraOdbc.RemoveComplementosNode(oCLS_ComprobanteInfo)
+                        ioXmlBal.RemoveComplementosNode(oCLS_ComprobanteInfo)
 
                         Dim xmlStream As New StringReader(oCLS_ComprobanteInfo.CFDXML)
                         Dim oDataSet As New DataSet
@@ -112,25 +112,25 @@ Public Class xFEP140010
 
                         SplashScreenManager1.SetWaitFormDescription("Espere por Favor.." & i + 1 & " de " & CheckMarkSelection.SelectedCount)
 
-                        ' FechaIni and Costo are declared outside both loops. A missing attribute
+                        ' codigo and Costo are declared outside both loops. A missing attribute
                         ' keeps the value from the previous line or invoice.
                         For Each row As DataRow In oDataSet.Tables("Concepto").Rows
                             ' Contains gives a Boolean; ToString makes it "True" or "False", which
                             ' VB converts back for the If.
                             If oDataSet.Tables("Concepto").Columns.Contains("noIdentificacion").ToString Then
-                                FechaIni = row("noIdentificacion").ToString
+                                codigo = row("noIdentificacion").ToString
                             End If
 
                             If oDataSet.Tables("Concepto").Columns.Contains("valorUnitario").ToString Then
                                 Costo = Convert.ToDecimal(row("valorUnitario").ToString)
                             End If
 
-                            ' Costo is a Decimal, so its text is never empty; only FechaIni can
+                            ' Costo is a Decimal, so its text is never empty; only codigo can
                             ' skip the call.
-                            If (Not String.IsNullOrEmpty(Costo) And Not String.IsNullOrEmpty(FechaIni)) Then
+                            If (Not String.IsNullOrEmpty(Costo) And Not String.IsNullOrEmpty(codigo)) Then
                                 ' Called once per concept line, not once per invoice. Two invoices
                                 ' with 3 lines each, all returning 1, give a total of 6.
-                                retVal = oCLS_ComprobanteBAL.ReconstruirPrefactura(OperationBook, Costo, FechaIni, OperationId)
+                                retVal = oCLS_ComprobanteBAL.ReconstruirPrefactura(OperationBook, Costo, codigo, OperationId)
                                 If retVal = 1 Then
                                     totalReconstruidas = totalReconstruidas + 1
                                 End If
