@@ -1128,32 +1128,32 @@ Module MOD_General
     End Sub
 
     Public Sub PerformImportCfd(ByVal Parent As Form, ByVal CFDDirection As CLS_ComprobanteInfo.eCFDDirection, Optional ByVal AutoProcess As Boolean = False)
-        Dim A As New xFEC610010
-        A.CFDDirection = CFDDirection
+        Dim myForm As New xFEC610010
+        myForm.CFDDirection = CFDDirection
         ' The direction is fixed by the caller, so the form's direction combo is locked.
-        A.ImportDirectionComboBoxEdit.Properties.ReadOnly = True
-        A.RibbonPageGeneral.Category.Color = Drawing.Color.Red
+        myForm.ImportDirectionComboBoxEdit.Properties.ReadOnly = True
+        myForm.RibbonPageGeneral.Category.Color = Drawing.Color.Red
 
         If Not Parent Is Nothing Then
-            A.MdiParent = Parent
-            A.Show()
+            myForm.MdiParent = Parent
+            myForm.Show()
         Else
-            A.ShowDialog()
+            myForm.ShowDialog()
         End If
     End Sub
     Public Sub PerformImportCfd2(ByVal Parent As Form, ByVal CFDDirection As CLS_ComprobanteInfo.eCFDDirection, Optional ByVal AutoProcess As Boolean = False, Optional ByVal Sucursal As Integer = 1)
-        Dim A As New xFEC610010
-        A.CFDDirection = CFDDirection
-        A.AutoProcess = AutoProcess
-        A.Sucursal = Sucursal
-        A.ImportDirectionComboBoxEdit.Properties.ReadOnly = True
-        A.RibbonPageGeneral.Category.Color = Drawing.Color.Red
+        Dim myForm As New xFEC610010
+        myForm.CFDDirection = CFDDirection
+        myForm.AutoProcess = AutoProcess
+        myForm.Sucursal = Sucursal
+        myForm.ImportDirectionComboBoxEdit.Properties.ReadOnly = True
+        myForm.RibbonPageGeneral.Category.Color = Drawing.Color.Red
 
         If Not Parent Is Nothing Then
-            A.MdiParent = Parent
-            A.Show()
+            myForm.MdiParent = Parent
+            myForm.Show()
         Else
-            A.ShowDialog()
+            myForm.ShowDialog()
         End If
     End Sub
     Public Sub PerformImportCfdII(ByVal Parent As Form, ByVal AutoProcess As String)
@@ -1163,43 +1163,43 @@ Module MOD_General
         ' False.
         AutoProcess_B = IIf(AutoProcess = "1", True, False)
 
-        Dim A As New xFEC610010
-        A.AutoProcess = AutoProcess_B
+        Dim myForm As New xFEC610010
+        myForm.AutoProcess = AutoProcess_B
         ' The combo is locked and the category colored only in auto mode, while the direction is
         ' always Recibidas.
-        If A.AutoProcess Then
-            A.ImportDirectionComboBoxEdit.Properties.ReadOnly = True
+        If myForm.AutoProcess Then
+            myForm.ImportDirectionComboBoxEdit.Properties.ReadOnly = True
         End If
 
-        If A.AutoProcess Then
-            A.RibbonPageGeneral.Category.Color = Drawing.Color.Red
+        If myForm.AutoProcess Then
+            myForm.RibbonPageGeneral.Category.Color = Drawing.Color.Red
         End If
 
-        A.CFDDirection = CLS_ComprobanteInfo.eCFDDirection.Recibidas
+        myForm.CFDDirection = CLS_ComprobanteInfo.eCFDDirection.Recibidas
 
         If Not Parent Is Nothing Then
-            A.MdiParent = Parent
-            A.Show()
+            myForm.MdiParent = Parent
+            myForm.Show()
         Else
-            A.ShowDialog()
+            myForm.ShowDialog()
         End If
     End Sub
 
     Public Sub PerformReceiveCFDsClick(Parent As Form, Optional ActivarFTP As Boolean = False, Optional ByVal path As String = "")
-        Dim A As xFEC610010
+        Dim myForm As xFEC610010
 
-        A = New xFEC610010
+        myForm = New xFEC610010
         ' This entry always auto-processes received invoices, and path defaults to empty.
-        A.AutoProcess = True
-        A.CFDDirection = CLS_ComprobanteInfo.eCFDDirection.Recibidas
-        A.Path = path
-        A.ActivarFTP = ActivarFTP
+        myForm.AutoProcess = True
+        myForm.CFDDirection = CLS_ComprobanteInfo.eCFDDirection.Recibidas
+        myForm.Path = path
+        myForm.ActivarFTP = ActivarFTP
 
         If Not Parent Is Nothing Then
-            A.MdiParent = Parent
-            A.Show()
+            myForm.MdiParent = Parent
+            myForm.Show()
         Else
-            A.ShowDialog()
+            myForm.ShowDialog()
         End If
 
     End Sub
@@ -2113,9 +2113,9 @@ Module MOD_General
             'actualiza el contador de la tabla
             sttm.AppendFormat("Update dbConf_Bloq set Fol_Act = 1 where Des_Bloq = '{0}';", "eFact_QRCode".ToString)
 
-            Dim int1 As Integer = SqlHelper.ExecuteNonQuery(sttm.ToString, [GLOBAL].CONFIG.SystemConnectionString)
+            Dim rowsAffected As Integer = SqlHelper.ExecuteNonQuery(sttm.ToString, [GLOBAL].CONFIG.SystemConnectionString)
             ' No message is shown when the returned count is zero or negative.
-            If int1 > 0 Then
+            If rowsAffected > 0 Then
                 MessageBox.Show("se borraron correctamente todos los registros de la tabla de QRcode.")
             End If
 
@@ -2154,9 +2154,9 @@ Module MOD_General
             ' including a subset that cannot be loaded, is swallowed and no view opens.
             If subset.Processes Is Nothing Then subset.Processes = bll.GetSubsetProcessList(subset.Id)
 
-            Dim FoReQ As New eBook.Forms.xEBC560012_old(subset.Id)
-            FoReQ.AllowEditLayout = False
-            FoReQ.Show()
+            Dim subsetForm As New eBook.Forms.xEBC560012_old(subset.Id)
+            subsetForm.AllowEditLayout = False
+            subsetForm.Show()
         Catch ex As Exception
         End Try
     End Sub
@@ -2166,9 +2166,9 @@ Module MOD_General
             Dim subset As CLS_SubsetInfo = bll.GetSubSetConfiguration("RecepcionPagoRecibidosSubset")
             If subset.Processes Is Nothing Then subset.Processes = bll.GetSubsetProcessList(subset.Id)
 
-            Dim FoReQ As New eBook.Forms.xEBC560012_old(subset.Id)
-            FoReQ.AllowEditLayout = False
-            FoReQ.Show()
+            Dim subsetForm As New eBook.Forms.xEBC560012_old(subset.Id)
+            subsetForm.AllowEditLayout = False
+            subsetForm.Show()
         Catch ex As Exception
         End Try
     End Sub
@@ -2179,9 +2179,9 @@ Module MOD_General
             Dim subset As CLS_SubsetInfo = bll.GetSubSetConfiguration("SubSet-RetencionGeneradaView")
             If subset.Processes Is Nothing Then subset.Processes = bll.GetSubsetProcessList(subset.Id)
 
-            Dim FoReQ As New eBook.Forms.xEBC560012_old(subset.Id)
-            FoReQ.AllowEditLayout = False
-            FoReQ.Show()
+            Dim subsetForm As New eBook.Forms.xEBC560012_old(subset.Id)
+            subsetForm.AllowEditLayout = False
+            subsetForm.Show()
         Catch ex As Exception
         End Try
     End Sub

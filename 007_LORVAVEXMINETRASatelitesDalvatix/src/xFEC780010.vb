@@ -291,11 +291,11 @@ Public Class xFEC780010
                             ' ***************************************************************************************
                             ' Investigamos si existe el Cliente en la BD de F@cturak  
                             ' ***************************************************************************************
-                            Dim od As Object
-                            od = New CLS_ClienteBAL
+                            Dim clienteBal As Object
+                            clienteBal = New CLS_ClienteBAL
                             ' Second check: the RFC and the customer number in column 6 must
                             ' belong to the same customer.
-                            Cliente = od.GetClienteByRfcNum_Doc(rowx.Item(7), rowx.Item(6))
+                            Cliente = clienteBal.GetClienteByRfcNum_Doc(rowx.Item(7), rowx.Item(6))
 
                             If Cliente Is Nothing Then
                                 MessageBox.Show("Renglón: (" & RowCount & ") Mensaje: Num_doc del Cliente(" & rowx(6) & ") y RFC del Cliente(" & rowx.Item(7) & ") no concuerdan con la información del Catálogo de Clientes, favor de verificar.", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -338,7 +338,7 @@ Public Class xFEC780010
     Private Function SaveDataToPrefacturaMinetra(ByVal FileExcel As String) As Integer
         Dim dtDataSource As DataSet
         Dim dtDetail As DataTable = Nothing
-        Dim od As CLS_OperacionBAL
+        Dim operacionBal As CLS_OperacionBAL
         Dim Operacion As CLS_OperacionInfo
         Dim Serie As CLS_SerieInfo
         Dim dr As DataRow
@@ -384,7 +384,7 @@ Public Class xFEC780010
                         ' All rows whose ID text matches form one folio; header fields below are
                         ' taken from rowsFIND(0) only.
                         rowsFIND = dtDetail.Select(String.Format("Procesado = 0 and ID = '{0}'", IDFactura))  ' Renglones con el Num_Doc del cliente igual 
-                        od = New CLS_OperacionBAL
+                        operacionBal = New CLS_OperacionBAL
 
                         ' Shows progress per folio; DoEvents repaints the status bar during the
                         ' loop.
@@ -486,10 +486,10 @@ Public Class xFEC780010
                         '**************************************************************************
                         '  Creamos el Documento (Factura o Prefactura)
                         '**************************************************************************
-                        od = New CLS_OperacionBAL
+                        operacionBal = New CLS_OperacionBAL
                         ' Each folio is saved as soon as it is built, so an error on a later folio
                         ' leaves the earlier ones already stored.
-                        iNew_Doc = od.Save(Serie, Operacion)
+                        iNew_Doc = operacionBal.Save(Serie, Operacion)
                     End If
                 End If
             Next

@@ -64,8 +64,8 @@ Public Class xFEC790010
 
         ' These options are used only by the .xlsx branch; TextExportMode.Text writes each cell as
         ' its displayed text.
-        Dim z As New DevExpress.XtraPrinting.XlsxExportOptions(TextExportMode.Text)
-        z.ExportMode = XlsxExportMode.SingleFile
+        Dim xlsxOptions As New DevExpress.XtraPrinting.XlsxExportOptions(TextExportMode.Text)
+        xlsxOptions.ExportMode = XlsxExportMode.SingleFile
 
 
         ' The extension is compared case-sensitively; any other extension, including an upper-case
@@ -74,7 +74,7 @@ Public Class xFEC790010
             Case ".xls"
                 GridC.ExportToXls(FileName)
             Case ".xlsx"
-                GridC.ExportToXlsx(FileName, z)
+                GridC.ExportToXlsx(FileName, xlsxOptions)
             Case ".pdf"
                 GridC.ExportToPdf(FileName)
             Case Else

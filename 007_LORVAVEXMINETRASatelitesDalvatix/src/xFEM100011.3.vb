@@ -423,8 +423,8 @@ Partial Public Class xFEM100011
     End Sub
 
     Private Sub AsistenteBarButtonItem_ItemClick(sender As System.Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles AsistenteBarButtonItem.ItemClick
-        Dim Fr As New xFEC790010
-        Fr.ShowDialog()
+        Dim parametrosForm As New xFEC790010
+        parametrosForm.ShowDialog()
     End Sub
 
     Private Sub ManagerBarButtonItem_ItemClick(sender As System.Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles ManagerBarButtonItem.ItemClick

@@ -29,8 +29,8 @@ Public Class xPruebasFTP
                     'Mensaje del programa
                     SetProgramMessage("")
                     Dim negocios As New CLS_CertificadoBAL
-                    Dim boleano As Boolean
-                    boleano = negocios.CertificateIsValidForSAT("AAA010101AAA", "00001000000000000000", Now)
+                    Dim certificadoValido As Boolean
+                    certificadoValido = negocios.CertificateIsValidForSAT("AAA010101AAA", "00001000000000000000", Now)
 
                     'Prueba FCT con FTP LORVAVEX
                     Dim strAddress As String = MOD_Funciones.RequiredSetting("PruebasFtpUrl")
