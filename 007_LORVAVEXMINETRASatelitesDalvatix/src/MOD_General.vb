@@ -2102,7 +2102,7 @@ Module MOD_General
             BookBal.ConnectionString = [GLOBAL].CONFIG.SystemConnectionString
             ' GetHeaderTableName maps the book key to its physical table, and the name is placed
             ' into the SQL text as returned.
-            Dim tableName As String = BookBal.GetHeaderTableName("eFact_QRCode".ToString)
+            Dim tableName As String = BookBal.GetHeaderTableName("eFact_QRCode")
 
             ' Truncate empties the table. The Fol_Act counter for eFact_QRCode in dbConf_Bloq is
             ' set back to 1 in the same batch, so numbering restarts from 1 once the table is
@@ -2111,7 +2111,7 @@ Module MOD_General
             'prepara el comando para borrar la tabla
             sttm.AppendFormat("Truncate Table {0} {1};", tableName, vbCrLf)
             'actualiza el contador de la tabla
-            sttm.AppendFormat("Update dbConf_Bloq set Fol_Act = 1 where Des_Bloq = '{0}';", "eFact_QRCode".ToString)
+            sttm.AppendFormat("Update dbConf_Bloq set Fol_Act = 1 where Des_Bloq = '{0}';", "eFact_QRCode")
 
             Dim rowsAffected As Integer = SqlHelper.ExecuteNonQuery(sttm.ToString, [GLOBAL].CONFIG.SystemConnectionString)
             ' No message is shown when the returned count is zero or negative.
@@ -2376,11 +2376,10 @@ Module MOD_General
 
             ' Split does no trimming. "5, 7" still passes because Integer.TryParse accepts
             ' surrounding spaces, but "5,,7" stops at the empty entry before anything is exported.
-            Dim nl() As String = NumDocList.ToString.Split(",")
+            Dim nl() As String = NumDocList.Split(",")
             For Each ele As String In nl
-                Dim ValueNumero As String = ele
                 Dim iNumero As Integer = 0
-                If Not Integer.TryParse(ValueNumero, iNumero) Then
+                If Not Integer.TryParse(ele, iNumero) Then
                     MessageBox.Show("Parametros incorrectos, deben ser números enteros")
                     Exit Sub
                 End If

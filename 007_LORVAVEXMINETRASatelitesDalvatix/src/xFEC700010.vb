@@ -194,7 +194,7 @@ Public Class xFEC700010
                         cmbPrinterList.EditValue = pInfo.PrinterName
                         If Not pInfo.Rules Is Nothing AndAlso pInfo.Rules.Count > 0 Then
                             For Each pField As CLS_RuleInfo.CLS_RuleFieldsInfo In pInfo.Rules
-                                Dim pDtb As DataTable = CType(CType(Me.FieldsGridView.DataSource, System.Data.DataView).Table, System.Data.DataTable)
+                                Dim pDtb As DataTable = CType(Me.FieldsGridView.DataSource, System.Data.DataView).Table
                                 Dim drow As DataRow = pDtb.NewRow
                                 ' Indexes follow the FIELDS table built in InitData: 0 is ID, 1
                                 ' RuleFieldName, 2 RuleFieldValue.

@@ -23,8 +23,6 @@ Namespace My
                         .CONN_STRING_PASS = .PassConnectionString
                         .CONN_STRING_BOOK = .SystemConnectionString
                         .CLAVE_SISTEMA = "eFact"
-                        Dim ConString As String = PROCNASA.GLOBAL.CONFIG.SystemConnectionString
-                        ConString = ConString
                     End With
                 End If
 
