@@ -68,7 +68,7 @@ Public Class CLS_FilesGenericDAO
                     FileInfo = New FileInfo(FullFileName)
                     ' The readers are declared per file and start as Nothing so that the Catch
                     ' closes only those that were actually opened.
-                    Dim dr As System.IO.StreamReader = Nothing
+                    Dim fencabezado As System.IO.StreamReader = Nothing
                     Dim fdetalle As System.IO.StreamReader = Nothing
                     Dim FComercioExterior As System.IO.StreamReader = Nothing
                     Dim FirstFile As String = ""
@@ -91,16 +91,16 @@ Public Class CLS_FilesGenericDAO
                                 ' without its .cpo reaches the Else that throws, so the file
                                 ' is reported and moved to the error folder. The .com file is
                                 ' optional.
-                                dr = New System.IO.StreamReader(EmpresaMainFullFileName, GetEncodingType(gSystemConfig.Encoding))
+                                fencabezado = New System.IO.StreamReader(EmpresaMainFullFileName, GetEncodingType(gSystemConfig.Encoding))
                                 fdetalle = New System.IO.StreamReader(EmpresaDetailFullFileName, GetEncodingType(gSystemConfig.Encoding))
 
                                 ' The .com file is always read with Encoding.Default, whatever
                                 ' gSystemConfig.Encoding selects for the .dig and .cpo files.
                                 If File.Exists(ComExt) Then FComercioExterior = New StreamReader(ComExt, System.Text.Encoding.Default)
 
-                                If Not dr Is Nothing Then
+                                If Not fencabezado Is Nothing Then
                                     Dim mItems As String()
-                                    Dim mTXTString As String = dr.ReadToEnd
+                                    Dim mTXTString As String = fencabezado.ReadToEnd
 
                                     If Not mTXTString Is Nothing Then
                                         ' Crear un objeto con la misma estructura que el perfil
@@ -698,10 +698,10 @@ Public Class CLS_FilesGenericDAO
                                         ' Windows refuses to move an open file. The Catch
                                         ' closes them again if a later step throws, and
                                         ' repeating Close or Dispose is harmless.
-                                        dr.Close()
+                                        fencabezado.Close()
                                         fdetalle.Close()
                                         If Not FComercioExterior Is Nothing Then FComercioExterior.Close()
-                                        dr.Dispose()
+                                        fencabezado.Dispose()
                                         fdetalle.Dispose()
                                         If Not FComercioExterior Is Nothing Then FComercioExterior.Dispose()
 
@@ -766,9 +766,9 @@ Public Class CLS_FilesGenericDAO
                         End If
                     Catch ex As Exception
                         'Cerrar el archvo si estubiera abierto
-                        If Not dr Is Nothing Then
-                            dr.Close()
-                            dr.Dispose()
+                        If Not fencabezado Is Nothing Then
+                            fencabezado.Close()
+                            fencabezado.Dispose()
                         End If
                         If Not fdetalle Is Nothing Then
                             fdetalle.Close()
@@ -807,7 +807,7 @@ Public Class CLS_FilesGenericDAO
                         Dim PaymentNumber As Integer = 0
                         ' Crear objeto tipo FileInfo a partir de cada archivo
                         Dim FileInfo As New FileInfo(FullFileName)
-                        Dim dr As System.IO.StreamReader = Nothing
+                        Dim fpagos As System.IO.StreamReader = Nothing
                         Dim FirstFile As String = ""
                         Dim ClsComplemento As CLS_InterphasePago
                         Dim clsDoctoRel As CLS_InterphaseDoctoRelacionado
@@ -818,19 +818,19 @@ Public Class CLS_FilesGenericDAO
                         Try
                             ' Verificar la extensión (debe ser .PAG)
                             If String.Compare(FileInfo.Extension, ".pag", True) = 0 Then
-                                Dim ComExt As String = FileInfo.FullName
+                                Dim PagoFullFileName As String = FileInfo.FullName
                                 ' Verificar que exista el archivo
-                                If File.Exists(ComExt) Then
+                                If File.Exists(PagoFullFileName) Then
 
                                     'Se abre el archvo
-                                    dr = New System.IO.StreamReader(ComExt, GetEncodingType(gSystemConfig.Encoding))
-                                    FirstFile = ComExt
+                                    fpagos = New System.IO.StreamReader(PagoFullFileName, GetEncodingType(gSystemConfig.Encoding))
+                                    FirstFile = PagoFullFileName
 
                                     '----*Para leer la linea de encabezado
-                                    Do Until dr.EndOfStream
+                                    Do Until fpagos.EndOfStream
                                         ' The payment file is read line by line, unlike the
                                         ' .dig header, which is read whole.
-                                        Dim line As String = dr.ReadLine
+                                        Dim line As String = fpagos.ReadLine
                                         Dim stringArray As String() = Split(line, "|")
 
                                         ' Verificar que exista
@@ -1010,7 +1010,7 @@ Public Class CLS_FilesGenericDAO
                                         ' This check runs after every line so that the pending
                                         ' D lines are attached to the last payment once the
                                         ' final line has been read.
-                                        If dr.EndOfStream Then
+                                        If fpagos.EndOfStream Then
                                             If PaymentNumber >= 1 AndAlso listClsDoctoRel.Count >= 1 Then
                                                 listClsComplemento(PaymentNumber - 1).Documentos = listClsDoctoRel
                                                 listClsDoctoRel = New List(Of CLS_InterphaseDoctoRelacionado)
@@ -1019,8 +1019,8 @@ Public Class CLS_FilesGenericDAO
                                     Loop
 
                                     ' The reader must be closed before the file is moved.
-                                    dr.Close()
-                                    dr.Dispose()
+                                    fpagos.Close()
+                                    fpagos.Dispose()
 
                                     ' Payment files are archived under a fixed "PAG" subfolder
                                     ' of the same monthly folder. The month suffix comes from
@@ -1031,19 +1031,19 @@ Public Class CLS_FilesGenericDAO
                                     If Not Directory.Exists(FolderName) Then Directory.CreateDirectory(FolderName)
 
                                     ' 2. Definir los nombres de los archivos
-                                    Dim newPathComexterior As String = Path.Combine(FolderName, FileInfo.Name)
+                                    Dim newPathPago As String = Path.Combine(FolderName, FileInfo.Name)
 
                                     ' 3. Verificar existencias de archivos y borrarlos si existieran
 
-                                    If File.Exists(newPathComexterior) = True Then
+                                    If File.Exists(newPathPago) = True Then
                                         ' File.Move cannot overwrite, so a payment file
                                         ' imported again in the same month replaces its
                                         ' archived copy.
-                                        File.Delete(newPathComexterior)
+                                        File.Delete(newPathPago)
                                     End If
 
                                     ' 4. Mover los archivos a su destino final
-                                    File.Move(ComExt, newPathComexterior)
+                                    File.Move(PagoFullFileName, newPathPago)
 
                                     ' InsertPago runs after the move, and it also runs for a
                                     ' file that held no H line, with an empty list.
@@ -1052,9 +1052,9 @@ Public Class CLS_FilesGenericDAO
                             End If
                         Catch ex As Exception
                             'Cerrar el archvo si estubiera abierto
-                            If Not dr Is Nothing Then
-                                dr.Close()
-                                dr.Dispose()
+                            If Not fpagos Is Nothing Then
+                                fpagos.Close()
+                                fpagos.Dispose()
                             End If
 
                             ' Registrar el error y mover el archivo hacia la carpeta de errores
@@ -1302,8 +1302,8 @@ Public Class CLS_FilesGenericDAO
     Private Function GetCompanyEmisorRfc() As String
         Dim RFCEmisor As String = String.Empty
         Try
-            Dim _CompaniaDAO As New CLS_CompaniaBAL With {.ConnectionString = SystemConnectionString}
-            Dim _CompaniaInfo As CLS_CompaniaInfo = _CompaniaDAO.GetCompaniaInfo()
+            Dim _CompaniaBAL As New CLS_CompaniaBAL With {.ConnectionString = SystemConnectionString}
+            Dim _CompaniaInfo As CLS_CompaniaInfo = _CompaniaBAL.GetCompaniaInfo()
 
             If Not _CompaniaInfo Is Nothing Then RFCEmisor = _CompaniaInfo.Rfc
 

@@ -124,15 +124,15 @@ Public Class xFEC610010
                 ' Without an existing XSD file no row is touched and the user is told to pick one.
                 If Not String.IsNullOrEmpty(XSDFilenameBarEditItem.EditValue) AndAlso _
                     IO.File.Exists(XSDFilenameBarEditItem.EditValue) Then
-                    Dim obsgs As String
+                    Dim observaciones As String
                     Dim IsValid As Boolean
                     Dim CfdFileName As String
                     ' Rows are walked by view row handle, so results go to rows in the grid's
                     ' current sort and filter order, not table order.
                     For I As Integer = 0 To GridView1.RowCount - 1
-                        obsgs = String.Empty
+                        observaciones = String.Empty
                         CfdFileName = GridView1.GetRowCellValue(I, GridColumnFileName).ToString
-                        IsValid = objCFD.IsCFDXmlValid(XSDFilenameBarEditItem.EditValue, CfdFileName, obsgs)
+                        IsValid = objCFD.IsCFDXmlValid(XSDFilenameBarEditItem.EditValue, CfdFileName, observaciones)
                         If (IsValid) Then
                             GridView1.SetRowCellValue(I, GridColumnIsValid, 1)
                             GridView1.SetRowCellValue(I, GridColumnResult, "")
@@ -145,7 +145,7 @@ Public Class xFEC610010
                             GridView1.SetRowCellValue(I, GridColumnResult, "Error")
                             ' The cell only shows "Error"; the validator's detail is kept as the
                             ' column error and shown when the link is clicked.
-                            GridView1.GetDataRow(I).SetColumnError(Me.GridColumnResult.FieldName, obsgs)
+                            GridView1.GetDataRow(I).SetColumnError(Me.GridColumnResult.FieldName, observaciones)
                         End If
                         Application.DoEvents()
                     Next
@@ -228,10 +228,10 @@ Public Class xFEC610010
                 End If
 
                 '2. Importar archivo a directorio Temp
-                Dim AssemblyName As String = Me.GetType().Namespace
+                Dim ResourceNamespace As String = Me.GetType().Namespace
                 ' The schema is an embedded resource named after this form's namespace, e.g.
                 ' "LORVAVEX.MINETRA.Satelites.Dalvatix.eFacturasWinForms.Amece.xsd".
-                Dim content As Byte() = ModGlobal.LoadEmbeddedFileResource(String.Format("{0}.{1}", AssemblyName, filename))
+                Dim content As Byte() = ModGlobal.LoadEmbeddedFileResource(String.Format("{0}.{1}", ResourceNamespace, filename))
 
                 CLS_FileAccess.WriteFile(xsdFilepath, content)
 
@@ -320,8 +320,8 @@ Public Class xFEC610010
 
     Private Sub RepositoryItemHyperLinkEdit1_OpenLink(ByVal sender As Object, ByVal e As DevExpress.XtraEditors.Controls.OpenLinkEventArgs) Handles RepositoryItemHyperLinkEdit1.OpenLink
         ' Uses the focused row, which is the row whose link was clicked.
-        Dim row As Integer = GridView1.GetRowHandle(GridView1.GetFocusedDataSourceRowIndex())
-        Dim mensaje As String = GridView1.GetDataRow(row).GetColumnError(GridColumnResult.FieldName)
+        Dim rowHandle As Integer = GridView1.GetRowHandle(GridView1.GetFocusedDataSourceRowIndex())
+        Dim mensaje As String = GridView1.GetDataRow(rowHandle).GetColumnError(GridColumnResult.FieldName)
         If Not String.IsNullOrEmpty(mensaje) Then
             MessageBox.Show(mensaje)
         End If

@@ -53,7 +53,7 @@ Partial Public Class CLS_CHKEspiritBAL : Inherits CLS_AssemblyStructure
 																			   "Configuración", _
 																			   "Espirit")
 				'Sub-Menu Empresa
-				Dim intOptMenuAlmacenes As Integer = objMenuProvider.CreateMenuItem(intOptMan, _
+				Dim intOptMenuEmpresa As Integer = objMenuProvider.CreateMenuItem(intOptMan, _
 																			   "Empresa", _
 																			   "Empresa", _
 																			   "Espirit")
@@ -61,7 +61,7 @@ Partial Public Class CLS_CHKEspiritBAL : Inherits CLS_AssemblyStructure
 				' Creamos la opcion de menú de Empresa
 				'Grupos Empresariales
 				Dim intOptGruposMant As Integer = _
-							  objMenuProvider.CreateMenuOption(intOptMenuAlmacenes, _
+							  objMenuProvider.CreateMenuOption(intOptMenuEmpresa, _
 															   "Grupo Empresarial", _
 															   "Grupo Empresarial", _
 															   "EXE", _
@@ -72,7 +72,7 @@ Partial Public Class CLS_CHKEspiritBAL : Inherits CLS_AssemblyStructure
 															   "Espirit")
 				'Empresas
 				Dim intOptEmpresa As Integer = _
-							   objMenuProvider.CreateMenuOption(intOptMenuAlmacenes, _
+							   objMenuProvider.CreateMenuOption(intOptMenuEmpresa, _
 																"Empresa", _
 																"Empresa", _
 																"EXE", _
@@ -83,7 +83,7 @@ Partial Public Class CLS_CHKEspiritBAL : Inherits CLS_AssemblyStructure
 																"Espirit")
 				'Registro Patronal
 				Dim intOptReg As Integer = _
-							   objMenuProvider.CreateMenuOption(intOptMenuAlmacenes, _
+							   objMenuProvider.CreateMenuOption(intOptMenuEmpresa, _
 																"Registro Patronal", _
 																"Registro Patronal", _
 																"EXE", _
@@ -94,7 +94,7 @@ Partial Public Class CLS_CHKEspiritBAL : Inherits CLS_AssemblyStructure
 																"Espirit")
 				'Sucursal
 				Dim intOptSuc As Integer = _
-							   objMenuProvider.CreateMenuOption(intOptMenuAlmacenes, _
+							   objMenuProvider.CreateMenuOption(intOptMenuEmpresa, _
 																"Sucursales", _
 																"Sucursales", _
 																"EXE", _
@@ -105,7 +105,7 @@ Partial Public Class CLS_CHKEspiritBAL : Inherits CLS_AssemblyStructure
 																"Espirit")
 				'Centros de costo
 				Dim intOptCostos As Integer = _
-							   objMenuProvider.CreateMenuOption(intOptMenuAlmacenes, _
+							   objMenuProvider.CreateMenuOption(intOptMenuEmpresa, _
 																"Centros de Costo", _
 																"Centros de Costo", _
 																"EXE", _
@@ -117,7 +117,7 @@ Partial Public Class CLS_CHKEspiritBAL : Inherits CLS_AssemblyStructure
 
 				'Divisiones
 				Dim intOptDiviciones As Integer = _
-							   objMenuProvider.CreateMenuOption(intOptMenuAlmacenes, _
+							   objMenuProvider.CreateMenuOption(intOptMenuEmpresa, _
 																"Divisiones", _
 																"Diviciones", _
 																"EXE", _
@@ -128,7 +128,7 @@ Partial Public Class CLS_CHKEspiritBAL : Inherits CLS_AssemblyStructure
 																"Espirit")
 				'Tipos de Integracion
 				Dim intOptIntegracion As Integer = _
-							   objMenuProvider.CreateMenuOption(intOptMenuAlmacenes, _
+							   objMenuProvider.CreateMenuOption(intOptMenuEmpresa, _
 																"Tipos de Integracion", _
 																"Tipos de Integracion", _
 																"EXE", _
@@ -140,7 +140,7 @@ Partial Public Class CLS_CHKEspiritBAL : Inherits CLS_AssemblyStructure
 
 				'Departamentos 
 				Dim intOptDepartamFam As Integer = _
-							 objMenuProvider.CreateMenuItem(intOptMenuAlmacenes, _
+							 objMenuProvider.CreateMenuItem(intOptMenuEmpresa, _
 															"Departamentos", _
 															"Departamentos", _
 															"Espirit")
@@ -168,7 +168,7 @@ Partial Public Class CLS_CHKEspiritBAL : Inherits CLS_AssemblyStructure
 																		"Espirit")
 				'Puestos 
 				Dim intOptPuestos As Integer = _
-							 objMenuProvider.CreateMenuItem(intOptMenuAlmacenes, _
+							 objMenuProvider.CreateMenuItem(intOptMenuEmpresa, _
 															"Puestos", _
 															"Puestos", _
 															"Espirit")
@@ -208,7 +208,7 @@ Partial Public Class CLS_CHKEspiritBAL : Inherits CLS_AssemblyStructure
 																"Espirit")
 				'Frecuencia de pago 
 				Dim intOptPago As Integer = _
-							 objMenuProvider.CreateMenuOption(intOptMenuAlmacenes, _
+							 objMenuProvider.CreateMenuOption(intOptMenuEmpresa, _
 															"Frecuencias de Pago", _
 															"Frecuencias de Pago", _
 															"EXE", _
@@ -219,7 +219,7 @@ Partial Public Class CLS_CHKEspiritBAL : Inherits CLS_AssemblyStructure
 															"Espirit")
 				'Configura Datos Extras
 				Dim intOptDatos As Integer = _
-							   objMenuProvider.CreateMenuOption(intOptMenuAlmacenes, _
+							   objMenuProvider.CreateMenuOption(intOptMenuEmpresa, _
 																"Conf. Datos Extras", _
 																"Conf. Datos Extras", _
 																"EXE", _
@@ -230,7 +230,7 @@ Partial Public Class CLS_CHKEspiritBAL : Inherits CLS_AssemblyStructure
 																"Espirit")
 				'Staffing
 				Dim intOptStaffing As Integer = _
-							   objMenuProvider.CreateMenuOption(intOptMenuAlmacenes, _
+							   objMenuProvider.CreateMenuOption(intOptMenuEmpresa, _
 																"Staffing", _
 																"Staffing", _
 																"EXE", _
@@ -241,7 +241,7 @@ Partial Public Class CLS_CHKEspiritBAL : Inherits CLS_AssemblyStructure
 																"Espirit")
 				'Parametros
 				Dim intOptParametros As Integer = _
-							   objMenuProvider.CreateMenuOption(intOptMenuAlmacenes, _
+							   objMenuProvider.CreateMenuOption(intOptMenuEmpresa, _
 																"Parametros", _
 																"Parametros", _
 																"EXE", _

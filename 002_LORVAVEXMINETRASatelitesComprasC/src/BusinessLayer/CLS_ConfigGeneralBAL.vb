@@ -363,7 +363,7 @@ Public Class CLS_ConfigGeneralBAL
         Dim MyBookInfo As eBook.EntityObjects.CLS_BookInfo
 
         Dim MyTemplate As eBook.BusinessLayer.CLS_Template
-        Dim mt As String
+        Dim MyMessage As String
         Try
             'Header del Libro
             MyBookInfo = New eBook.EntityObjects.CLS_BookInfo
@@ -385,8 +385,8 @@ Public Class CLS_ConfigGeneralBAL
             MyBookStructure = New eBook.BusinessLayer.CLS_BookStructure(AssemblyName, MyBookInfo, "Book para la captura de la Configuracion General de Compras.", MyTemplate)
 
         Catch ex As Exception
-            mt = String.Format("CLS_ConfigGeneralBAL.GetBookStructure: {0}", ex.Message)
-            Throw New Exception(mt, ex)
+            MyMessage = String.Format("CLS_ConfigGeneralBAL.GetBookStructure: {0}", ex.Message)
+            Throw New Exception(MyMessage, ex)
         End Try
 
         Return MyBookStructure
@@ -467,34 +467,34 @@ Public Class CLS_ConfigGeneralBAL
     ''' </summary>
     Public Sub AyudaConfigGeneral()
 
-        Dim MyBk As New eBook.BusinessLayer.CLS_Book
+        Dim MyBookBAL As New eBook.BusinessLayer.CLS_Book
         Dim MyBook As eBook.EntityObjects.CLS_BookInfo
-        MyBook = MyBk.GetBook(CLS_ConfigGeneralBAL.BookName)
+        MyBook = MyBookBAL.GetBook(CLS_ConfigGeneralBAL.BookName)
 
         Dim MyDeptoBal As InventCore.BusinessLayer.CLS_DepartamentoBAL
         Dim HelpIdDepto As Integer
 
-        Dim MySupNit As InventCore.BusinessLayer.CLS_SupplierBAL
-        Dim HelpIdSupNit As Integer
+        Dim MySupplierBAL As InventCore.BusinessLayer.CLS_SupplierBAL
+        Dim HelpIdSupplier As Integer
 
-        Dim MyCollSurtido As eBook.BusinessLayer.CLS_Template_Field_Collection
-        Dim MyNitSurti As eBook.BusinessLayer.CLS_Template_Fields
+        Dim MyCollProvAjuste As eBook.BusinessLayer.CLS_Template_Field_Collection
+        Dim MyFieldProvAjuste As eBook.BusinessLayer.CLS_Template_Fields
 
-        Dim MyCollODC As eBook.BusinessLayer.CLS_Template_Field_Collection
-        Dim MyNitOC As eBook.BusinessLayer.CLS_Template_Fields 'MODIFICACION DE AYUDA PARA OC
+        Dim MyCollIdOC As eBook.BusinessLayer.CLS_Template_Field_Collection
+        Dim MyFieldIdOC As eBook.BusinessLayer.CLS_Template_Fields 'MODIFICACION DE AYUDA PARA OC
 
-        Dim MyCollORC As eBook.BusinessLayer.CLS_Template_Field_Collection
-        Dim MyNitORC As eBook.BusinessLayer.CLS_Template_Fields 'MODIFICACION DE AYUDA PARA REQ
+        Dim MyCollIdReq As eBook.BusinessLayer.CLS_Template_Field_Collection
+        Dim MyFieldIdReq As eBook.BusinessLayer.CLS_Template_Fields 'MODIFICACION DE AYUDA PARA REQ
 
-        Dim MyCollRCT As eBook.BusinessLayer.CLS_Template_Field_Collection
-        Dim MyNitRCT As eBook.BusinessLayer.CLS_Template_Fields
+        Dim MyCollIdSur As eBook.BusinessLayer.CLS_Template_Field_Collection
+        Dim MyFieldIdSur As eBook.BusinessLayer.CLS_Template_Fields
 
-        Dim MyCollCTo As eBook.BusinessLayer.CLS_Template_Field_Collection
-        Dim MyNitCTo As eBook.BusinessLayer.CLS_Template_Fields
+        Dim MyCollTopeDePrecios As eBook.BusinessLayer.CLS_Template_Field_Collection
+        Dim MyFieldTopeDePrecios As eBook.BusinessLayer.CLS_Template_Fields
 
         Dim MyFieldsColl As eBook.BusinessLayer.CLS_Template_Field_Collection
         Dim MyField As eBook.BusinessLayer.CLS_Template_Fields
-        Dim MySYN As InventCore.BusinessLayer.CLS_SiNoBAL
+        Dim MySiNoBAL As InventCore.BusinessLayer.CLS_SiNoBAL
         Dim HelpIdSiNo As Integer
 
         Dim MyBalTipDocu As CLS_TipoDocumentoBAL
@@ -525,76 +525,76 @@ Public Class CLS_ConfigGeneralBAL
             ' document type fields get no help here.
             MyHelpTipDocu = MyBalTipDocu.GetHelp_TipoDocumento()
 
-            MyNitOC = New eBook.BusinessLayer.CLS_Template_Fields
-            MyNitOC.FieldName = "ID_OC"
-            MyNitOC.SectionType = "E"
-            MyNitOC.TemplateId = MyBook.TemplateId
-            MyCollODC = eBook.BusinessLayer.CLS_Template_Fields.FindBy(MyNitOC)
-            If Not MyCollODC Is Nothing AndAlso MyCollODC.Count > 0 Then
-                MyNitOC = MyCollODC(0)
-                MyNitOC.HelpId = MyHelpTipDocu
-                MyNitOC.Save()
+            MyFieldIdOC = New eBook.BusinessLayer.CLS_Template_Fields
+            MyFieldIdOC.FieldName = "ID_OC"
+            MyFieldIdOC.SectionType = "E"
+            MyFieldIdOC.TemplateId = MyBook.TemplateId
+            MyCollIdOC = eBook.BusinessLayer.CLS_Template_Fields.FindBy(MyFieldIdOC)
+            If Not MyCollIdOC Is Nothing AndAlso MyCollIdOC.Count > 0 Then
+                MyFieldIdOC = MyCollIdOC(0)
+                MyFieldIdOC.HelpId = MyHelpTipDocu
+                MyFieldIdOC.Save()
             End If
             'END MODIFICACION PARA OC**********************************************************************
 
             'MODIFICACION DE AYUDA PARA REQ***************************************************************
             'AYUDA TIPO DOCUMENTO REQ
-            MyNitORC = New eBook.BusinessLayer.CLS_Template_Fields
-            MyNitORC.FieldName = "ID_REQ"
-            MyNitORC.SectionType = "E"
-            MyNitORC.TemplateId = MyBook.TemplateId
-            MyCollORC = eBook.BusinessLayer.CLS_Template_Fields.FindBy(MyNitORC)
-            If Not MyCollORC Is Nothing AndAlso MyCollORC.Count > 0 Then
-                MyNitORC = MyCollORC(0)
-                MyNitORC.HelpId = MyHelpTipDocu
-                MyNitORC.Save()
+            MyFieldIdReq = New eBook.BusinessLayer.CLS_Template_Fields
+            MyFieldIdReq.FieldName = "ID_REQ"
+            MyFieldIdReq.SectionType = "E"
+            MyFieldIdReq.TemplateId = MyBook.TemplateId
+            MyCollIdReq = eBook.BusinessLayer.CLS_Template_Fields.FindBy(MyFieldIdReq)
+            If Not MyCollIdReq Is Nothing AndAlso MyCollIdReq.Count > 0 Then
+                MyFieldIdReq = MyCollIdReq(0)
+                MyFieldIdReq.HelpId = MyHelpTipDocu
+                MyFieldIdReq.Save()
             End If
             'END MODIFICACION PARA REQ**********************************************************************
 
             'AYUDA TIPO DOCUMENTO SURTIDO
-            MyNitRCT = New eBook.BusinessLayer.CLS_Template_Fields
-            MyNitRCT.FieldName = "ID_SUR"
-            MyNitRCT.SectionType = "E"
-            MyNitRCT.TemplateId = MyBook.TemplateId
-            MyCollRCT = eBook.BusinessLayer.CLS_Template_Fields.FindBy(MyNitRCT)
-            If Not MyCollRCT Is Nothing AndAlso MyCollRCT.Count > 0 Then
-                MyNitRCT = MyCollRCT(0)
-                MyNitRCT.HelpId = MyHelpTipDocu
-                MyNitRCT.Save()
+            MyFieldIdSur = New eBook.BusinessLayer.CLS_Template_Fields
+            MyFieldIdSur.FieldName = "ID_SUR"
+            MyFieldIdSur.SectionType = "E"
+            MyFieldIdSur.TemplateId = MyBook.TemplateId
+            MyCollIdSur = eBook.BusinessLayer.CLS_Template_Fields.FindBy(MyFieldIdSur)
+            If Not MyCollIdSur Is Nothing AndAlso MyCollIdSur.Count > 0 Then
+                MyFieldIdSur = MyCollIdSur(0)
+                MyFieldIdSur.HelpId = MyHelpTipDocu
+                MyFieldIdSur.Save()
             End If
 
 
 
             'Ayuda de SI/No - TopeDePrecios*************************************
-            MySYN = New InventCore.BusinessLayer.CLS_SiNoBAL
-            HelpIdSiNo = MySYN.GetHelp_SiNo()
+            MySiNoBAL = New InventCore.BusinessLayer.CLS_SiNoBAL
+            HelpIdSiNo = MySiNoBAL.GetHelp_SiNo()
 
-            MyNitCTo = New eBook.BusinessLayer.CLS_Template_Fields
-            MyNitCTo.FieldName = "TopeDePrecios"
-            MyNitCTo.SectionType = "E"
-            MyNitCTo.TemplateId = MyBook.TemplateId
-            MyCollCTo = eBook.BusinessLayer.CLS_Template_Fields.FindBy(MyNitCTo)
-            If Not MyCollCTo Is Nothing AndAlso MyCollCTo.Count > 0 Then
-                MyNitCTo = MyCollCTo(0)
-                MyNitCTo.HelpId = HelpIdSiNo
-                MyNitCTo.Save()
+            MyFieldTopeDePrecios = New eBook.BusinessLayer.CLS_Template_Fields
+            MyFieldTopeDePrecios.FieldName = "TopeDePrecios"
+            MyFieldTopeDePrecios.SectionType = "E"
+            MyFieldTopeDePrecios.TemplateId = MyBook.TemplateId
+            MyCollTopeDePrecios = eBook.BusinessLayer.CLS_Template_Fields.FindBy(MyFieldTopeDePrecios)
+            If Not MyCollTopeDePrecios Is Nothing AndAlso MyCollTopeDePrecios.Count > 0 Then
+                MyFieldTopeDePrecios = MyCollTopeDePrecios(0)
+                MyFieldTopeDePrecios.HelpId = HelpIdSiNo
+                MyFieldTopeDePrecios.Save()
             End If
 
             'Ayuda de Proveedor*****************************************************************************************************************************
-            MySupNit = New InventCore.BusinessLayer.CLS_SupplierBAL
+            MySupplierBAL = New InventCore.BusinessLayer.CLS_SupplierBAL
             ' ProvAjuste gets the supplier help, and ImportConfigGeneral binds the same field to
             ' the supplier RFC.
-            HelpIdSupNit = MySupNit.GetSupplierHelpConfiguration()
+            HelpIdSupplier = MySupplierBAL.GetSupplierHelpConfiguration()
 
-            MyNitSurti = New eBook.BusinessLayer.CLS_Template_Fields
-            MyNitSurti.FieldName = "ProvAjuste"
-            MyNitSurti.SectionType = "E"
-            MyNitSurti.TemplateId = MyBook.TemplateId
-            MyCollSurtido = eBook.BusinessLayer.CLS_Template_Fields.FindBy(MyNitSurti)
-            If Not MyCollSurtido Is Nothing AndAlso MyCollSurtido.Count > 0 Then
-                MyNitSurti = MyCollSurtido(0)
-                MyNitSurti.HelpId = HelpIdSupNit
-                MyNitSurti.Save()
+            MyFieldProvAjuste = New eBook.BusinessLayer.CLS_Template_Fields
+            MyFieldProvAjuste.FieldName = "ProvAjuste"
+            MyFieldProvAjuste.SectionType = "E"
+            MyFieldProvAjuste.TemplateId = MyBook.TemplateId
+            MyCollProvAjuste = eBook.BusinessLayer.CLS_Template_Fields.FindBy(MyFieldProvAjuste)
+            If Not MyCollProvAjuste Is Nothing AndAlso MyCollProvAjuste.Count > 0 Then
+                MyFieldProvAjuste = MyCollProvAjuste(0)
+                MyFieldProvAjuste.HelpId = HelpIdSupplier
+                MyFieldProvAjuste.Save()
             End If
             'End Proveedor**********************************************************************************************************************************
         Catch ex As Exception
@@ -613,12 +613,12 @@ Public Class CLS_ConfigGeneralBAL
     ''' </summary>
     Public Sub ImportConfigGeneral()
 
-        Dim MyBk As New eBook.BusinessLayer.CLS_Book
+        Dim MyBookBAL As New eBook.BusinessLayer.CLS_Book
         Dim MyBook As eBook.EntityObjects.CLS_BookInfo
-        MyBook = MyBk.GetBook(CLS_ConfigGeneralBAL.BookName)
+        MyBook = MyBookBAL.GetBook(CLS_ConfigGeneralBAL.BookName)
 
         Dim MyDeptoBal As New InventCore.BusinessLayer.CLS_DepartamentoBAL
-        Dim MySupNit As New InventCore.BusinessLayer.CLS_SupplierBAL
+        Dim MySupplierBAL As New InventCore.BusinessLayer.CLS_SupplierBAL
 
         Dim FieldClaveDepAJuste, FieldNombreDep, FieldRFCProvAjus, FieldNombreProv As eBook.BusinessLayer.CLS_Template_Field_Collection
         Dim FldDepAjuste As eBook.BusinessLayer.CLS_Template_Fields
@@ -672,7 +672,7 @@ Public Class CLS_ConfigGeneralBAL
                 ' ProvAjuste is matched on RFC. The default supplier seeded by
                 ' InsertaRegistrosDefault has RFC "99", which matches the seeded ProvAjuste value.
                 FldProvAjuste.BindingField = "RFC"
-                FldProvAjuste.BindingTable = MySupNit.GetBinding("RFC", FldProvAjuste.Description)
+                FldProvAjuste.BindingTable = MySupplierBAL.GetBinding("RFC", FldProvAjuste.Description)
                 FldProvAjuste.isKeyField = True
                 FldProvAjuste.Save()
             End If
@@ -686,7 +686,7 @@ Public Class CLS_ConfigGeneralBAL
             If Not FieldNombreProv Is Nothing AndAlso FieldNombreProv.Count > 0 Then
                 FldNombreProvAjuste = FieldNombreProv(0)
                 FldNombreProvAjuste.BindingField = "NombreComercial"
-                FldNombreProvAjuste.BindingTable = MySupNit.GetBinding("NombreComercial", FldNombreProvAjuste.Description)
+                FldNombreProvAjuste.BindingTable = MySupplierBAL.GetBinding("NombreComercial", FldNombreProvAjuste.Description)
                 FldNombreProvAjuste.isKeyField = False
                 FldNombreProvAjuste.Save()
             End If

@@ -61,7 +61,7 @@ Namespace BusinessLayer
             ' Every field goes in section "E". Coord_Y grows by 21 for each row: 8, 29, 50 and so
             ' on up to 155 for the eighth field (8 + 21 * 7). Keep that step when adding or moving
             ' a row.
-            Dim datacr As New CLS_Template_Field_Collection
+            Dim fieldCollection As New CLS_Template_Field_Collection
 
 #Region "Section E"
             Dim mfield As CLS_Template_Fields
@@ -90,7 +90,7 @@ Namespace BusinessLayer
             ' it the distinct values 1 to 8.
             mfield.Unique = True
             mfield.Width = 112
-            datacr.Add(mfield)
+            fieldCollection.Add(mfield)
 
             mfield = New CLS_Template_Fields
             'renglon 1
@@ -110,7 +110,7 @@ Namespace BusinessLayer
             mfield.SectionType = "E"
             mfield.TabIndex = 10
             mfield.Width = 250
-            datacr.Add(mfield)
+            fieldCollection.Add(mfield)
 
             'renglon 2
             mfield = New CLS_Template_Fields
@@ -129,7 +129,7 @@ Namespace BusinessLayer
             mfield.SectionType = "E"
             mfield.TabIndex = 35
             mfield.Width = 112
-            datacr.Add(mfield)
+            fieldCollection.Add(mfield)
 
 
             'renglon 3
@@ -149,7 +149,7 @@ Namespace BusinessLayer
             mfield.SectionType = "E"
             mfield.TabIndex = 40
             mfield.Width = 112
-            datacr.Add(mfield)
+            fieldCollection.Add(mfield)
 
             'renglon 4
             mfield = New CLS_Template_Fields
@@ -168,7 +168,7 @@ Namespace BusinessLayer
             mfield.SectionType = "E"
             mfield.TabIndex = 40
             mfield.Width = 112
-            datacr.Add(mfield)
+            fieldCollection.Add(mfield)
 
             'renglon 5
             mfield = New CLS_Template_Fields
@@ -184,7 +184,7 @@ Namespace BusinessLayer
             mfield.SectionType = "E"
             mfield.TabIndex = 40
             mfield.Width = 112
-            datacr.Add(mfield)
+            fieldCollection.Add(mfield)
 
             'renglon 6
             mfield = New CLS_Template_Fields
@@ -203,7 +203,7 @@ Namespace BusinessLayer
             mfield.TabIndex = 40
             mfield.Width = 112
             mfield.DefaultValue = "1"
-            datacr.Add(mfield)
+            fieldCollection.Add(mfield)
 
             'renglon 7
             mfield = New CLS_Template_Fields
@@ -222,12 +222,12 @@ Namespace BusinessLayer
             ' The default "N" matches the seed rows. Like Modificable, this field gets the Sí/No
             ' help by name in AyudaTipoDocumento.
             mfield.DefaultValue = "N"
-            datacr.Add(mfield)
+            fieldCollection.Add(mfield)
 
 
 #End Region
 
-            Return datacr
+            Return fieldCollection
         End Function
 
         ''' <summary>

@@ -362,7 +362,7 @@ Public Class xEBC570011
     ''' <summary>
     ''' bStart limits this to the first activation, so later focus changes do not reload the grid.
     ''' </summary>
-    Private Sub xEBC580011_Activated(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Activated
+    Private Sub xEBC570011_Activated(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Activated
         If bStart Then
             bStart = False
             If bEnableEvents Then

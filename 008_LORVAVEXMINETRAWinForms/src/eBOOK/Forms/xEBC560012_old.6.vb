@@ -281,7 +281,7 @@ Partial Public Class xEBC560012_old
             Dim ParametroBAL As New CoreFoundation.eBook.BusinessLayer.InternalBooks.CLS_ProgramParametersBAL
 
             SetProgramMessage("Sacamos el nombre de la columna Validado")
-            Dim ColumnaTaza As GridColumn = SubSetGridView.Columns.ColumnByFieldName("Validado")
+            Dim ColumnaValidado As GridColumn = SubSetGridView.Columns.ColumnByFieldName("Validado")
 
             Dim idProceso As Integer = m_CicloFirmasInfo.ProcesoTerminalCiclo
             PaqueteInfo = PaqueteBAL.GetEntityObjects(idProceso)
@@ -291,7 +291,7 @@ Partial Public Class xEBC560012_old
             For i As Integer = 0 To SubSetGridView.RowCount - 1
                 ' Only rows whose Validado cell equals True are sent to the procedure. The rest
                 ' are just counted past.
-                If SubSetGridView.GetRowCellValue(i, ColumnaTaza) = True Then
+                If SubSetGridView.GetRowCellValue(i, ColumnaValidado) = True Then
                     Dim ht As New Hashtable
                     For Each par As CoreFoundation.eBook.EntityObjects.InternalBooks.CLS_ProgramParametersInfo In colparamsinfo
                         For Each a As GridColumn In SubSetGridView.Columns

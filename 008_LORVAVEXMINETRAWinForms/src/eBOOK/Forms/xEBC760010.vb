@@ -181,8 +181,8 @@ Public Class xEBC760010
             Dim sVariableName As String = String.Format("{0}=", VariablesGridView.GetFocusedRowCellDisplayText("VAR_NAME"))
             ' Spaces are stripped from the prompt, and a $ prefix marks a report prompt. With
             ' variable CODIGO and prompt "Centro Costo" the result is CODIGO=$CentroCosto.
-            Dim Varibe As String = Me.ParamRepoMainTextEdit.Text.Replace(" ", String.Empty)
-            Dim Result As String = (String.Format("{0}${1}", sVariableName, Varibe))
+            Dim sPrompt As String = Me.ParamRepoMainTextEdit.Text.Replace(" ", String.Empty)
+            Dim Result As String = (String.Format("{0}${1}", sVariableName, sPrompt))
 
             If String.IsNullOrEmpty(Me.PreviewTextEdit.Text) = True Then
                 Me.PreviewTextEdit.Text = Result

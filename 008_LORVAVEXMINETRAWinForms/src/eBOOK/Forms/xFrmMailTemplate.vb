@@ -478,13 +478,13 @@ Public Class xFrmMailTemplate : Inherits eBookGeneralRibbonForm
                     m_FilesPath = CtL_MailFilesAttached1.FilesPath
                     If CtL_MailFilesAttached1.ReportAttached IsNot Nothing AndAlso CtL_MailFilesAttached1.ReportAttached.Count > 0 Then
 
-                        Dim objBOOKL As New CoreFoundation.eBook.BusinessLayer.CLS_ReportBAL
+                        Dim objReportBAL As New CoreFoundation.eBook.BusinessLayer.CLS_ReportBAL
 
                         SetProgramMessage("Buscando archivos adjuntos")
                         For Each item As Integer In CtL_MailFilesAttached1.ReportAttached
 
                             'Buscar y cargar el reporte a disco duro
-                            Dim objReport As CoreFoundation.eBook.EntityObjects.CLS_ReportInfo = objBOOKL.GetReport(item)
+                            Dim objReport As CoreFoundation.eBook.EntityObjects.CLS_ReportInfo = objReportBAL.GetReport(item)
 
                             SetProgramMessage("Obteniendo información")
 
@@ -494,7 +494,7 @@ Public Class xFrmMailTemplate : Inherits eBookGeneralRibbonForm
 
                                 ' Only Crystal reports are exported. Other report types are passed
                                 ' over without a message.
-                                If objBOOKL.IsCrystalReport(item) Then
+                                If objReportBAL.IsCrystalReport(item) Then
 
                                     SetProgramMessage("Ejecutando reporte " & objReport.Name)
 
