@@ -1102,7 +1102,6 @@ Public Class CLS_FilesGenericDAO
     ''' </summary>
     Private Function SplitDataIntoStrings(mFile As StreamReader) As String()
         Dim mStreamText As String
-        Dim mResult As String() = Nothing
 
         If mFile Is Nothing Then Return Nothing
 
@@ -1121,13 +1120,9 @@ Public Class CLS_FilesGenericDAO
         'Razon       : Porque se elimino el salto de linea        
         '--------------------------------------------------------------------------------------------------'
 
-        Dim Resultado As String
         ' Only Environment.NewLine, which is CR+LF on Windows, is removed. A lone LF or CR
         ' stays in the text, and a Nothing argument throws NullReferenceException.
-        Resultado = Cadena.Replace(Environment.NewLine, "")
-
-
-        Return Resultado
+        Return Cadena.Replace(Environment.NewLine, "")
 
 
     End Function

@@ -79,7 +79,6 @@ Public Class CLS_CompaniaDAO
 
         Try
             Dim sql As String
-            Dim dt As DataTable
             Dim nombre_libro_header As String
 
             Dim maestra As New CLS_MAESTRA With {.ConnectionString = Me.ConnectionString}
@@ -88,9 +87,7 @@ Public Class CLS_CompaniaDAO
             ' The num_doc > 0 filter skips rows whose document number is zero or negative;
             ' GetDocumentNumber applies the same filter.
             sql = String.Format("select * from {0} where (num_doc>0);", nombre_libro_header)
-            dt = LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(sql, Me.ConnectionString)
-
-            Return dt
+            Return LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(sql, Me.ConnectionString)
 
         Catch ex As Exception
             Throw ex

@@ -226,7 +226,7 @@ Public Class CLS_BasicReportDAL
                             Dim DocBALNuevo As New BusinessLayer.CLS_DocumentoGeneralBAL
 
                             'Se consulta para obtener el numero de documento.-
-                            DocOCNuevo = DocBALNuevo.GetEntityObject(CType(idDocOC, Integer))
+                            DocOCNuevo = DocBALNuevo.GetEntityObject(idDocOC)
                             If DocOCNuevo.Id > 0 Then
                                 Listoc.Add(DocOCNuevo.OrdendeCompra)
                             Else

@@ -21,10 +21,8 @@ Partial Public Class CLS_DocumentoGeneralDAL
             ' General."
             If EntityObject Is Nothing = False Then
                 'Se va a modificar el registro
-                Dim _DocumentoGeneralInfo As CLS_DocumentoGeneralInfo = CType(EntityObject, CLS_DocumentoGeneralInfo)
-
                 Dim HeaderValues As List(Of CLS_FieldValues) = New List(Of CLS_FieldValues)
-                With CType(EntityObject, CLS_DocumentoGeneralInfo)
+                With EntityObject
                     ' Numeric, date and boolean fields are passed as text made by CStr and tagged
                     ' with their FieldType. CStr follows the current culture, so 1234.5 becomes
                     ' "1234,5" under a culture that uses a comma for decimals.
@@ -125,7 +123,7 @@ Partial Public Class CLS_DocumentoGeneralDAL
                 ' Header and lines go together in one call, keyed by the entity's Id. The lines
                 ' are sent in the order of Detalle, and an empty Detalle still sends an empty line
                 ' list.
-                Return eBOOK.DataLayer.Functions.UpdateinBook(CLS_DocumentoGeneralDAL.BookName, HeaderValues, DetailValues, _DocumentoGeneralInfo.Id, ConnString)
+                Return eBOOK.DataLayer.Functions.UpdateinBook(CLS_DocumentoGeneralDAL.BookName, HeaderValues, DetailValues, EntityObject.Id, ConnString)
             Else
                 Throw New Exception("No recibí el parámetro de Documento General.")
             End If
