@@ -374,7 +374,7 @@ Namespace BusinessLayer
                 'subitems para cada departamento del catalogo
                 Dim DpDeptosId As Integer
                 Dim BaseDpDId As Integer
-                Dim ReporteceItemId As Integer
+                Dim DeptoHisOptId As Integer
                 Dim RCompraMenuId As Integer
 
                 Dim ReqAlmacenMenuId As Integer
@@ -428,9 +428,9 @@ Namespace BusinessLayer
 
                 Dim OptId As Integer
 
-                Dim IdBookViewBAL As CoreFoundation.eBook.BusinessLayer.CLS_Book
+                Dim BookBAL As CoreFoundation.eBook.BusinessLayer.CLS_Book
                 Dim SubSetBAL As CoreFoundation.eBook.BusinessLayer.InternalBooks.CLS_SubSet
-                Dim ControRecibosBAL As CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_SupplierBAL
+                Dim ProveedoresBAL As CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_SupplierBAL
                 Dim ReporteBAL As CoreFoundation.eBook.BusinessLayer.CLS_ReportBAL
                 Dim OGIntegradorConfigBAL As CoreFoundation.eBook.BusinessLayer.InternalBooks.CLS_IntegradorConfigBAL
 
@@ -441,15 +441,15 @@ Namespace BusinessLayer
                 Dim ctlDepartamentosBAL As LORVAVEX.MINETRA.Satelites.InventCore.BusinessLayer.CLS_DepartamentoBAL
 
                 EntMenu = New LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_MenuInfo
-                IdBookViewBAL = New CoreFoundation.eBook.BusinessLayer.CLS_Book
+                BookBAL = New CoreFoundation.eBook.BusinessLayer.CLS_Book
                 SubSetBAL = New CoreFoundation.eBook.BusinessLayer.InternalBooks.CLS_SubSet
                 ReporteBAL = New CoreFoundation.eBook.BusinessLayer.CLS_ReportBAL
 
                 OGIntegradorConfigBAL = New CoreFoundation.eBook.BusinessLayer.InternalBooks.CLS_IntegradorConfigBAL
-                ControRecibosBAL = New CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_SupplierBAL
+                ProveedoresBAL = New CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_SupplierBAL
                 ' Supplier catalog options open this integrator. If it cannot be obtained, no menu
                 ' work is done.
-                entConfigInfo = ControRecibosBAL.GetOrCreateDefaultIntegrador()
+                entConfigInfo = ProveedoresBAL.GetOrCreateDefaultIntegrador()
                 If entConfigInfo Is Nothing Then Throw New Exception("No fue posible encontrar la configuración del Integrador para book de eSupplier")
 
                 menuBAL = New CoreFoundation.Estuder.BusinessLayer.CLS_MENU
@@ -517,7 +517,7 @@ Namespace BusinessLayer
                             ' InsertaSubSetDefault created for that department, or reading .Id
                             ' fails.
                             DpDeptosId = menuBAL.CreateMenuOption(BaseDpDId, entDepartamentosInfo(UnDepartamento).Descripcion & "-Activos", "", "SUBSET", SubSetBAL.GetSubSetConfiguration("SubSet-REQUISICION" & entDepartamentosInfo(UnDepartamento).Clave.ToString & "-ACTIVOS").Id, Nothing, "", m_AssemblyCodeComp)
-                            ReporteceItemId = menuBAL.CreateMenuOption(BaseDpDId, "Históricos", "", "SUBSET", SubSetBAL.GetSubSetConfiguration("SubSet-REQUISICION" & entDepartamentosInfo(UnDepartamento).Clave.ToString & "-HISTORICOS").Id, Nothing, "", m_AssemblyCodeComp)
+                            DeptoHisOptId = menuBAL.CreateMenuOption(BaseDpDId, "Históricos", "", "SUBSET", SubSetBAL.GetSubSetConfiguration("SubSet-REQUISICION" & entDepartamentosInfo(UnDepartamento).Clave.ToString & "-HISTORICOS").Id, Nothing, "", m_AssemblyCodeComp)
                         Next
                     End If
 
