@@ -207,7 +207,7 @@ Partial Public Class xSCC130011
         Dim Result As DataTable = Nothing
         Try
 
-            Dim SQL, ConnectionString As String, CLS As New CLS_MAESTRA, HeaderTableName, SysScheduleTableName As String
+            Dim SQL, ConnectionString As String, Maestra As New CLS_MAESTRA, HeaderTableName, SysScheduleTableName As String
             Dim DTResult As DataTable
             Dim DTSysScheduleConfig As DataTable
             Dim DRSysScheduleConfig As DataRow
@@ -217,7 +217,7 @@ Partial Public Class xSCC130011
             SQL = String.Empty
             HeaderTableName = String.Empty
             ConnectionString = CONFIG.SystemConnectionString
-            SysScheduleTableName = CLS.GetHeaderTableName("iScheduleConfig")
+            SysScheduleTableName = Maestra.GetHeaderTableName("iScheduleConfig")
             ' Only books with at least one configuration row are taken. Grouping makes each book's
             ' table appear once in the union.
             SQL = String.Format("select BookId from {0} where Num_doc>0 group by BookId", SysScheduleTableName)
@@ -225,7 +225,7 @@ Partial Public Class xSCC130011
             'Consideraciones
             'Puede contener diferentes categorias
             'Usuarios no tendran configuracion, las configuraciones que se muestran son las del SysScheduleConfig
-            HeaderTableName = CLS.GetHeaderTableName("Agenda_Sistema")
+            HeaderTableName = Maestra.GetHeaderTableName("Agenda_Sistema")
 
             ' Columns after position 11 of Agenda_Sistema, minus the unused ones, form the shared
             ' select list. Every book table in the union must have these columns with compatible
@@ -248,7 +248,7 @@ Partial Public Class xSCC130011
                     ' The separator is added only between selects, never before the first one.
                     If Not String.IsNullOrEmpty(SQL) Then SQL &= String.Format("{0}Union all{0}", vbCrLf)
 
-                    HeaderTableName = CLS.GetHeaderTableName(CInt(DRSchedulesConfig("BookId")))
+                    HeaderTableName = Maestra.GetHeaderTableName(CInt(DRSchedulesConfig("BookId")))
                     SQL &= String.Format("select {0} from {1} as A left outer join {2} as B on A.ScheduleConfigCode=B.Code where A.NUM_DOC>0 and {3}", _
                                          Fileds, _
                                          HeaderTableName, _
@@ -270,7 +270,7 @@ Partial Public Class xSCC130011
         Dim Result As DataRow = Nothing
         Try
 
-            Dim SQL, ConnectionString As String, CLS As New CLS_MAESTRA, HeaderTableName As String
+            Dim SQL, ConnectionString As String, Maestra As New CLS_MAESTRA, HeaderTableName As String
             Dim DTResult As DataTable
             Dim SysScheduleTableName As String
 
@@ -278,8 +278,8 @@ Partial Public Class xSCC130011
             HeaderTableName = String.Empty
 
             ConnectionString = CONFIG.SystemConnectionString
-            HeaderTableName = CLS.GetHeaderTableName(BookId)
-            SysScheduleTableName = CLS.GetHeaderTableName("iScheduleConfig")
+            HeaderTableName = Maestra.GetHeaderTableName(BookId)
+            SysScheduleTableName = Maestra.GetHeaderTableName("iScheduleConfig")
             SQL = String.Format("select B.NUM_DOC as ResourceId, A.* from {0} as A left outer join {1} as B on A.ScheduleConfigCode=B.Code where A.Num_doc>0 and A.Num_doc={2} and {3}", _
                 HeaderTableName, _
                 SysScheduleTableName, _
@@ -307,9 +307,9 @@ Partial Public Class xSCC130011
 
         Try
 
-            Dim HeaderTableName As String, SQL As String, CLS As New CLS_MAESTRA, ConnectionString As String
+            Dim HeaderTableName As String, SQL As String, Maestra As New CLS_MAESTRA, ConnectionString As String
 
-            HeaderTableName = CLS.GetHeaderTableName("iScheduleConfig")
+            HeaderTableName = Maestra.GetHeaderTableName("iScheduleConfig")
             ConnectionString = CONFIG.SystemConnectionString
             SQL = String.Format("select NUM_DOC, BookId, Code, Name, EsAvanzada, SeguimientoAlTerminar, Notificar, Help1Id, Help2Id, Help3Id from {0} where NUM_DOC > 0", HeaderTableName)
 
@@ -324,11 +324,11 @@ Partial Public Class xSCC130011
 
         Try
 
-            Dim SQL As String, CLS As New CLS_MAESTRA, ConnectionString As String, CurrentDate As Date
+            Dim SQL As String, Maestra As New CLS_MAESTRA, ConnectionString As String, CurrentDate As Date
 
             ConnectionString = CONFIG.SystemConnectionString
             SQL = String.Format("select FechaInicio from {0} where NUM_DOC>0 and NUM_DOC={1}", _
-                                CLS.GetHeaderTableName(BookId), _
+                                Maestra.GetHeaderTableName(BookId), _
                                 NumDoc)
             ' If no row matches, the default Date value is returned. A NULL FechaInicio fails the
             ' conversion and is rethrown.
