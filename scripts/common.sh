@@ -16,7 +16,7 @@ SQL_ENV="$RUN/sqlserver.env"           # the values above and the connection str
 
 # Licence web service stand-in (stubs/LicenseService, always refuses) and the program's settings for this machine.
 export LICENSE_PORT=${LICENSE_PORT:-14331}    # also read by the tests, which hand in their own licence client
-PROGRAM_DIR="$ROOT/007_LORVAVEXMINETRASatelitesDalvatix/src/bin/Debug"
+PROGRAM_DIR="$ROOT/LORVAVEX.MINETRA.Satelites.Dalvatix/src/bin/Debug"
 
 # The SAT's FTP lists (certificates CSD.txt, approved folios foliosCFD.txt) served from run/ftp by pyftpdlib, and an
 # SMTP sink (aiosmtpd) that keeps each message in the maildir run/mail; the tests read both folders.

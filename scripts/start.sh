@@ -5,5 +5,5 @@ need_packages
 build
 start_services
 trap stop_services EXIT
-cd "$ROOT/007_LORVAVEXMINETRASatelitesDalvatix/src/bin/Debug"
+cd "$ROOT/LORVAVEX.MINETRA.Satelites.Dalvatix/src/bin/Debug"
 if [ -n "${DISPLAY:-}" ]; then mono eFacturas.exe "$@"; else xvfb-run -a mono eFacturas.exe "$@"; fi
