@@ -21,7 +21,7 @@ Imports SupplierInfo = LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.Defau
 ''' <summary>
 ''' The purchasing module (002) against the SQL Server stand-in, behind the licence check: the test
 ''' sets CONFIG and gUsuario and installs the module as the launcher does (CLS_ChkCompras), then runs
-''' each job through the module's own classes. The jobs that answer with message boxes are run with a
+''' each task through the module's own classes. The tasks that answer with message boxes are run with a
 ''' timer that reads and closes them.
 ''' </summary>
 <Collection("Compras")>
@@ -40,10 +40,10 @@ Public Class ComprasTests
 
 #Region "Helpers"
     ''' <summary>
-    ''' Runs the job and gives the texts of the message boxes it showed (each one closed).
+    ''' Runs act and gives the texts of the message boxes it showed (each one closed).
     ''' </summary>
-    Private Shared Function Messages(ByVal job As Action) As List(Of String)
-        Return WithDialogs(job, Sub(box) box.Close())
+    Private Shared Function Messages(ByVal act As Action) As List(Of String)
+        Return WithDialogs(act, Sub(box) box.Close())
     End Function
 
     Private Shared Function Linea(ByVal codigo As String, Optional ByVal precio As Double = 0, Optional ByVal autorizar As Double = 0, Optional ByVal folioProveedor As Integer = 0) As CLS_DocumentoGeneralDETInfo
@@ -410,13 +410,13 @@ Public Class ComprasTests
     End Sub
 
     ''' <summary>
-    ''' Runs the job on the subset viewer opened on the subset of that code, as the module's menu option opens it.
+    ''' Runs read on the subset viewer opened on the subset of that code, as the module's menu option opens it.
     ''' </summary>
-    Private Shared Function Visor(Of T)(ByVal code As String, ByVal job As Func(Of xEBC560012_old, T)) As T
+    Private Shared Function Visor(Of T)(ByVal code As String, ByVal read As Func(Of xEBC560012_old, T)) As T
         Using viewer As New xEBC560012_old(New CLS_SubSet().GetSubSetConfiguration(code).Id) With {.AllowEditLayout = False}
             viewer.Show()
             Application.DoEvents()
-            Return job(viewer)
+            Return read(viewer)
         End Using
     End Function
 

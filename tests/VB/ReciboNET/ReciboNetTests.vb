@@ -47,7 +47,7 @@ Public Class ReciboNetFixture
 End Class
 
 ''' <summary>
-''' The jobs of ReciboNETCore against the SQL Server and FTP stand-ins: the module's installation, the TXT and Excel
+''' ReciboNETCore against the SQL Server and FTP stand-ins: the module's installation, the TXT and Excel
 ''' importers (_12), the XML preview and import, and the receipts' data access. Behind the licence check: the test
 ''' sets CONFIG and gUsuario.
 ''' </summary>

@@ -14,7 +14,7 @@ Imports LORVAVEX.PROCNASA
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' The handlers of the main form's ribbon and application menu, one test per group of jobs, each
+''' The handlers of the main form's ribbon and application menu, one test per group of items, each
 ''' reaching the first-commit screens of its group. Behind the licence check, as ScreenTest shows the
 ''' main form (Load signs in and checks the licence, whose refusal ends the process).
 ''' </summary>

@@ -3,8 +3,8 @@ Imports System.Windows.Forms
 
 ''' <summary>
 ''' What the tests of 008's screens share: the settings and user behind the licence check, the screens'
-''' own members (ScreenTest's tests of 007 reach them here too), and the modal windows that open while a
-''' job runs.
+''' own members (ScreenTest's tests of 007 reach them here too), and the modal windows that open while an
+''' action runs.
 ''' </summary>
 Friend Module Dialogs
 

@@ -15,7 +15,7 @@ Imports LORVAVEX.PROCNASA
 Imports LORVAVEX.PROCNASA.DataAccess
 
 ''' <summary>
-''' The jobs of the subset viewer (008 xEBC560012_old, which 007's Pagos and Retenciones buttons open)
+''' The subset viewer (008 xEBC560012_old, which 007's Pagos and Retenciones buttons open)
 ''' on a book of customers with a mail address and a validation mark.
 ''' </summary>
 <Collection("GUI")>

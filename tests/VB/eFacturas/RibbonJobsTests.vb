@@ -13,7 +13,7 @@ Imports LORVAVEX.PROCNASA
 Imports LORVAVEX.PROCNASA.DataAccess
 
 ''' <summary>
-''' Jobs of the main ribbon run as a user does after the table verification: the default and
+''' Items of the main ribbon run as a user does after the table verification: the default and
 ''' delivery books, the concentrator's settings, new invoices and pre-invoices, the payments' and
 ''' withholdings' views, several pending invoices at once and the modal screens that dispose
 ''' themselves.
