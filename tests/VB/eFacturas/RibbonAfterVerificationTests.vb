@@ -19,7 +19,7 @@ Imports LORVAVEX.PROCNASA.DataAccess
 ''' themselves.
 ''' </summary>
 <Collection("GUI")>
-Public Class RibbonJobsTests
+Public Class RibbonAfterVerificationTests
     Inherits ScreenTest
 
     Private ReadOnly Operations As Integer = New CLS_Book().GetId("eFact_Operaciones")
