@@ -722,12 +722,12 @@ namespace SqlServerStandIn
                 psig.Add("`" + pn + "` " + TSql.Emit(mt));
                 prologue.Append("SET " + p[0].S + " = `" + pn + "`; ");
             }
-            int k2 = close + 1;
-            if (!t[k2].Is("RETURNS")) throw new TSqlError(50000, "only scalar functions are supported by the stand-in");
-            k2++;
-            var rt = TSql.ColumnType(t, ref k2, out _, out _);
-            while (k2 < t.Count && !t[k2].Is("AS")) k2++;
-            var body = Parser.ParseAll(t.GetRange(k2 + 1, t.Count - k2 - 1));
+            int at = close + 1;
+            if (!t[at].Is("RETURNS")) throw new TSqlError(50000, "only scalar functions are supported by the stand-in");
+            at++;
+            var rt = TSql.ColumnType(t, ref at, out _, out _);
+            while (at < t.Count && !t[at].Is("AS")) at++;
+            var body = Parser.ParseAll(t.GetRange(at + 1, t.Count - at - 1));
             sb.Append("CREATE OR REPLACE FUNCTION `").Append(name).Append("`(").Append(string.Join(", ", psig)).Append(") RETURNS ").Append(TSql.Emit(rt))
               .Append(" NOT DETERMINISTIC READS SQL DATA BEGIN ").Append(prologue);
             foreach (var s in body) Psm(s, sb);

@@ -213,21 +213,21 @@ namespace SqlServerStandIn
             }
             if (name == "double" && i < t.Count && t[i].Is("precision")) i++;
             isString = false; varcharLen = 0;
-            string a0 = args.Count > 0 ? args[0] : null;
-            bool max = a0 == "max";
+            string firstArg = args.Count > 0 ? args[0] : null;
+            bool max = firstArg == "max";
             string sql;
             switch (name)
             {
                 case "varchar": case "nvarchar": case "char": case "nchar": case "sysname": case "character": case "national":
                     isString = true;
-                    int len = name == "sysname" ? 128 : a0 == null ? (name.EndsWith("char") && !name.Contains("var") ? 1 : 1) : max ? -1 : int.Parse(a0);
-                    if (a0 == null && name.Contains("var")) len = 1;
+                    int len = name == "sysname" ? 128 : firstArg == null ? (name.EndsWith("char") && !name.Contains("var") ? 1 : 1) : max ? -1 : int.Parse(firstArg);
+                    if (firstArg == null && name.Contains("var")) len = 1;
                     if (len < 0 || len > 16000) sql = "LONGTEXT";
                     else { sql = (name.Contains("var") || name == "sysname" ? "VARCHAR(" : "CHAR(") + len + ")"; if (!name.Contains("var") && len > 255) sql = "VARCHAR(" + len + ")"; varcharLen = len; }
                     break;
                 case "text": case "ntext": case "xml": case "sql_variant": isString = true; sql = "LONGTEXT"; break;
                 case "varbinary": case "binary":
-                    sql = max || a0 == null && name == "varbinary" ? "LONGBLOB" : (int.Parse(a0 ?? "1") > 8000 ? "LONGBLOB" : name.ToUpperInvariant() + "(" + (a0 ?? "1") + ")"); break;
+                    sql = max || firstArg == null && name == "varbinary" ? "LONGBLOB" : (int.Parse(firstArg ?? "1") > 8000 ? "LONGBLOB" : name.ToUpperInvariant() + "(" + (firstArg ?? "1") + ")"); break;
                 case "image": sql = "LONGBLOB"; break;
                 case "bit": sql = "TINYINT(1)"; break;
                 case "tinyint": sql = "TINYINT UNSIGNED"; break;
@@ -235,10 +235,10 @@ namespace SqlServerStandIn
                 case "int": case "integer": sql = "INT"; break;
                 case "bigint": sql = "BIGINT"; break;
                 case "numeric": case "decimal": case "dec":
-                    sql = "DECIMAL(" + (a0 ?? "18") + "," + (args.Count > 1 ? args[1] : "0") + ")"; break;
+                    sql = "DECIMAL(" + (firstArg ?? "18") + "," + (args.Count > 1 ? args[1] : "0") + ")"; break;
                 case "money": sql = "DECIMAL(19,4)"; break;
                 case "smallmoney": sql = "DECIMAL(10,4)"; break;
-                case "float": sql = a0 != null && int.Parse(a0) <= 24 ? "FLOAT" : "DOUBLE"; break;
+                case "float": sql = firstArg != null && int.Parse(firstArg) <= 24 ? "FLOAT" : "DOUBLE"; break;
                 case "real": sql = "FLOAT"; break;
                 case "double": sql = "DOUBLE"; break;
                 case "datetime": case "datetime2": case "smalldatetime": case "datetimeoffset": sql = "DATETIME(3)"; break;
@@ -650,9 +650,9 @@ namespace SqlServerStandIn
                     case "SUBSTRING":
                         if (args.Count == 3)
                         {
-                            var s0 = Paren(A(1)); var n0 = Paren(A(2));
-                            rep = Call("SUBSTRING", A(0), Call("GREATEST", s0, L(new Tok(TT.Num, "1"))),
-                                L(Tok.O("(")).Concat(n0).Concat(L(Tok.O("+"))).Concat(Call("LEAST", s0, L(new Tok(TT.Num, "1")))).Concat(Raw("- 1)")).ToList());
+                            var start = Paren(A(1)); var length = Paren(A(2));
+                            rep = Call("SUBSTRING", A(0), Call("GREATEST", start, L(new Tok(TT.Num, "1"))),
+                                L(Tok.O("(")).Concat(length).Concat(L(Tok.O("+"))).Concat(Call("LEAST", start, L(new Tok(TT.Num, "1")))).Concat(Raw("- 1)")).ToList());
                         }
                         break;
                     case "SCOPE_IDENTITY": rep = Identity(ctx); break;
@@ -683,9 +683,9 @@ namespace SqlServerStandIn
                     case "CAST": case "TRY_CAST":
                         if (args.Count == 1)
                         {
-                            var a0 = args[0]; int asAt = -1, d = 0;
-                            for (int q = 0; q < a0.Count; q++) { if (a0[q].IsOp("(")) d++; else if (a0[q].IsOp(")")) d--; else if (d == 0 && a0[q].Is("AS")) asAt = q; }
-                            if (asAt > 0) rep = CastTo(a0.GetRange(asAt + 1, a0.Count - asAt - 1), Functions(a0.GetRange(0, asAt), ctx), null);
+                            var inner = args[0]; int asAt = -1, d = 0;
+                            for (int q = 0; q < inner.Count; q++) { if (inner[q].IsOp("(")) d++; else if (inner[q].IsOp(")")) d--; else if (d == 0 && inner[q].Is("AS")) asAt = q; }
+                            if (asAt > 0) rep = CastTo(inner.GetRange(asAt + 1, inner.Count - asAt - 1), Functions(inner.GetRange(0, asAt), ctx), null);
                         }
                         break;
                     case "DATEADD":

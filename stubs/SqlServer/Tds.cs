@@ -134,11 +134,11 @@ namespace SqlServerStandIn
             var inv = System.Globalization.CultureInfo.InvariantCulture;
             switch (c.Kind)
             {
-                case Kind.Bit: B(1); B((byte)(Convert.ToBoolean(v is string s0 ? (object)(s0 != "0") : v, inv) ? 1 : 0)); break;
+                case Kind.Bit: B(1); B((byte)(Convert.ToBoolean(v is string text ? (object)(text != "0") : v, inv) ? 1 : 0)); break;
                 case Kind.TinyInt: B(1); B(Convert.ToByte(v, inv)); break;
                 case Kind.SmallInt: B(2); U16(Convert.ToInt16(v, inv)); break;
-                case Kind.Int: case Kind.Null: B(4); I32(v is bool b4 ? (b4 ? 1 : 0) : Convert.ToInt32(v, inv)); break;
-                case Kind.BigInt: B(8); I64(v is ulong ul ? unchecked((long)ul) : v is bool b8 ? (b8 ? 1 : 0) : Convert.ToInt64(v, inv)); break;
+                case Kind.Int: case Kind.Null: B(4); I32(v is bool intFlag ? (intFlag ? 1 : 0) : Convert.ToInt32(v, inv)); break;
+                case Kind.BigInt: B(8); I64(v is ulong ul ? unchecked((long)ul) : v is bool bigIntFlag ? (bigIntFlag ? 1 : 0) : Convert.ToInt64(v, inv)); break;
                 case Kind.Decimal:
                 {
                     var d = Convert.ToDecimal(v, inv);
