@@ -71,9 +71,7 @@ Partial Public Class xFEM100011
     End Sub
 
     Private Sub SelectEsquemaImportDocumentBButtonItm_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles SelectEsquemaImportDocumentBButtonItm.ItemClick
-        ' The cast fixes which overload of PerformImportCfd is picked. A bare Nothing would fit
-        ' any reference-typed parameter and could make the call ambiguous.
-        PerformImportCfd(CType(Nothing, System.Windows.Forms.Form))
+        PerformImportCfd(Nothing)
     End Sub
 
     Private Sub ConfigReglasImpresionBButtonItm_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles ConfigReglasImpresionBButtonItm.ItemClick
