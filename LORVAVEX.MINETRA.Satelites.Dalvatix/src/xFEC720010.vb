@@ -22,7 +22,7 @@ Public Class xFEC720010
         ' Inicialización de la ventana
         VersionBarStaticItem.Caption = Application.ProductVersion
         ' This replaces any caption set through FormName before Load.
-        FormNameBarStaticItem.Caption = Me.Name.ToString
+        FormNameBarStaticItem.Caption = Me.Name
         hourTimeEdit.Enabled = False
         acceptBarLargeButtonItem.Enabled = False
         ' If no user is set, the caption keeps its designer text.
