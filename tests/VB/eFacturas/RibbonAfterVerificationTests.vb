@@ -13,13 +13,13 @@ Imports LORVAVEX.PROCNASA
 Imports LORVAVEX.PROCNASA.DataAccess
 
 ''' <summary>
-''' Jobs of the main ribbon run as a user does after the table verification: the default and
+''' Items of the main ribbon run as a user does after the table verification: the default and
 ''' delivery books, the concentrator's settings, new invoices and pre-invoices, the payments' and
 ''' withholdings' views, several pending invoices at once and the modal screens that dispose
 ''' themselves.
 ''' </summary>
 <Collection("GUI")>
-Public Class RibbonJobsTests
+Public Class RibbonAfterVerificationTests
     Inherits ScreenTest
 
     Private ReadOnly Operations As Integer = New CLS_Book().GetId("eFact_Operaciones")
