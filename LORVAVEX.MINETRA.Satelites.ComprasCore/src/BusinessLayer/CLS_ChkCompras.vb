@@ -592,6 +592,22 @@ Namespace BusinessLayer
                 EntMenu.ParentId = 0
                 ParentAccounts = menuBAL.FindBy(EntMenu)
                 bDatosModificados = False
+                If ParentAccounts IsNot Nothing Then
+                    For Each UnaSalida As LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_MenuInfo In ParentAccounts
+                        If UnaSalida.OptionName = "Salidas" Then
+                            EntMenu = New CoreFoundation.Estuder.EntityObjects.CLS_MenuInfo
+                            EntMenu.ProgramCode = m_AssemblyCodeComp
+                            EntMenu.ParentId = UnaSalida.Id
+                            ParentAccountsCOM = menuBAL.FindBy(EntMenu)
+                            If ParentAccountsCOM IsNot Nothing Then
+                                For Each UnHijo As LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_MenuInfo In ParentAccountsCOM
+                                    If UnHijo.OptionName = "Req. De Almacen" Then bDatosModificados = True
+                                Next
+                            End If
+                            Exit For
+                        End If
+                    Next
+                End If
 
                 If ParentAccounts IsNot Nothing AndAlso ParentAccounts.Count > 0 Then
                     If Not bDatosModificados Then ''''si los datos ya fcueron modificados ya no hay necesidad de corrección
