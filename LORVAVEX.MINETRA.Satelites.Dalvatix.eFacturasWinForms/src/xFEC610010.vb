@@ -203,7 +203,7 @@ Public Class xFEC610010
         Try
             OpenFileDialog(XSDFilenameBarEditItem, "*.xsd")
         Catch ex As Exception
-            MessageBox.Show("XsdFilenameRepositoryItemButtonEdit_ButtonClick: {0}", ex.Message)
+            MessageBox.Show(String.Format("XsdFilenameRepositoryItemButtonEdit_ButtonClick: {0}", ex.Message))
         End Try
 
     End Sub
@@ -220,7 +220,7 @@ Public Class xFEC610010
             Dim filename As String = "Amece.xsd"
             Dim xsdFilepath As String = String.Format("{0}{1}", mod_path_(MOD_General.gSystemConfig.TempDirectory), filename)
 
-            If (Not File.Exists(filename)) Then
+            If (Not File.Exists(xsdFilepath)) Then
                 '1. Crear directorio de archivos temporales
 
                 If (Not Directory.Exists(MOD_General.gSystemConfig.TempDirectory)) Then
