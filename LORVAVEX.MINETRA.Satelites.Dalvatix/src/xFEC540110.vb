@@ -336,6 +336,8 @@ Public Class xFEC540110
     Private Sub PagarFacturaBarLargeButtonItem_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles bbtnPagarFactura.ItemClick
         Dim NumDoc, NumBook As Integer
         Dim seEjecutoAlgunPago As Boolean = False
+        If bEnableEvents = False Then Return
+        bEnableEvents = False
         Try
             Dim cBAL As New BusinessLayer.CLS_ComprobanteBAL
             If TempGridCheckMarksSelection.SelectedCount = 0 Then
@@ -396,6 +398,7 @@ Public Class xFEC540110
         Catch ex As Exception
             MessageBox.Show("" & ex.Message)
         Finally
+            bEnableEvents = True
             XtraProgressControl1.Visible = False
             ' This runs on every exit, including the early return for an empty selection and a
             ' "No" answer, so the check marks are always cleared.
