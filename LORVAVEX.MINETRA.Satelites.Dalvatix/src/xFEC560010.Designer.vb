@@ -351,7 +351,7 @@ Partial Class xFEC560010
         'GridColumnFecha
         '
         Me.GridColumnFecha.Caption = "F. Facturacion"
-        Me.GridColumnFecha.DisplayFormat.FormatString = "dd/MM/yyyy hh:mm:ss"
+        Me.GridColumnFecha.DisplayFormat.FormatString = "dd/MM/yyyy HH:mm:ss"
         Me.GridColumnFecha.DisplayFormat.FormatType = DevExpress.Utils.FormatType.DateTime
         Me.GridColumnFecha.FieldName = "InvoiceDate"
         Me.GridColumnFecha.Name = "GridColumnFecha"
