@@ -39,10 +39,12 @@ Public Class xFEC560010
 
     Private Sub bbtnGenerarArchivo_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles bbtnGenerarArchivo.ItemClick
         Try
-            m_anio = CType(benumAnio.EditValue, Integer)
-            m_mes = GetMesNumber((becmbMes.EditValue).ToString)
-            ' The grid has no DataView until Consultar has run, so this check is what requires a
-            ' query before a file can be generated.
+            If m_anio <> CType(benumAnio.EditValue, Integer) OrElse m_mes <> GetMesNumber((becmbMes.EditValue).ToString) Then
+                MessageBox.Show("Seleccione un mes a consultar.")
+                Exit Sub
+            End If
+            ' The grid has no DataView until Consultar has run, so this check and the one above
+            ' require a query of the chosen month before a file can be generated.
             Dim dv As DataView = GridControl1.DataSource
             If (dv IsNot Nothing) Then
                 Dim CompaniaBal As New CLS_CompaniaBAL
@@ -102,6 +104,7 @@ Public Class xFEC560010
         Try
 
             Dim sat As New CLS_ComprobanteBAL
+            GridControl1.DataSource = Nothing
             m_anio = CType(benumAnio.EditValue, Integer)
             m_mes = GetMesNumber((becmbMes.EditValue).ToString)
             Me.Text = String.Format("Reporte mensual SAT [{0}]", (becmbMes.EditValue).ToString)
