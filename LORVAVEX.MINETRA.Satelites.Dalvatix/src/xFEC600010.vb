@@ -114,6 +114,7 @@ Public Class xFEC600010
 
     Private Sub NotifyIcon1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles NotifyIcon1.DoubleClick
         Me.Show()
+        Me.WindowState = FormWindowState.Normal
         Me.NotifyIcon1.Visible = False
     End Sub
 #End Region
