@@ -5,6 +5,8 @@ Imports DevExpress.XtraPrinting
 Imports DevExpress.XtraReports.UI
 Public Class xFEC640010
 
+    Private bArchivoSeleccionado As Boolean
+
     Private Sub ExcelFileNameRepositoryItemButtonEdit_ButtonClick(ByVal sender As Object, ByVal e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) Handles ExcelFileNameRepositoryItemButtonEdit.ButtonClick
         ' bEnableEvents blocks re-entry while the dialog and import run; the Finally block always
         ' turns it back on, even after a failure.
@@ -13,9 +15,9 @@ Public Class xFEC640010
 
             Cursor = Cursors.WaitCursor
             Try
-                ' On cancel the edit value keeps its previous file name, and that file is what
-                ' gets read next.
+                ' On cancel the edit value keeps its previous file name and nothing is read.
                 OpenFileDialog(Me.ExcelFileNameBarEditItem)
+                If Not bArchivoSeleccionado Then Exit Try
                 Dim Excel As DataSet = LORVAVEX.PROCNASA.BusinessLayer.CLS_Excel.GetExcelData(Me.ExcelFileNameBarEditItem.EditValue)
                 If Not Excel Is Nothing AndAlso Excel.Tables.Count > 0 Then
                     Dim Tabla As DataTable = Excel.Tables(0)
@@ -69,13 +71,14 @@ Public Class xFEC640010
     End Sub
 
     Private Sub OpenFileDialog(ByVal Sender As Object)
+        bArchivoSeleccionado = False
         Try
             Using DlgOpenFile As New OpenFileDialog()
                 With DlgOpenFile
                     .Filter = "*.xls|*.xls"
                     .Title = "Seleccione un archivo de excel"
-                    .ShowDialog()
-                    If Not String.IsNullOrEmpty(.FileName) Then
+                    bArchivoSeleccionado = .ShowDialog() = DialogResult.OK AndAlso Not String.IsNullOrEmpty(.FileName)
+                    If bArchivoSeleccionado Then
                         ' EditValue is reached by late binding on an Object.
                         Sender.EditValue = .FileName
                     End If
