@@ -124,6 +124,7 @@ Public Class xFEC640013
         Dim renglon As Integer = 1
 
         Try
+            Me.dtFILES.Rows.Clear()
             'Leer la informacion del archivo de excel seleccionado
             Data = CLS_Excel.GetExcelData(FileExcel)
 
@@ -144,18 +145,18 @@ Public Class xFEC640013
                             dr = dtFILES.NewRow()
 
                             dr("FileExcel") = FileExcel
-                            dr("Rfc") = verifyCell(drFile(7)) 'RFC
+                            dr("Rfc") = verifyCell(drFile(7).ToString()) 'RFC
                             dr("Name") = CatalogInfo.NombreComercial 'nombre cliente
                             ' When the cell arrives as text, Val stops at the first character it
                             ' cannot read, so "1,234.50" gives 1 and empty text gives 0.
-                            dr("Subtotal") = Val(verifyCell(drFile(10))) 'SUBTOTAL
-                            dr("IVACalculado") = Val(verifyCell(drFile(13))) 'IVA
-                            dr("Total") = Val(verifyCell(drFile(14))) 'Total
+                            dr("Subtotal") = Val(verifyCell(drFile(10).ToString())) 'SUBTOTAL
+                            dr("IVACalculado") = Val(verifyCell(drFile(13).ToString())) 'IVA
+                            dr("Total") = Val(verifyCell(drFile(14).ToString())) 'Total
                             ' Folio is a Double column, so a folio cell that will not convert
                             ' throws and ends in the catch that closes the form.
                             dr("Folio") = verifyCell(drFile(0)) 'num_doc
-                            dr("Descripcion") = verifyCell(drFile(18)) 'Descripcion
-                            dr("Importe") = Val(verifyCell(drFile(20))) 'Importe
+                            dr("Descripcion") = verifyCell(drFile(18).ToString()) 'Descripcion
+                            dr("Importe") = Val(verifyCell(drFile(20).ToString())) 'Importe
 
                             ' The row goes into the table before the RFC plus num_doc check, so a
                             ' row that fails that check is still shown.
@@ -188,7 +189,11 @@ Public Class xFEC640013
 
         Catch ex As Exception
             ' Closes the form so a partly checked file cannot be saved.
-            MessageBox.Show("ReadFileData: Verifique la información del archivo de excel la columna " & Val(dr(0).ToString()) + 1 & " correspondiente al RFC (" & dr(2).ToString & " - " & dr(3).ToString & ") se cerrará esta ventana para evitar cargar erróneas. " & ex.Message)
+            If dr Is Nothing Then
+                MessageBox.Show("ReadFileData: " & ex.Message)
+            Else
+                MessageBox.Show("ReadFileData: Verifique la información del archivo de excel la columna " & Val(dr(0).ToString()) + 1 & " correspondiente al RFC (" & dr(2).ToString & " - " & dr(3).ToString & ") se cerrará esta ventana para evitar cargar erróneas. " & ex.Message)
+            End If
             Me.Close()
         End Try
     End Sub
@@ -285,10 +290,9 @@ Public Class xFEC640013
                     ' total-row filter used when reading the file.
                     If IsNumeric(dr("column6")) Then
 
-                        ' A folio that does not convert to Integer throws here and aborts the
-                        ' save.
-                        Dim ID As Integer = dr("ID")
-                        Dim filter As String = String.Format("Procesado = 0 and ID = '{0}'", ID)
+                        ' The folio text is matched as read, so every row of the folio is found.
+                        Dim ID As String = dr("ID").ToString()
+                        Dim filter As String = String.Format("Procesado = 0 and ID = '{0}'", ID.Replace("'", "''"))
                         Dim rows As DataRow() = dt.Select(filter)
 
                         Dim BAL As New CLS_OperacionBAL
