@@ -38,10 +38,16 @@ Public Class xFEC650010
         Try
             Dim dtData As DataTable = DirectCast(Me.GridControl1.DataSource, DataTable)
             If dtData IsNot Nothing AndAlso dtData.Rows.Count > 0 Then
-                ' Only the file named in the first grid row is read again from disk and saved; the
+                ' Every file named in the grid rows is read again from disk and saved once; the
                 ' grid rows themselves are not what gets stored.
-                Dim strFileName As String = dtData.Rows(0)!FileExcel.ToString()
-                SaveDataToPrefacturaMinetra(strFileName)
+                Dim strFiles As New List(Of String)
+                For Each drFile As DataRow In dtData.Rows
+                    Dim strFileName As String = drFile!FileExcel.ToString()
+                    If Not strFiles.Contains(strFileName) Then strFiles.Add(strFileName)
+                Next
+                For Each strFileName As String In strFiles
+                    If SaveDataToPrefacturaMinetra(strFileName) < 0 Then Exit Sub
+                Next
                 MessageBox.Show("Informacion se guardo de forma correcta.", "Presione el botón para continuar", MessageBoxButtons.OK)
             End If
         Catch ex As Exception
@@ -50,7 +56,7 @@ Public Class xFEC650010
     End Sub
 
     Private Sub bbtnSalir_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles bbtnSalir.ItemClick
-        Me.Dispose(True)
+        Me.Close()
     End Sub
 
 #Region "Metodos privados"
@@ -173,6 +179,7 @@ Public Class xFEC650010
             End If
         Catch ex As Exception
             MessageBox.Show(String.Format("SaveDataToPrefacturaMinetra : {0}", ex.Message))
+            result = -1
         End Try
         Return result
     End Function
