@@ -25,7 +25,7 @@ Public Class xFEC710111
     End Sub
 #End Region
 
-    Private Sub xFEC710111_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub xFEC710111_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If Not m_TemplateInfo Is Nothing Then
             txtTypeDescription.Text = m_TemplateInfo.Descripcion
             etxtFileName.Text = m_TemplateInfo.ReportName
@@ -67,7 +67,7 @@ Public Class xFEC710111
                     If m_FileAttach IsNot Nothing Then
                         Dim lFileInfo As New FileInfo(Me.etxtFileName.Text.Trim)
                         If lFileInfo.Exists Then
-                            Dim stream As New FileStream(lFileInfo.FullName, FileMode.Open, FileAccess.Read)
+                            Using stream As New FileStream(lFileInfo.FullName, FileMode.Open, FileAccess.Read)
                             ' An upper bound of Length - 1 gives exactly Length bytes. An empty
                             ' file gives a zero-length array.
                             Dim b(stream.Length - 1) As Byte
@@ -107,6 +107,7 @@ Public Class xFEC710111
                                     End Try
                                 End If
                             End If
+                            End Using
                         Else
                             MessageBox.Show("No encuentro el archivo seleccionado.", "Importante", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             Exit Sub
@@ -137,15 +138,18 @@ Public Class xFEC710111
             ofDialog.Multiselect = False
             ofDialog.Title = "Seleccione archivo de rpt"
             ofDialog.Filter = "Archivos de Crystal Reports (*.rpt)|*.rpt"
-            ofDialog.ShowDialog()
-            ' The path is kept only if it has at most 99 characters. A cancelled dialog leaves
-            ' FileName empty, which passes this check and blanks the field.
+            ofDialog.InitialDirectory = dirInicial
+            ofDialog.RestoreDirectory = True
+            If ofDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then
+                Exit Sub
+            End If
+            ' The path is kept only if it has at most 99 characters. A cancelled dialog returns
+            ' before this check, so the field keeps its value.
             If ofDialog.FileName.Length <= 99 Then
                 Me.etxtFileName.Text = ofDialog.FileName
             Else
                 MessageBox.Show("Excedió el número máximo de caracteres perimitidos.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
-            ofDialog.RestoreDirectory = True
         Catch ex As Exception
             MessageBox.Show("ShowDialogBrowseFile: " & ex.Message)
         End Try
