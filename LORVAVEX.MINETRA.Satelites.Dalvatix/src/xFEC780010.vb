@@ -96,9 +96,8 @@ Public Class xFEC780010
                 'de que archivo de Excel fue los renglones que 
                 'se van a grabar , si la cantidad de Archivos de Excel 
                 'a Importar son dos o mas y estan contenidos en la 
-                'tabla temporal utilizamos el archivo con el nombre
-                'de la posicion 0 suponiendo que sea el mismo nombre 
-                'en las demas posiciones.
+                'tabla temporal grabamos por separado cada archivo
+                'distinto, empezando por el de la posicion 0.
                 '*****************************************************
                 FileExcel = dt.Rows(0)("FileExcel").ToString
 
@@ -109,7 +108,11 @@ Public Class xFEC780010
                 'para generar y calcular los encabezados y detalle
                 'del catalogo de Pre-Facturas 
                 '*****************************************************
-                SaveDataToPrefacturaMinetra(FileExcel)
+                For Each drFile As DataRow In dt.DefaultView.ToTable(True, "FileExcel").Rows
+                    FileExcel = drFile("FileExcel").ToString
+                    SaveDataToPrefacturaMinetra(FileExcel)
+                    RemoveFileRows(FileExcel)
+                Next
 
                 '****************************************************
                 'Avisamos que la información se grabo correctamente
@@ -122,6 +125,7 @@ Public Class xFEC780010
                 'el botón Guardar
                 '****************************************************
                 Me.GridControl1.DataSource = Nothing
+                InitData()
                 ' The grid is emptied and Save disabled so the same rows are not saved twice.
                 Me.SaveBarButtonItem.Enabled = False
 
@@ -154,8 +158,7 @@ Public Class xFEC780010
             dc.AutoIncrement = True
             dt.Columns.Add(dc)
 
-            ' Save uses only the first row's file name, so every row is expected to come from one
-            ' file.
+            ' Save re-reads each distinct file name held in this column.
             dc = New DataColumn("FileExcel", GetType(System.String))    'Almacena el nombre del archivo de Excel
             dt.Columns.Add(dc)
             dc = New DataColumn("Rfc", GetType(System.String))
@@ -228,6 +231,7 @@ Public Class xFEC780010
                     ' DataTable.Select expression.
                     varFound = String.Format("{0}='{1}'", "FileExcel", FileExcelX.Replace("'", "''"))
                     rowFound = dtFILES.Select(varFound)
+                    If rowFound.Length > 0 Then RemoveFileRows(FileExcelX)
                     ' ************************************************************
                     ' Leemos los renglones del archivo de Excel y los agregamos
                     ' a la tabla temporal
@@ -274,19 +278,19 @@ Public Class xFEC780010
                             '***************************************************************************************
                             dr = dtFILES.NewRow
                             dr.Item("FileExcel") = FileExcel
-                            dr.Item("Rfc") = Me.verifyCell(rowx.Item(7))
+                            dr.Item("Rfc") = Me.verifyCell(rowx.Item(7).ToString)
                             dr.Item("Name") = Cliente.NombreComercial
                             ' DataRow lookup by name falls back to a case-insensitive match, so
                             ' "Subtotal" reaches the SubTotal column; Val returns a Double that is
                             ' stored in that String column.
-                            dr.Item("Subtotal") = Val(Me.verifyCell(rowx.Item(10)))
-                            dr.Item("IVACalculado") = Val(Me.verifyCell(rowx.Item(13)))
-                            dr.Item("Total") = Val(Me.verifyCell(rowx.Item(14)))
+                            dr.Item("Subtotal") = Val(Me.verifyCell(rowx.Item(10).ToString))
+                            dr.Item("IVACalculado") = Val(Me.verifyCell(rowx.Item(13).ToString))
+                            dr.Item("Total") = Val(Me.verifyCell(rowx.Item(14).ToString))
                             ' Folio is a Double column, so column 0 must convert to a number or
                             ' the exception below closes the form.
                             dr.Item("Folio") = Me.verifyCell(rowx.Item(0))
-                            dr.Item("Descripcion") = Me.verifyCell(rowx.Item(18))
-                            dr.Item("Importe") = Val(Me.verifyCell(rowx.Item(20)))
+                            dr.Item("Descripcion") = Me.verifyCell(rowx.Item(18).ToString)
+                            dr.Item("Importe") = Val(Me.verifyCell(rowx.Item(20).ToString))
                             dtFILES.Rows.Add(dr)
                             ' ***************************************************************************************
                             ' Investigamos si existe el Cliente en la BD de F@cturak  
@@ -300,12 +304,14 @@ Public Class xFEC780010
                             If Cliente Is Nothing Then
                                 MessageBox.Show("Renglón: (" & RowCount & ") Mensaje: Num_doc del Cliente(" & rowx(6) & ") y RFC del Cliente(" & rowx.Item(7) & ") no concuerdan con la información del Catálogo de Clientes, favor de verificar.", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 Me.SaveBarButtonItem.Enabled = False
+                                RemoveFileRows(FileExcel)
                                 ' The first failing row stops the import and keeps Save disabled.
                                 Exit Sub
                             End If
                         Else
                             MessageBox.Show("Renglón: (" & RowCount & ") Mensaje: RFC del Cliente(" & rowx.Item(7) & ") no existe en el Catálogo de Clientes, favor de verificar.", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             Me.SaveBarButtonItem.Enabled = False
+                            RemoveFileRows(FileExcel)
                             Exit Sub
                         End If
                     End If
@@ -383,7 +389,7 @@ Public Class xFEC780010
                         IDFactura = CInt(dr.Item("ID"))  ' Agrupamos por NumDoc 
                         ' All rows whose ID text matches form one folio; header fields below are
                         ' taken from rowsFIND(0) only.
-                        rowsFIND = dtDetail.Select(String.Format("Procesado = 0 and ID = '{0}'", IDFactura))  ' Renglones con el Num_Doc del cliente igual 
+                        rowsFIND = dtDetail.Select(String.Format("Procesado = 0 and ID = '{0}'", dr.Item("ID").ToString))  ' Renglones con el Num_Doc del cliente igual 
                         operacionBal = New CLS_OperacionBAL
 
                         ' Shows progress per folio; DoEvents repaints the status bar during the
@@ -417,7 +423,7 @@ Public Class xFEC780010
                             Dim cSucursal As New BusinessLayer.CLS_SucursalBAL
                             Operacion.Sucursal = cSucursal.GetSucursal(rowsFIND(0).Item(2))
                             ' A missing branch stops the whole save through the exception; the
-                            ' grid stays loaded so the user can retry.
+                            ' rows of the files not yet saved stay loaded so the user can retry.
                             If Operacion.Sucursal Is Nothing Then
                                 MessageBox.Show("Sucursal ( " & rowsFIND(0).Item(2) & " ) no existe en F@cturak, se interrumpió el Proceso.", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 Throw New Exception()
@@ -498,6 +504,12 @@ Public Class xFEC780010
         End Try
 
     End Function
+
+    Private Sub RemoveFileRows(ByVal FileExcel As String)
+        For Each drOld As DataRow In dtFILES.Select(String.Format("{0}='{1}'", "FileExcel", FileExcel.Replace("'", "''")))
+            dtFILES.Rows.Remove(drOld)
+        Next
+    End Sub
 
     Private Function verifyCell(ByVal field As String) As Object
         If field Is String.Empty Then
