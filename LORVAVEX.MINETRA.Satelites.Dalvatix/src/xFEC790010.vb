@@ -68,9 +68,9 @@ Public Class xFEC790010
         xlsxOptions.ExportMode = XlsxExportMode.SingleFile
 
 
-        ' The extension is compared case-sensitively; any other extension, including an upper-case
-        ' one, matches no case and nothing is written.
-        Select Case extension
+        ' The extension is compared without regard to case; any other extension matches no case
+        ' and nothing is written.
+        Select Case extension.ToLowerInvariant()
             Case ".xls"
                 GridC.ExportToXls(FileName)
             Case ".xlsx"
@@ -100,6 +100,7 @@ Public Class xFEC790010
             Dim buttons As MessageBoxButtons = MessageBoxButtons.OK
             Dim icon As MessageBoxIcon = MessageBoxIcon.Error
             MessageBox.Show(msg, caption, buttons, icon)
+            Exit Sub
         End If
         MessageBox.Show("Exportación Terminada", "Exportación", MessageBoxButtons.OK)
 
