@@ -489,9 +489,8 @@ Partial Public Class xEBC560012_old
 
                                 .Help1Answer = String.Format("{0}: {1}", TablaInfo.Header1, Value)
                             Else
-                                ' This text takes the second column of the focused row, which need
-                                ' not be the checked row.
-                                .Help1Answer = String.Format("Documento: {0}", Me.SubSetGridView.GetFocusedDataRow()(1).ToString())
+                                ' This text takes the second column of the checked row.
+                                .Help1Answer = String.Format("Documento: {0}", CType(TempGridCheckMarksSelection.GetSelectedRow(0), DataRowView)(1).ToString())
                             End If
                             .ShowDialog()
                         End With
@@ -597,10 +596,9 @@ Partial Public Class xEBC560012_old
                             .DesiredFilter = String.Format("idhelp1 = {0}", IdHelp1)
                             .GridTitle = "Historial de Seguimientos "
 
-                            ' The title suffix comes from the second column of the focused row,
-                            ' not the checked one.
-                            If Not String.IsNullOrEmpty(Me.SubSetGridView.GetFocusedDataRow()(1).ToString()) Then
-                                .GridTitle += String.Format("a {0}", Me.SubSetGridView.GetFocusedDataRow()(1).ToString())
+                            ' The title suffix comes from the second column of the checked row.
+                            If Not String.IsNullOrEmpty(CType(TempGridCheckMarksSelection.GetSelectedRow(0), DataRowView)(1).ToString()) Then
+                                .GridTitle += String.Format("a {0}", CType(TempGridCheckMarksSelection.GetSelectedRow(0), DataRowView)(1).ToString())
                             End If
 
                             .ShowDialog()
