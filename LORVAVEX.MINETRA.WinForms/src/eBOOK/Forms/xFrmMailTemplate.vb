@@ -433,10 +433,6 @@ Public Class xFrmMailTemplate : Inherits eBookGeneralRibbonForm
                 If ActualDataisValid() Then
                     Application.DoEvents()
 
-                    ' On a modal form, setting DialogResult already makes the form close with OK
-                    ' once this handler returns.
-                    Me.DialogResult = System.Windows.Forms.DialogResult.OK
-
                     Dim Index As Integer = 0
                     Dim objMsg As New CoreFoundation.ABCP.BusinessLayer.CLS_Message
                     Dim objMsgInfo As CoreFoundation.ABCP.EntityObjects.CLS_MessageInfo
@@ -522,6 +518,9 @@ Public Class xFrmMailTemplate : Inherits eBookGeneralRibbonForm
 
                     End If
 
+                    ' On a modal form, setting DialogResult already makes the form close with OK
+                    ' once this handler returns.
+                    Me.DialogResult = System.Windows.Forms.DialogResult.OK
                     Me.Close()
                 End If
 
