@@ -76,33 +76,31 @@ Partial Public Class xSCC130011
                 XmlNode = XmlDocument.CreateElement(CurrentUser)
                 XmlNode.InnerXml = CreateDefaultUserConfig()
                 XmlDocument.DocumentElement.AppendChild(XmlNode)
-                XmlDocument.Save(ConfigFile)
             Else
                 XmlDocument.Load(ConfigFile)
                 XmlNode = XmlDocument.SelectSingleNode(String.Format("/ScheduleUserConfig/{0}", CurrentUser))
-                ' The first save for a login writes only the defaults. UserConfigInfo is applied
-                ' on a later call, once the node exists.
+                ' The first save for a login creates the node from the defaults; UserConfigInfo is
+                ' then written to it below, as to an existing node.
                 If XmlNode Is Nothing Then
                     XmlNode = XmlDocument.CreateElement(CurrentUser)
                     XmlNode.InnerXml = CreateDefaultUserConfig()
                     XmlDocument.DocumentElement.AppendChild(XmlNode)
-                    XmlDocument.Save(ConfigFile)
-                Else
-                    ' Children are read by position, so their order must stay as
-                    ' CreateDefaultUserConfig writes it: start, end, scale, view type, group type.
-                    ' Reordering them breaks both save and load.
-                    XmlNode.ChildNodes(0).InnerText = UserConfigInfo.InitialHour
-                    XmlNode.ChildNodes(1).InnerText = UserConfigInfo.FinalHour
-                    ' The interval is stored as TimeSpan text, so 30 minutes becomes "00:30:00".
-                    ' LoadConfiguration parses it back to TotalMinutes.
-                    XmlNode.ChildNodes(2).InnerText = TimeSpan.FromMinutes(UserConfigInfo.Interval).ToString
-                    XmlNode.ChildNodes(3).InnerText = UserConfigInfo.ActiveViewType
-                    XmlNode.ChildNodes(4).InnerText = UserConfigInfo.GroupType
-
-                    XmlDocument.Save(ConfigFile)
                 End If
 
             End If
+
+            ' Children are read by position, so their order must stay as
+            ' CreateDefaultUserConfig writes it: start, end, scale, view type, group type.
+            ' Reordering them breaks both save and load.
+            XmlNode.ChildNodes(0).InnerText = UserConfigInfo.InitialHour
+            XmlNode.ChildNodes(1).InnerText = UserConfigInfo.FinalHour
+            ' The interval is stored as TimeSpan text, so 30 minutes becomes "00:30:00".
+            ' LoadConfiguration parses it back to TotalMinutes.
+            XmlNode.ChildNodes(2).InnerText = TimeSpan.FromMinutes(UserConfigInfo.Interval).ToString
+            XmlNode.ChildNodes(3).InnerText = UserConfigInfo.ActiveViewType
+            XmlNode.ChildNodes(4).InnerText = UserConfigInfo.GroupType
+
+            XmlDocument.Save(ConfigFile)
 
         Catch ex As Exception
             Throw New Exception(String.Format("LoadConfiguration: {0}", ex.Message))
