@@ -163,7 +163,7 @@ Namespace DataLayer
                     Dim BitacoraInfo As New EntityLayer.CLS_BitacoraInfo
                     Dim BitacoraDAL As New CLS_BitacoraDAL
 
-                    Dim SQL As String = "select * from erecibos  where comprobanteid is null or comprobanteid = 0 and comprobantebookid is null or comprobantebookid = 0 and procesado is null or procesado = 0"
+                    Dim SQL As String = "select * from erecibos  where (comprobanteid is null or comprobanteid = 0) and (comprobantebookid is null or comprobantebookid = 0) and (procesado is null or procesado = 0)"
                     ' The matching rows are read before the delete because the log loop needs
                     ' their IdBitacora values and counts, which no longer exist once the rows are
                     ' gone.
@@ -171,7 +171,7 @@ Namespace DataLayer
                     If dt IsNot Nothing AndAlso dt.Rows.Count > 0 Then
                         ' This filter must stay textually identical to the select above, or the
                         ' log adjustments below will count rows that were not the ones deleted.
-                        SQL = "delete from erecibos  where comprobanteid is null or comprobanteid = 0 and comprobantebookid is null or comprobantebookid = 0 and procesado is null or procesado = 0"
+                        SQL = "delete from erecibos  where (comprobanteid is null or comprobanteid = 0) and (comprobantebookid is null or comprobantebookid = 0) and (procesado is null or procesado = 0)"
                         Transaction.ExecuteNonQuery(SQL)
                         Transaction.CommitTransaction()
                         Transaction.Dispose()
