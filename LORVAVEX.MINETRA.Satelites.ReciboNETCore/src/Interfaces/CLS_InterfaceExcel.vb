@@ -90,6 +90,8 @@ Namespace Interfaces
                                             End If
                                             If GetType(Date).Equals(HeaderRow.Table.Columns(Col.ColumnName).DataType) Then
                                                 HeaderRow.Item(Col.ColumnName) = CLS_DateTime.ParseExact(Value)
+                                            ElseIf Col.ColumnName.ToUpper() = "ERRORMESSAGE" AndAlso Not CBool(IsDBNull(HeaderRow.Item("ErrorMessage"))) Then
+                                                HeaderRow.Item(Col.ColumnName) = String.Format("{0} {1}", HeaderRow.Item("ErrorMessage"), CStr(Value).Trim())
                                             Else
                                                 HeaderRow.Item(Col.ColumnName) = CStr(Value).Trim()
                                             End If
