@@ -136,6 +136,8 @@ Namespace Interfaces
                                                 ' A date that does not parse falls into the outer
                                                 ' catch, which reports this column and row.
                                                 newRow(Column.ColumnName) = CLS_DateTime.ParseExact(strValue)
+                                            ElseIf Column.ColumnName = "ErrorMessage" AndAlso Not IsDBNull(newRow("ErrorMessage")) Then
+                                                newRow("ErrorMessage") = String.Format("{0} {1}", newRow("ErrorMessage"), strValue.Trim)
                                             Else
                                                 newRow(Column.ColumnName) = strValue.Trim
                                             End If
@@ -273,8 +275,8 @@ Namespace Interfaces
                 Case "TIPOPERCEPCION_DEDUCCION"
                     ' Rows with TIPOMOVIMIENTO "I" or "H" skip the catalog check and padding. The
                     ' comparison is exact, so lower-case "i" is still checked.
-                    If Not Row("TIPOMOVIMIENTO") = "I" Then
-                        If Not Row("TIPOMOVIMIENTO") = "H" Then
+                    If Not Row("TIPOMOVIMIENTO").ToString() = "I" Then
+                        If Not Row("TIPOMOVIMIENTO").ToString() = "H" Then
                             Row("TipoPercepcion_Deduccion") = validateFields(Row("TipoPercepcion_Deduccion"))
                             If CLS_Catalogos.CLS_TipoPercepcion_Deduccion.VerifyCode(Row("TipoPercepcion_Deduccion")) = False Then
                                 Dim Message As String = "Verificar el campo TipoPercepcion_Deduccion del RFC " & Row("RFC") & " el valor " & Row("TipoPercepcion_Deduccion") & " no existe en el catalogo de TipoPercepcion_Deduccion. "
