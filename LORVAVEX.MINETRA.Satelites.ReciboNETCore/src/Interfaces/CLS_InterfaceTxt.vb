@@ -51,7 +51,7 @@ Namespace Interfaces
             Dim groupCount As Integer = 0
             Dim LineCounter As Integer
             Dim Record As String = String.Empty
-            Dim fileReader As StreamReader
+            Dim fileReader As StreamReader = Nothing
             LineCounter = 0
 
             Try
@@ -115,7 +115,7 @@ Namespace Interfaces
                                     ' Only emptiness stops the import here. The 13-character check
                                     ' on spl(9) is done further down, for the RFC column.
                                     If String.IsNullOrWhiteSpace(RFC) Then
-                                        ErroMessage = "El bloque FE no contiene RFC."
+                                        ErroMessage &= "El bloque FE no contiene RFC." & vbCrLf
                                         ' This abandons the rest of the file. Rows from earlier
                                         ' blocks stay in BookDataSet, but the log step at the end
                                         ' is skipped.
@@ -682,6 +682,10 @@ Namespace Interfaces
                 Dim mensage = String.Format("EL error fue en la linea " & LineCounter & " RFC " & RFC & " el registro {0}{1} ", Record, vbCrLf)
                 Throw New Exception(mensage & ex.Message & vbNewLine & ex.StackTrace)
 
+            Finally
+                If fileReader IsNot Nothing Then
+                    fileReader.Dispose()
+                End If
             End Try
 
 
