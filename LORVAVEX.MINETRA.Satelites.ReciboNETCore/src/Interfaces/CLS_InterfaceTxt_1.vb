@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Linq
 Imports LORVAVEX.MINETRA.CoreFoundation
 Imports LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer
 Imports LORVAVEX.MINETRA.Satelites.ReciboNETCore.UserInterface
@@ -32,11 +33,12 @@ Namespace Interfaces
             Dim GroupCounter As Integer = 0
             Dim RecordName As String = String.Empty
             Dim lineCounter As Integer = 0
+            Dim streamReader As StreamReader = Nothing
 
             Try
                 ' Encoding.Default is the machine's ANSI code page, so accented text is read as
                 ' ANSI rather than UTF-8.
-                Dim streamReader As New StreamReader(txtPath, System.Text.Encoding.Default)
+                streamReader = New StreamReader(txtPath, System.Text.Encoding.Default)
                 ' Whatever dataset the caller passed in is replaced. Results come back only
                 ' through this ByRef argument.
                 BookDataSet = New eBook.BusinessLayer.CLS_BookDataset("eRecibos", "1>2")
@@ -70,6 +72,9 @@ Namespace Interfaces
                     ' each Case below are one higher than the field counts quoted in the
                     ' Validatelength messages.
                     Split = line.Split("|")
+                    If (Split(0) = "DP" OrElse Split(0) = "DD") AndAlso Split.Length >= 6 AndAlso Split.Length < 26 Then
+                        Split = Split.Concat(Enumerable.Repeat(String.Empty, 26 - Split.Length)).ToArray()
+                    End If
 
                     Dim Operacion As String = Split(0)
                     ' Tags are matched case-sensitively. Blank lines and unknown tags fall through
@@ -321,11 +326,11 @@ Namespace Interfaces
                                     ' The payroll key is the issuer RFC, the raw employee number
                                     ' and the start and end dates as yyyyMMdd. For a 13-character
                                     ' RFC and employee "125" that gives 13 + 3 + 8 + 8 = 32
-                                    ' characters. These dates go through CDate with the current
-                                    ' culture, not through CLS_DateTime.ParseExact as above. The
+                                    ' characters. These dates are parsed with
+                                    ' CLS_DateTime.ParseExact as above. The
                                     ' key is added only when the employee number and both dates
                                     ' are present; otherwise the row's ClaveNomina is left unset.
-                                    HashTable.Add("ClaveNomina", String.Format("{0}{1}{2}{3}", Me.RFC, Split(2), CDate(Split(7)).ToString("yyyyMMdd"), CDate(Split(8)).ToString("yyyyMMdd")))
+                                    HashTable.Add("ClaveNomina", String.Format("{0}{1}{2}{3}", Me.RFC, Split(2), CDate(CLS_DateTime.ParseExact(Split(7))).ToString("yyyyMMdd"), CDate(CLS_DateTime.ParseExact(Split(8))).ToString("yyyyMMdd")))
                                 End If
 
                             End If
@@ -750,6 +755,8 @@ Namespace Interfaces
                                                               " el registro {3}{4} ", lineCounter, GroupCounter, Me.RFC, RecordName, vbCrLf)
 
                 Throw New Exception(excptionMessage & ex.Message & vbCrLf & ex.StackTrace)
+            Finally
+                If streamReader IsNot Nothing Then streamReader.Dispose()
             End Try
 
             Return Nothing
