@@ -171,22 +171,22 @@ Public Class CLS_InterfaceXml
             Row("ConceptoPago") = ""
             ' Employee data always comes from the first Nomina row, and is repeated on every
             ' movement row of this receipt.
-            Row("RegistroPatronal") = GetStringValue(ComprobanteDataset.Tables("Nomina").Rows(0).Item("RegistroPatronal"))
+            Row("RegistroPatronal") = If(ComprobanteDataset.Tables("Nomina").Columns.Contains("RegistroPatronal"), GetStringValue(ComprobanteDataset.Tables("Nomina").Rows(0).Item("RegistroPatronal")), String.Empty)
             Row("NumEmpleado") = GetStringValue(ComprobanteDataset.Tables("Nomina").Rows(0).Item("NumEmpleado"))
             Row("CURP") = GetStringValue(ComprobanteDataset.Tables("Nomina").Rows(0).Item("CURP"))
             Row("TipoRegimen") = GetStringValue(ComprobanteDataset.Tables("Nomina").Rows(0).Item("TipoRegimen"))
-            Row("NumSeguridadSocial") = GetStringValue(ComprobanteDataset.Tables("Nomina").Rows(0).Item("NumSeguridadSocial"))
+            Row("NumSeguridadSocial") = If(ComprobanteDataset.Tables("Nomina").Columns.Contains("NumSeguridadSocial"), GetStringValue(ComprobanteDataset.Tables("Nomina").Rows(0).Item("NumSeguridadSocial")), String.Empty)
             Row("FechaPago") = GetStringValue(ComprobanteDataset.Tables("Nomina").Rows(0).Item("FechaPago"))
             Row("FechaInicialPago") = GetStringValue(ComprobanteDataset.Tables("Nomina").Rows(0).Item("FechaInicialPago"))
             Row("FechaFinalPago") = GetStringValue(ComprobanteDataset.Tables("Nomina").Rows(0).Item("FechaFinalPago"))
             Row("NumDiasPagados") = GetDecimalValue(ComprobanteDataset.Tables("Nomina").Rows(0).Item("NumDiasPagados"))
-            Row("Departamento") = GetStringValue(ComprobanteDataset.Tables("Nomina").Rows(0).Item("Departamento"))
+            Row("Departamento") = If(ComprobanteDataset.Tables("Nomina").Columns.Contains("Departamento"), GetStringValue(ComprobanteDataset.Tables("Nomina").Rows(0).Item("Departamento")), String.Empty)
             Row("CLABE") = ""
             Row("Banco") = ""
-            Row("FechaInicioRelLaboral") = GetStringValue(ComprobanteDataset.Tables("Nomina").Rows(0).Item("FechaInicioRelLaboral"))
+            If ComprobanteDataset.Tables("Nomina").Columns.Contains("FechaInicioRelLaboral") Then Row("FechaInicioRelLaboral") = GetStringValue(ComprobanteDataset.Tables("Nomina").Rows(0).Item("FechaInicioRelLaboral"))
             Row("Antiguedad") = 0
 
-            Row("Puesto") = GetStringValue(ComprobanteDataset.Tables("Nomina").Rows(0).Item("Puesto"))
+            Row("Puesto") = If(ComprobanteDataset.Tables("Nomina").Columns.Contains("Puesto"), GetStringValue(ComprobanteDataset.Tables("Nomina").Rows(0).Item("Puesto")), String.Empty)
             ' ReadXml creates a column only for attributes present in the file. These optional
             ' attributes are read only when their column exists; reading a missing column would
             ' throw.
@@ -316,7 +316,7 @@ Public Class CLS_InterfaceXml
                                     If IsDBNull(row.Item(DataColumn)) OrElse String.IsNullOrWhiteSpace(CStr(row.Item(DataColumn)).ToString) Then
                                         ' A blank required value does not drop the row; the
                                         ' message is appended and the row is still added.
-                                        newRow("ErrorMessage") = String.Format("{0} (El valor de la columna {1} del RFC " & row("RFC") & " esta vacio , verificar informacion.)", newRow("ErrorMessage"), DataColumn)
+                                        row("ErrorMessage") = String.Format("{0} (El valor de la columna {1} del RFC " & row("RFC") & " esta vacio , verificar informacion.)", row("ErrorMessage"), DataColumn)
                                         valid = False
                                     End If
                                 End If
@@ -358,6 +358,7 @@ Public Class CLS_InterfaceXml
                             Next
                             ' Set after the column loop so file columns of the same name cannot
                             ' override them.
+                            newRow.Item("ErrorMessage") = row.Item("ErrorMessage")
                             newRow.Item("Version") = "2"
                             newRow.Item("IdBitacora") = BitacoraId
                             bookDataSet.HeaderTable.Rows.Add(newRow)
