@@ -87,15 +87,20 @@ Public Class ComprasTests
 
     ''' <summary>
     ''' The launcher's calls install the module's books, seed rows, subsets, menu tree,
-    ''' alert and ribbon; a second verification adds no second menu or ribbon.
+    ''' alert and ribbon; a second verification adds no second menu, ribbon or warehouse
+    ''' requisition entry under the inventory's "Salidas".
     ''' </summary>
     <Fact>
     Public Sub ModuleInstallsItsBooksMenuAndRibbonAsTheLauncherCallsIt()
+        Dim salidas As List(Of CLS_MenuInfo) = New CLS_MENU().FindBy(New CLS_MenuInfo With {.ProgramCode = "INVENT", .ParentId = 0, .OptionName = "Salidas"})
+        Dim salidasId As Integer = If(salidas.Count > 0, salidas(0).Id, New CLS_MENU().CreateMenuItem(0, "Salidas", "", "INVENT"))
         Dim modulo As New CLS_ChkCompras
         Assert.Equal("ComprasNet", modulo.GetAssemblyName())
         Dim books As List(Of CLS_BookStructure) = modulo.GetDefaultBookStruct()
         Assert.Equal(17, books.Count)
         Assert.Equal(0, modulo.ExecuteAssemblyBookStructure())
+        Assert.Equal(0, modulo.ExecuteAssemblyBookStructure())
+        Assert.Single(New CLS_MENU().FindBy(New CLS_MenuInfo With {.ProgramCode = "ComprasNET", .ParentId = salidasId, .OptionName = "Req. De Almacen"}))
         Assert.All(books, Sub(b) Assert.True(New CLS_Book().GetId(b.Book.Name) > 0, b.Book.Name))
 
         Dim roots As List(Of CLS_MenuInfo) = New CLS_MENU().FindBy(New CLS_MenuInfo With {.ProgramCode = "ComprasNET", .ParentId = 0})
