@@ -25,7 +25,8 @@ Public Class InvoiceScreensTests
 
     ''' <summary>
     ''' The SAT's monthly file: the month's vouchers queried (the file needs the query first), then written
-    ''' to the file the user names: those issued in the month (state 1) and those cancelled in it (state 0).
+    ''' to the file the user names: those issued in the month (state 1) and those cancelled in it (state 0);
+    ''' another month needs its own query.
     ''' </summary>
     <Fact>
     Public Sub SatFileListsTheMonthsVouchersAndWritesThem()
@@ -62,6 +63,12 @@ Public Class InvoiceScreensTests
             Dim lines As String() = IO.File.ReadAllLines(file).Where(Function(l) l.Contains("|" & Tag & "|")).ToArray()
             Assert.Equal(String.Format("|XAXX010101000|{0}|1|4321|05/02/2013 09:00:00|116.00|16.00|1|I||||", Tag), lines(0))
             Assert.Equal({"1 1", "2 1", "5 1", "2 0", "4 0"}, lines.Select(Function(l) l.Split("|"c)(3) & " " & l.Split("|"c)(8)))
+
+            ' Another month chosen but not queried: no file of February's vouchers under its name.
+            Member(Of DevExpress.XtraBars.BarEditItem)(screen, "becmbMes").EditValue = "marzo"
+            Dim march As String = IO.Path.Combine(Folder, "marzo.txt")
+            Assert.Equal({": Seleccione un mes a consultar."}, Click(screen, "bbtnGenerarArchivo", march))
+            Assert.False(IO.File.Exists(march))
         Finally
             If company > 0 Then DataAccess.SqlHelper.ExecuteNonQuery("DELETE FROM eFact_CompanyInfo WHERE NUM_DOC = " & company, [GLOBAL].CONFIG.SystemConnectionString)
         End Try
