@@ -72,6 +72,8 @@ Public Class xFEC640013
 
                 'eliminar el origen de datos
                 Me.GridControl1.DataSource = Nothing
+                Me.dtFILES.Clear()
+                InitData()
                 Me.SaveBarButtonItem.Enabled = False
             End If
         Catch ex As Exception
