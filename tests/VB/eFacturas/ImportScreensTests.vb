@@ -120,7 +120,8 @@ Public Class ImportScreensTests
 
     ''' <summary>
     ''' Import of one pre-invoice from Excel (xFEC640010): the first row of the sheet picked in the file box
-    ''' becomes a pre-invoice of the default operation book, with its seven line slots.
+    ''' becomes a pre-invoice of the default operation book, with its seven line slots; the file dialog
+    ''' cancelled afterwards reads and saves nothing.
     ''' </summary>
     <Fact>
     Public Sub ExcelRowBecomesAPreInvoice()
@@ -133,10 +134,11 @@ Public Class ImportScreensTests
         Dim file As String = Workbook("prefactura.xls", "Prefactura", row)
         Dim shown As Integer = 0
 
-        Answering(AddressOf Member(Of BarItem)(Main, "ImportacionPrefacturasExcelBButtonItm").PerformClick, {file},
+        Answering(AddressOf Member(Of BarItem)(Main, "ImportacionPrefacturasExcelBButtonItm").PerformClick, {file, Nothing},
                   look:=Sub(screen)
                             PickFile(screen)
                             shown = CType(Member(Of GridControl)(screen, "FileToIImporGridControl").DataSource, DataTable).Rows.Count
+                            PickFile(screen)
                         End Sub)
 
         Assert.Equal(1, shown)

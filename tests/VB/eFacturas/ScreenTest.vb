@@ -13,8 +13,9 @@ Imports LORVAVEX.PROCNASA
 ''' <summary>
 ''' What a user does on 007's screens, for their tests: the main form shown behind the licence check
 ''' (its Load skipped), the screens' items clicked and their editors set, and the dialogs they
-''' open answered: a file dialog gets the next file of the test, a folder dialog the test's folder,
-''' a question Yes, a message OK; any other window is handed to the test and closed.
+''' open answered: a file dialog gets the next file of the test (Nothing cancels it), a folder
+''' dialog the test's folder, a question Yes, a message OK; any other window is handed to the test
+''' and closed.
 ''' </summary>
 Public MustInherit Class ScreenTest
     Implements IDisposable
@@ -150,6 +151,10 @@ Public MustInherit Class ScreenTest
             CType(GetType(FolderBrowserDialog).GetField("okButton", flags).GetValue(browser), Button).PerformClick()
         ElseIf dialog.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm" Then
             Dim file As String = pending.Dequeue()
+            If file Is Nothing Then
+                all.OfType(Of Button)().First(Function(b) b.Visible AndAlso b.Text.Contains("Cancel")).PerformClick()
+                Return
+            End If
             all.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
             all.OfType(Of Button)().First(Function(b) b.Visible AndAlso b.DialogResult <> DialogResult.Cancel AndAlso Not b.Text.Contains("Cancel") AndAlso Not b.Text.Contains("Help")).PerformClick()
         Else
