@@ -216,7 +216,9 @@ Public Class ImportScreensTests
 
     ''' <summary>
     ''' Import of invoices from the interface sheet (xFEC640013): the rows checked against the customers'
-    ''' catalogue and shown, then saved as one unpaid pre-invoice per folio in the series' book.
+    ''' catalogue and shown, then saved as one unpaid pre-invoice per folio in the series' book; the rows
+    ''' of a sheet refused before are not saved, and a sheet imported after saving is saved too (its
+    ''' folio as text, a blank description).
     ''' </summary>
     <Fact>
     Public Sub InterfaceSheetIsCheckedAndSavedAsOnePreInvoicePerFolio()
@@ -229,6 +231,7 @@ Public Class ImportScreensTests
                                       InterfaceLine(2, sucursal, number, rfc, 3, "Tres"), {Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, "Totales"})
         Click(Main, "ImportBarButtonItem")
         Dim screen As xFEC640013 = Opened(Of xFEC640013)()
+        Click(screen, "ImportBarButtonItem", Workbook("rechazado.xls", "Facturas", InterfaceLine(9, sucursal, number + 1000, rfc, 1, "Nueve")))
 
         Click(screen, "ImportBarButtonItem", file)
         Assert.Equal({"Interfase " & Tag, "Interfase " & Tag, "Interfase " & Tag}, Column(Member(Of GridView)(screen, "GridView1"), "Name"))
@@ -244,6 +247,10 @@ Public Class ImportScreensTests
         Dim header As String = New CLS_Book().GetBook(serie.BookId).HeaderTableName
         Assert.False(CBool(DataAccess.SqlHelper.ExecuteScalar(String.Format("SELECT IsPaid FROM {0} WHERE NUM_DOC = {1}", header, saved(0).Id), [GLOBAL].CONFIG.SystemConnectionString)))
         Assert.False(Member(Of BarItem)(screen, "SaveBarButtonItem").Enabled)
+
+        Click(screen, "ImportBarButtonItem", Workbook("otra.xls", "Facturas", InterfaceLine("03", sucursal, number, rfc, 4, Nothing)))
+        Assert.Equal({"Presione el botón para continuar: Información grabada correctamente como Pre-Facturas."}, Click(screen, "SaveBarButtonItem"))
+        Assert.Equal({"SIN DESCRIPCION"}, PreInvoices(serie.BookId, rfc)(2).Detalle.Select(Function(d) d.Descripcion))
     End Sub
 
     ''' <summary>
