@@ -88,6 +88,34 @@ Public Class PreInvoiceSheetsTests
     End Sub
 
     ''' <summary>
+    ''' Contoso Media: the sheets of two imports are both saved; two imports, the first with a blank
+    ''' subtotal, are not reported saved.
+    ''' </summary>
+    <Fact>
+    Public Sub ContosoSheetsOfTwoImportsAreSavedAndAFailedSaveIsNotReportedSaved()
+        Dim serie As CLS_SerieInfo = SeriesOne()
+        Dim rfc As String = "COD" & Tag & "F6"
+        Dim rows As New List(Of Dictionary(Of Integer, Object))
+        For folio As Integer = 1 To 4
+            rows.Add(New Dictionary(Of Integer, Object) From {{5, "Anuncio"}, {13, folio}, {14, 116}, {16, 16}, {17, 100}, {24, "Contoso " & Tag}, {26, rfc}, {28, 100}})
+        Next
+        rows(2).Remove(28)
+        Dim twice As Action(Of Windows.Forms.Form) = Sub(screen)
+                                                          Member(Of BarItem)(screen, "bbtnImportar").PerformClick()
+                                                          Member(Of BarItem)(screen, "bbtnImportar").PerformClick()
+                                                          Member(Of BarItem)(screen, "bbtnGuardar").PerformClick()
+                                                      End Sub
+
+        Dim said As List(Of String) = Answering(AddressOf Member(Of BarItem)(Main, "eFacturasWatcherBarButtonItem").PerformClick, {Sheet("uno.xls", 29, rows(0)), Sheet("dos.xls", 29, rows(1))}, look:=twice)
+        Assert.Contains("Presione el botón para continuar: Informacion se guardo de forma correcta.", said)
+        Assert.Equal({"1", "2"}, PreInvoices(serie.BookId, rfc).Select(Function(o) o.NumeroControl))
+
+        said = Answering(AddressOf Member(Of BarItem)(Main, "eFacturasWatcherBarButtonItem").PerformClick, {Sheet("blanco.xls", 29, rows(2)), Sheet("cuatro.xls", 29, rows(3))}, look:=twice)
+        Assert.True(said.Any(Function(m) m.StartsWith(": SaveDataToPrefacturaMinetra : ")), String.Join(" | ", said))
+        Assert.DoesNotContain("Presione el botón para continuar: Informacion se guardo de forma correcta.", said)
+    End Sub
+
+    ''' <summary>
     ''' Cliente Ejemplo: each row shown, then saved as a pre-invoice of series 1 with those of its five
     ''' line slots whose unit value is set.
     ''' </summary>
