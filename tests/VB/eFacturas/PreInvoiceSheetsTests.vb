@@ -244,4 +244,33 @@ Public Class PreInvoiceSheetsTests
         Assert.Equal({50D, 100D, 16D}, {detail.ExtraNumerico1, detail.ExtraNumerico2, detail.ExtraNumerico3})
     End Sub
 
+    ''' <summary>
+    ''' [EXL_2018]: the sheets of two imports are both saved, not the sheet refused before them; a sheet
+    ''' imported after saving (its folio as text, a blank description) is saved too.
+    ''' </summary>
+    <Fact>
+    Public Sub Interface2018SheetsOfTwoImportsAreSavedButNotARefusedOne()
+        Dim serie As CLS_SerieInfo = DalvatixTests.NewSerie(Tag, New CLS_Book().GetId("eFact_Operaciones"))
+        Dim rfc As String = "EXM" & Tag & "F6"
+        Dim number As Integer = Customer(rfc)
+        Dim sucursal As Integer = Branch()
+        Dim made As Boolean
+        Call New CLS_Book().VerifyBookStruct(New DefaultBooks.CLS_ProductBAL().GetBookStructure("eFacturas"), made)
+        Dim later As Dictionary(Of Integer, Object) = Line(3, sucursal, number, rfc, 3, "C", New Dictionary(Of Integer, Object) From {{0, "03"}})
+        later.Remove(18)
+        Dim files As String() = {Sheet("mal.xls", 22, Line(8, sucursal, number, rfc, 1, "X"), Line(9, sucursal, number + 1000, rfc, 1, "Y")),
+            Sheet("uno.xls", 22, Line(1, sucursal, number, rfc, 1, "A")), Sheet("dos.xls", 22, Line(2, sucursal, number, rfc, 2, "B")), Sheet("tres.xls", 22, later)}
+
+        Answering(AddressOf Member(Of BarItem)(Main, "ImportacionFacturasExcelInterfase2018BButtonItm").PerformClick, files,
+            look:=Sub(screen)
+                      For Each item As String In {"ImportBarButtonItem", "ImportBarButtonItem", "ImportBarButtonItem", "SaveBarButtonItem", "ImportBarButtonItem", "SaveBarButtonItem"}
+                          Member(Of BarItem)(screen, item).PerformClick()
+                      Next
+                  End Sub)
+
+        Dim ops As List(Of CLS_OperacionInfo) = PreInvoices(serie.BookId, rfc)
+        Assert.Equal({"A", "B", "C"}, ops.Select(Function(o) o.Detalle(0).Identificacion))
+        Assert.Equal("SIN DESCRIPCION", ops(2).Detalle(0).Descripcion)
+    End Sub
+
 End Class
