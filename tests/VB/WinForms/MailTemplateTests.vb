@@ -74,9 +74,9 @@ Public Class MailTemplateTests
     ''' <summary>
     ''' A report with its Crystal file, listing the customers' names.
     ''' </summary>
-    Private Shared Function NewReport() As Integer
+    Private Shared Function NewReport(Optional ByVal sql As String = "SELECT 'Cliente uno' AS Nombre") As Integer
         Dim name As String = "Clientes " & Guid.NewGuid().ToString("N").Substring(0, 6)
-        Dim id As Integer = New CLS_ReportBAL().Save(New CLS_ReportInfo With {.Name = name, .SQLStatement = "SELECT 'Cliente uno' AS Nombre"}, Nothing)
+        Dim id As Integer = New CLS_ReportBAL().Save(New CLS_ReportInfo With {.Name = name, .SQLStatement = sql}, Nothing)
         Call New CLS_FileAttach().Save(New CLS_FileAttachInfo With {.ProgramSec = "dbCONF_REPORTES", .IdSec = id, .FileName = name & ".rpt", .FileData = {1}, .AttachDate = Today, .ContentType = "RPT"})
         Return id
     End Function
@@ -253,6 +253,27 @@ Public Class MailTemplateTests
             Dim pdf As String = editor.FilesPath.Single()
             Assert.StartsWith("%PDF", File.ReadAllText(pdf))
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' Enviar whose report cannot be exported says why and leaves the editor open, so that the caller
+    ''' (CLS_Email) sends nothing without it.
+    ''' </summary>
+    <Fact>
+    Public Sub EditorSendThatFailsIsNotSent()
+        Dim report As Integer = NewReport("SELECT Nombre FROM TablaQueNoExiste")
+        Dim sent As CLS_EmailTemplateInfo = New CLS_EmailTemplateInfo
+        Dim messages As List(Of String) = WithDialogs(
+            Sub() sent = Common.Classes.CLS_Email.ShowAndEditEmailTemplateConfig(New CLS_EmailTemplateInfo With {.EmailSender = "ventas@lorvavex.example", .DisplayName = "Ventas", .Subject = "Roto " & Sec, .Body = "<p>Aviso</p>"}, 0, New List(Of String) From {"uno@cliente.example"}, 0),
+            Sub(dialog)
+                If TypeOf dialog Is xFrmMailTemplate Then
+                    Member(Of CTL_MailFilesAttached)(dialog, "CtL_MailFilesAttached1").AddReport(report)
+                    Member(Of BarItem)(dialog, "SendBarButtonItem").PerformClick()
+                End If
+                dialog.Close()
+            End Sub)
+        Assert.StartsWith("SendBarLargeButtonItem_ItemClick: ", messages.Single())
+        Assert.Null(sent)
     End Sub
 
     ''' <summary>
