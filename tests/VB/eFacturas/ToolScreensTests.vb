@@ -36,27 +36,31 @@ Public Class ToolScreensTests
     End Sub
 
     ''' <summary>
-    ''' Parameters in use, exported to Excel: the workbook holds the program's parameters.
+    ''' Parameters in use, exported to Excel: the workbook holds the program's parameters, whatever the
+    ''' case of the extension typed.
     ''' </summary>
     <Fact>
     Public Sub ParametersAreExportedToExcel()
-        Dim file As String = IO.Path.Combine(Folder, "parametros.xlsx")
-        Answering(AddressOf Member(Of BarItem)(Main, "ParametrosUsoBarButtonItem").PerformClick, {file},
-                  look:=Sub(screen) Member(Of BarItem)(screen, "ExportToExelBarButtonItem").PerformClick())
-        Dim sheet As DataTable = BusinessLayer.CLS_Excel.GetExcelData(file).Tables(0)
-        Assert.Contains(sheet.Rows.Cast(Of DataRow)(), Function(r) r.ItemArray.Any(Function(v) v.ToString() = "login"))
+        For Each file As String In {IO.Path.Combine(Folder, "parametros.xlsx"), IO.Path.Combine(Folder, "mayusculas.XLSX")}
+            Answering(AddressOf Member(Of BarItem)(Main, "ParametrosUsoBarButtonItem").PerformClick, {file},
+                      look:=Sub(screen) Member(Of BarItem)(screen, "ExportToExelBarButtonItem").PerformClick())
+            Dim sheet As DataTable = BusinessLayer.CLS_Excel.GetExcelData(file).Tables(0)
+            Assert.Contains(sheet.Rows.Cast(Of DataRow)(), Function(r) r.ItemArray.Any(Function(v) v.ToString() = "login"))
+        Next
     End Sub
 
     ''' <summary>
-    ''' A file name whose extension is no export format: nothing is written and the user is told so.
+    ''' A file name whose extension is no export format: nothing is written and the user is told so, and
+    ''' not that the export finished.
     ''' </summary>
     <Fact>
     Public Sub ExportToAnotherExtensionWritesNothing()
-        Dim file As String = IO.Path.Combine(Folder, "parametros.XLSX")
+        Dim file As String = IO.Path.Combine(Folder, "parametros.txt")
         Dim said As List(Of String) = Answering(AddressOf Member(Of BarItem)(Main, "ParametrosUsoBarButtonItem").PerformClick, {file},
                                                 look:=Sub(screen) Member(Of BarItem)(screen, "ExportToExelBarButtonItem").PerformClick())
         Assert.False(IO.File.Exists(file))
         Assert.Contains(said, Function(m) m.StartsWith("Error!: El archivo no se pudo guardar."))
+        Assert.DoesNotContain("Exportación: Exportación Terminada", said)
     End Sub
 
     ''' <summary>
