@@ -124,6 +124,8 @@ Public Class PrintFormatsTests
                           Next
                       ElseIf TypeOf dialog Is xFEC710111 Then
                           Descendants(Member(Of ButtonEdit)(dialog, "etxtFileName")).OfType(Of Button)().First().PerformClick()
+                          ' The screen is activated again, as when the file dialog closes: the file chosen stays.
+                          GetType(Form).GetMethod("OnActivated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dialog, {EventArgs.Empty})
                           Member(Of SimpleButton)(dialog, "btnPublicar").PerformClick()
                       End If
                     Catch ex As Exception
