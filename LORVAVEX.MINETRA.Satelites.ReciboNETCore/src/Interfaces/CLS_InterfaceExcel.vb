@@ -200,8 +200,8 @@ Namespace Interfaces
 
                 Case "TIPOPERCEPCION_DEDUCCION"
 
-                    If Not Row("TIPOMOVIMIENTO") = "I" Then
-                        If Not Row("TIPOMOVIMIENTO") = "H" Then
+                    If Not Row("TIPOMOVIMIENTO").ToString() = "I" Then
+                        If Not Row("TIPOMOVIMIENTO").ToString() = "H" Then
                             Row("TipoPercepcion_Deduccion") = validateFields(Row("TipoPercepcion_Deduccion"))
                             If Not CLS_TipoPercepcion_Deduccion.VerifyCode(CStr(Row("TipoPercepcion_Deduccion"))) Then
                                 Dim ErrorMessage = String.Concat("Verificar el campo TipoPercepcion_Deduccion del RFC ", Row("RFC"), " el valor ", Row("TipoPercepcion_Deduccion"), " no existe en el catalogo de TipoPercepcion_Deduccion. ")
