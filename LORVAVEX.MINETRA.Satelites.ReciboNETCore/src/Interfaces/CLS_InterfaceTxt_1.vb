@@ -99,9 +99,9 @@ Namespace Interfaces
 
                                 ' A blank RFC stops the whole import before anything is saved,
                                 ' including rows already built for earlier groups. The caller gets
-                                ' Nothing back, with only this message in ErroMessage.
+                                ' Nothing back, with this message added to ErroMessage.
                                 If String.IsNullOrWhiteSpace(Me.RFC) Then
-                                    Me.ErroMessage = "El bloque FE no contiene RFC."
+                                    Me.ErroMessage &= "El bloque FE no contiene RFC." & vbCrLf
                                     Return Nothing
                                 End If
 
