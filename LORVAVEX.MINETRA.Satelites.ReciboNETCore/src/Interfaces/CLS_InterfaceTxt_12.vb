@@ -63,6 +63,7 @@ Namespace Interfaces
             Dim Elemento As String = String.Empty
 
             LineCounter = 0
+            Dim reader As IO.StreamReader = Nothing
 
             Try
                 Dim Delimiter() As String = {Nothing}
@@ -71,7 +72,6 @@ Namespace Interfaces
 
                 Delimiter = Columns.Split("|")
 
-                Dim reader As IO.StreamReader
                 reader = New IO.StreamReader(txtPath, System.Text.Encoding.Default)
 
                 ' This replaces whatever dataset the caller passed. Because the parameter is
@@ -910,6 +910,8 @@ Namespace Interfaces
                 ' appended.
                 Dim msg As String = String.Format("El error fue en la linea " & LineCounter & " del grupo: " & Grupo & " en el RFC " & RFC & " el registro {0}{1} ", Elemento, vbCrLf)
                 Throw New Exception(msg & ex.Message & vbCrLf & ex.StackTrace)
+            Finally
+                If reader IsNot Nothing Then reader.Dispose()
             End Try
             ' The function always returns Nothing. The outcome is read from ErroMessage and from
             ' exceptions.
