@@ -126,11 +126,11 @@ Namespace Interfaces
 
                                 RFC = splitDash(9).Trim()
 
-                                ' A blank RFC stops the import at once with only this message.
+                                ' A blank RFC stops the import at once, adding this message.
                                 ' Rows already added stay in BookDataSet, but the log block at the
                                 ' end is skipped.
                                 If String.IsNullOrWhiteSpace(RFC) Then
-                                    ErroMessage = "El bloque FE no contiene RFC."
+                                    ErroMessage &= "El bloque FE no contiene RFC." & vbCrLf
                                     Return Nothing
                                 End If
 
