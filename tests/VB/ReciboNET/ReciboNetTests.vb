@@ -425,10 +425,14 @@ Public Class ReciboNetTests
     <Fact>
     Public Sub DepurateTablePurgesUnprocessedReceiptsAndRecountsTheirLog()
         Dim id As Integer = ImportaTxt()
+        ' A processed receipt stays, even one not yet linked to its voucher.
+        Dim bitacora As Integer = New CLS_BitacoraBAL().Save(New CLS_BitacoraInfo With {.NombreArchivo = "procesado", .FechaImportacion = Now})
+        Functions.InsertinBook("eRecibos", New List(Of CLS_FieldValues) From {New CLS_FieldValues("IdBitacora", bitacora), New CLS_FieldValues("Procesado", 1)}, Nothing)
 
         Assert.True(New CLS_ReciboDAL().DepurateTable())
 
         Assert.Empty(Recibos(id))
+        Assert.Single(Recibos(bitacora))
         Dim log As CLS_BitacoraInfo = New CLS_BitacoraBAL().GetentityObject(id)
         Assert.Equal(0, log.NumRegistros)
         Assert.True(log.Completo)
