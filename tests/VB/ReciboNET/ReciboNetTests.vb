@@ -299,6 +299,9 @@ Public Class ReciboNetTests
         IO.File.WriteAllLines(largo, IO.File.ReadAllLines(file).Select(Function(l) If(l.StartsWith("GR|"), l & "|", l)))
         Dim ex As Exception = Assert.ThrowsAny(Of Exception)(Sub() importer.ImportDocument(largo, data))
         Assert.Contains("GR en el grupo 1", ex.Message)
+        ' Read through or stopped, the file is closed again: it can be written.
+        IO.File.AppendAllText(file, "")
+        IO.File.AppendAllText(largo, "")
     End Sub
 
     <Fact>
