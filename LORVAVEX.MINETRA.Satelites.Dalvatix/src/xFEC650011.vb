@@ -43,10 +43,15 @@ Public Class xFEC650011
 
             Dim dtGrid As DataTable = GridControl1.DataSource
             If (Not dtGrid Is Nothing AndAlso dtGrid.Rows.Count > 0) Then
-                ' Saving uses only the file named in the first grid row. It reads that workbook
-                ' from disk again, so the grid values themselves are not what gets saved.
-                Dim FileExcel As String = dtGrid.Rows(0)("FileExcel").ToString()
-                SaveDataToPrefacturaMinetra(FileExcel)
+                ' Every file named in the grid rows is saved once. Each workbook is read from disk
+                ' again, so the grid values themselves are not what gets saved.
+                Dim FILES As New List(Of String)
+                For Each Row As DataRow In dtGrid.Rows
+                    If Not FILES.Contains(Row("FileExcel").ToString()) Then FILES.Add(Row("FileExcel").ToString())
+                Next
+                For Each FileExcel As String In FILES
+                    If SaveDataToPrefacturaMinetra(FileExcel) < 0 Then Exit Sub
+                Next
                 MessageBox.Show("Informacion se guardo de forma correcta.", "Presione el botón para continuar", MessageBoxButtons.OK)
             End If
 
@@ -55,7 +60,10 @@ Public Class xFEC650011
         End Try
     End Sub
     Private Sub bbtnSalir_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles bbtnSalir.ItemClick
-        Me.Dispose(True)
+        ' Close runs FormClosing, which saves the grid layout; the caller does not dispose
+        ' the screen after ShowDialog, so it is disposed here.
+        Me.Close()
+        Me.Dispose()
     End Sub
 
 #End Region
@@ -186,8 +194,9 @@ Public Class xFEC650011
             End If
 
         Catch ex As Exception
-            ' Errors are reported here and not rethrown to the caller.
+            ' Errors are reported here and not rethrown; -1 tells the caller to stop.
             MessageBox.Show(String.Format("SaveDataToPrefacturaMinetra : {0}", ex.Message))
+            Return -1
         End Try
 
     End Function
