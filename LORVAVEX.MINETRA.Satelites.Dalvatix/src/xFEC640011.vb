@@ -32,12 +32,16 @@ Public Class xFEC640011
 
             If Not dtGrid Is Nothing AndAlso dtGrid.Rows.Count > 0 Then
 
-                ' Only the file of the first grid row is used. The sheet is read again from disk,
+                ' Each file of the grid rows is saved once. The sheet is read again from disk,
                 ' so what gets saved comes from the file, not from the grid.
-                Dim FileExcel As String = dtGrid.Rows(0)("FileExcel").ToString
-                If SaveDataToPrefacturaMinetra(FileExcel) > 0 Then
-                    MessageBox.Show("Informacion se guardo de forma correcta.", "Presione el botón para continuar", MessageBoxButtons.OK)
-                End If
+                Dim Files As New List(Of String)
+                For Each row As DataRow In dtGrid.Rows
+                    If Not Files.Contains(row("FileExcel").ToString) Then Files.Add(row("FileExcel").ToString)
+                Next
+                For Each FileExcel As String In Files
+                    If SaveDataToPrefacturaMinetra(FileExcel) <= 0 Then Exit Sub
+                Next
+                MessageBox.Show("Informacion se guardo de forma correcta.", "Presione el botón para continuar", MessageBoxButtons.OK)
 
             End If
         Catch ex As Exception
@@ -46,7 +50,10 @@ Public Class xFEC640011
     End Sub
 
     Private Sub bbtnSalir_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles bbtnSalir.ItemClick
-        Me.Dispose(True)
+        ' Close runs FormClosing, which saves the grid layout; the caller does not dispose
+        ' the screen after ShowDialog, so it is disposed here.
+        Me.Close()
+        Me.Dispose()
     End Sub
 
     Private Sub InitData()
