@@ -46,14 +46,17 @@ Public Class xFEC750013
         Me.Cursor = Cursors.WaitCursor
 
         Try
-            ' The save re-reads only the Excel file named in the first grid row.
+            ' The save re-reads each distinct Excel file named in the grid rows, and takes a saved
+            ' file's rows out of the grid.
             Dim dtGrid As DataTable = GridControl1.DataSource
             If Not dtGrid Is Nothing AndAlso dtGrid.Rows.Count > 0 Then
-                Dim FileExcel As String = dtGrid.Rows(0)("FileExcel").ToString
-
-                SaveDataToPrefacturaMinetra(FileExcel)
+                For Each rowFile As DataRow In dtGrid.DefaultView.ToTable(True, "FileExcel").Rows
+                    SaveDataToPrefacturaMinetra(rowFile("FileExcel").ToString)
+                    RemoveFileRows(rowFile("FileExcel").ToString)
+                Next
                 MessageBox.Show("Información grabada correctamente como Pre-Facturas.", "Presione el botón para continuar", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 GridControl1.DataSource = Nothing
+                InitData()
                 Me.SaveBarButtonItem.Enabled = False
             End If
         Catch ex As Exception
@@ -108,31 +111,32 @@ Public Class xFEC750013
 
                         Dim cliInfo As CLS_ClienteInfo = cliDao.GetClienteByRfc(row(7).ToString.Trim())
                         If Not cliInfo Is Nothing Then
-                            ' The row is added before the Num_doc check, so a row failing that
-                            ' check stays in the grid while Save stays disabled.
+                            ' The row is added before the Num_doc check; a row failing that
+                            ' check takes its file's rows out of the grid and Save stays disabled.
                             rowFILE = dtFILES.NewRow
                             rowFILE("FileExcel") = FileExcel
-                            rowFILE("Rfc") = verifyCell(row(7))
+                            rowFILE("Rfc") = verifyCell(row(7).ToString)
                             rowFILE("Name") = cliInfo.NombreComercial
-                            rowFILE("Subtotal") = Val(verifyCell(row(10)))
-                            rowFILE("IVACalculado") = Val(verifyCell(row(13)))
-                            rowFILE("Total") = Val(verifyCell(row(14)))
+                            rowFILE("Subtotal") = Val(verifyCell(row(10).ToString))
+                            rowFILE("IVACalculado") = Val(verifyCell(row(13).ToString))
+                            rowFILE("Total") = Val(verifyCell(row(14).ToString))
                             rowFILE("Folio") = (verifyCell(row(0)))
-                            rowFILE("Descripcion") = (verifyCell(row(18)))
-                            rowFILE("Importe") = Val(verifyCell(row(20)))
+                            rowFILE("Descripcion") = (verifyCell(row(18).ToString))
+                            rowFILE("Importe") = Val(verifyCell(row(20).ToString))
                             dtFILES.Rows.Add(rowFILE)
                             Dim cliBAL As Object = New CLS_ClienteBAL()
                             cliInfo = cliBAL.GetClienteByRfcNum_Doc(row(7), row(6))
                             If cliInfo Is Nothing Then
                                 MessageBox.Show("Renglón: (" & rowNum & ") Mensaje: Num_doc del Cliente(" & row(6) & ") y RFC del Cliente(" & row(7) & ") no concuerdan con la información del Catálogo de Clientes, favor de verificar.", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 Me.SaveBarButtonItem.Enabled = False
-                                ' Stops at the first bad row. Rows added before it remain in
-                                ' dtFILES.
+                                RemoveFileRows(FileExcel)
+                                ' Stops at the first bad row.
                                 Exit Sub
                             End If
                         Else
                             MessageBox.Show("Renglón: (" & rowNum & ") Mensaje: RFC del Cliente(" & row(7) & ") no existe en el Catálogo de Clientes, favor de verificar.", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             Me.SaveBarButtonItem.Enabled = False
+                            RemoveFileRows(FileExcel)
                             Exit Sub
                         End If
 
@@ -353,6 +357,12 @@ Public Class xFEC750013
 
 
     End Function
+
+    Private Sub RemoveFileRows(ByVal FileExcel As String)
+        For Each rowOld As DataRow In dtFILES.Select(String.Format("{0}='{1}'", "FileExcel", FileExcel.Replace("'", "''")))
+            dtFILES.Rows.Remove(rowOld)
+        Next
+    End Sub
 
     ''' <summary>
     ''' Returns the cell text. The Is test compares references, so both branches give back the same
