@@ -188,6 +188,30 @@ Public Class ImportScreensTests
     End Sub
 
     ''' <summary>
+    ''' "Comercial Ejemplo": the sheets of two imports are both saved.
+    ''' </summary>
+    <Fact>
+    Public Sub ExcelLayoutSheetsOfTwoImportsAreBothSaved()
+        Dim serie As CLS_SerieInfo = SeriesOne()
+        Dim rfc As String = "COS" & Tag & "F6"
+        Dim files As New List(Of String)
+        For folio As Integer = 1 To 2
+            Dim row(61) As Object
+            row(48) = rfc : row(21) = folio : row(23) = 116 : row(32) = 16 : row(51) = 100 : row(3) = 1 : row(41) = 100 : row(25) = 100 : row(61) = ""
+            files.Add(Workbook("comercial" & folio & ".xls", "Ventas", row))
+        Next
+
+        Answering(AddressOf Member(Of BarItem)(Main, "ImportArchivoExcelMiveViaBButtonItm").PerformClick, files.ToArray(),
+            look:=Sub(screen)
+                      For Each item As String In {"bbtnImportar", "bbtnImportar", "bbtnGuardar"}
+                          Member(Of BarItem)(screen, item).PerformClick()
+                      Next
+                  End Sub)
+
+        Assert.Equal({"1", "2"}, PreInvoices(serie.BookId, rfc).Select(Function(o) o.NumeroControl))
+    End Sub
+
+    ''' <summary>
     ''' A "Comercial Ejemplo" sheet that is shown but lacks the layout's last columns is not saved, and
     ''' the screen says only why.
     ''' </summary>
