@@ -141,6 +141,28 @@ Public Class PreInvoiceSheetsTests
     End Sub
 
     ''' <summary>
+    ''' Cliente Ejemplo: the sheets of two imports are both saved.
+    ''' </summary>
+    <Fact>
+    Public Sub ClienteEjemploSheetsOfTwoImportsAreBothSaved()
+        Dim serie As CLS_SerieInfo = SeriesOne()
+        Dim rfc As String = "EJF" & Tag & "G7"
+        Dim files As New List(Of String)
+        For folio As Integer = 1 To 2
+            files.Add(Sheet("ejemplo" & folio & ".xls", 47, New Dictionary(Of Integer, Object) From {{2, 1}, {19, folio}, {21, 116}, {23, 100}, {28, 16}, {39, rfc}, {41, 100}, {42, 100}}))
+        Next
+
+        Answering(AddressOf Member(Of BarItem)(Main, "ImportArchivosExcelBellaLiaBButtonItm").PerformClick, files.ToArray(),
+            look:=Sub(screen)
+                      For Each item As String In {"bbtnImportar", "bbtnImportar", "bbtnGuardar"}
+                          Member(Of BarItem)(screen, item).PerformClick()
+                      Next
+                  End Sub)
+
+        Assert.Equal({"1", "2"}, PreInvoices(serie.BookId, rfc).Select(Function(o) o.NumeroControl))
+    End Sub
+
+    ''' <summary>
     ''' A line of an interface sheet: folio, series (this test's), branch, customer number and RFC, the
     ''' invoice's amounts (subtotal 100, IVA 16 %, total 116) and the line's quantity, code, text, unit
     ''' value 50 and amount; More adds cells.
@@ -156,8 +178,8 @@ Public Class PreInvoiceSheetsTests
     End Function
 
     ''' <summary>
-    ''' [EXL_TMP]: the lines checked against the customers and shown, then saved as one unpaid
-    ''' pre-invoice per folio in the series' book, with the optional columns 21 to 24.
+    ''' [EXL_TMP]: the lines of two imports checked against the customers and shown, then both saved
+    ''' as one unpaid pre-invoice per folio in the series' book, with the optional columns 21 to 24.
     ''' </summary>
     <Fact>
     Public Sub InterfaceTmpSheetIsSavedAsOneUnpaidPreInvoicePerFolio()
@@ -166,12 +188,13 @@ Public Class PreInvoiceSheetsTests
         Dim number As Integer = Customer(rfc)
         Dim sucursal As Integer = Branch()
         Dim extra As New Dictionary(Of Integer, Object) From {{21, "PAGO 1"}, {22, "CTRL-" & Tag}, {23, "Obs5"}, {24, "Obs10"}}
-        Dim file As String = Sheet("tmp.xls", 25, Line(1, sucursal, number, rfc, 1, "A"), Line(1, sucursal, number, rfc, 2, "B"), Line(2, sucursal, number, rfc, 3, "C", extra))
+        Dim files As String() = {Sheet("tmp.xls", 25, Line(1, sucursal, number, rfc, 1, "A"), Line(1, sucursal, number, rfc, 2, "B")), Sheet("tmp2.xls", 25, Line(2, sucursal, number, rfc, 3, "C", extra))}
         Dim shown As List(Of String) = Nothing
         Dim enabled As Boolean
 
-        Dim said As List(Of String) = Answering(AddressOf Member(Of BarItem)(Main, "ImportacionFacturasExcelInterfaseTMPBButtonItm").PerformClick, {file},
+        Dim said As List(Of String) = Answering(AddressOf Member(Of BarItem)(Main, "ImportacionFacturasExcelInterfaseTMPBButtonItm").PerformClick, files,
             look:=Sub(screen)
+                      Member(Of BarItem)(screen, "ImportBarButtonItem").PerformClick()
                       Member(Of BarItem)(screen, "ImportBarButtonItem").PerformClick()
                       shown = Column(Member(Of GridView)(screen, "GridView1"), "Descripcion")
                       Member(Of BarItem)(screen, "SaveBarButtonItem").PerformClick()
