@@ -90,6 +90,8 @@ Namespace Interfaces
                                             End If
                                             If GetType(Date).Equals(HeaderRow.Table.Columns(Col.ColumnName).DataType) Then
                                                 HeaderRow.Item(Col.ColumnName) = CLS_DateTime.ParseExact(Value)
+                                            ElseIf Col.ColumnName.ToUpper() = "ERRORMESSAGE" AndAlso Not CBool(IsDBNull(HeaderRow.Item("ErrorMessage"))) Then
+                                                HeaderRow.Item(Col.ColumnName) = String.Format("{0} {1}", HeaderRow.Item("ErrorMessage"), CStr(Value).Trim())
                                             Else
                                                 HeaderRow.Item(Col.ColumnName) = CStr(Value).Trim()
                                             End If
@@ -198,8 +200,8 @@ Namespace Interfaces
 
                 Case "TIPOPERCEPCION_DEDUCCION"
 
-                    If Not Row("TIPOMOVIMIENTO") = "I" Then
-                        If Not Row("TIPOMOVIMIENTO") = "H" Then
+                    If Not Row("TIPOMOVIMIENTO").ToString() = "I" Then
+                        If Not Row("TIPOMOVIMIENTO").ToString() = "H" Then
                             Row("TipoPercepcion_Deduccion") = validateFields(Row("TipoPercepcion_Deduccion"))
                             If Not CLS_TipoPercepcion_Deduccion.VerifyCode(CStr(Row("TipoPercepcion_Deduccion"))) Then
                                 Dim ErrorMessage = String.Concat("Verificar el campo TipoPercepcion_Deduccion del RFC ", Row("RFC"), " el valor ", Row("TipoPercepcion_Deduccion"), " no existe en el catalogo de TipoPercepcion_Deduccion. ")

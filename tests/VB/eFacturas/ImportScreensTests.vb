@@ -120,7 +120,8 @@ Public Class ImportScreensTests
 
     ''' <summary>
     ''' Import of one pre-invoice from Excel (xFEC640010): the first row of the sheet picked in the file box
-    ''' becomes a pre-invoice of the default operation book, with its seven line slots.
+    ''' becomes a pre-invoice of the default operation book, with its seven line slots; the file dialog
+    ''' cancelled afterwards reads and saves nothing.
     ''' </summary>
     <Fact>
     Public Sub ExcelRowBecomesAPreInvoice()
@@ -133,10 +134,11 @@ Public Class ImportScreensTests
         Dim file As String = Workbook("prefactura.xls", "Prefactura", row)
         Dim shown As Integer = 0
 
-        Answering(AddressOf Member(Of BarItem)(Main, "ImportacionPrefacturasExcelBButtonItm").PerformClick, {file},
+        Answering(AddressOf Member(Of BarItem)(Main, "ImportacionPrefacturasExcelBButtonItm").PerformClick, {file, Nothing},
                   look:=Sub(screen)
                             PickFile(screen)
                             shown = CType(Member(Of GridControl)(screen, "FileToIImporGridControl").DataSource, DataTable).Rows.Count
+                            PickFile(screen)
                         End Sub)
 
         Assert.Equal(1, shown)
@@ -186,6 +188,30 @@ Public Class ImportScreensTests
     End Sub
 
     ''' <summary>
+    ''' "Comercial Ejemplo": the sheets of two imports are both saved.
+    ''' </summary>
+    <Fact>
+    Public Sub ExcelLayoutSheetsOfTwoImportsAreBothSaved()
+        Dim serie As CLS_SerieInfo = SeriesOne()
+        Dim rfc As String = "COS" & Tag & "F6"
+        Dim files As New List(Of String)
+        For folio As Integer = 1 To 2
+            Dim row(61) As Object
+            row(48) = rfc : row(21) = folio : row(23) = 116 : row(32) = 16 : row(51) = 100 : row(3) = 1 : row(41) = 100 : row(25) = 100 : row(61) = ""
+            files.Add(Workbook("comercial" & folio & ".xls", "Ventas", row))
+        Next
+
+        Answering(AddressOf Member(Of BarItem)(Main, "ImportArchivoExcelMiveViaBButtonItm").PerformClick, files.ToArray(),
+            look:=Sub(screen)
+                      For Each item As String In {"bbtnImportar", "bbtnImportar", "bbtnGuardar"}
+                          Member(Of BarItem)(screen, item).PerformClick()
+                      Next
+                  End Sub)
+
+        Assert.Equal({"1", "2"}, PreInvoices(serie.BookId, rfc).Select(Function(o) o.NumeroControl))
+    End Sub
+
+    ''' <summary>
     ''' A "Comercial Ejemplo" sheet that is shown but lacks the layout's last columns is not saved, and
     ''' the screen says only why.
     ''' </summary>
@@ -214,7 +240,9 @@ Public Class ImportScreensTests
 
     ''' <summary>
     ''' Import of invoices from the interface sheet (xFEC640013): the rows checked against the customers'
-    ''' catalogue and shown, then saved as one unpaid pre-invoice per folio in the series' book.
+    ''' catalogue and shown, then saved as one unpaid pre-invoice per folio in the series' book; the rows
+    ''' of a sheet refused before are not saved, and a sheet imported after saving is saved too (its
+    ''' folio as text, a blank description).
     ''' </summary>
     <Fact>
     Public Sub InterfaceSheetIsCheckedAndSavedAsOnePreInvoicePerFolio()
@@ -227,6 +255,7 @@ Public Class ImportScreensTests
                                       InterfaceLine(2, sucursal, number, rfc, 3, "Tres"), {Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, "Totales"})
         Click(Main, "ImportBarButtonItem")
         Dim screen As xFEC640013 = Opened(Of xFEC640013)()
+        Click(screen, "ImportBarButtonItem", Workbook("rechazado.xls", "Facturas", InterfaceLine(9, sucursal, number + 1000, rfc, 1, "Nueve")))
 
         Click(screen, "ImportBarButtonItem", file)
         Assert.Equal({"Interfase " & Tag, "Interfase " & Tag, "Interfase " & Tag}, Column(Member(Of GridView)(screen, "GridView1"), "Name"))
@@ -242,6 +271,10 @@ Public Class ImportScreensTests
         Dim header As String = New CLS_Book().GetBook(serie.BookId).HeaderTableName
         Assert.False(CBool(DataAccess.SqlHelper.ExecuteScalar(String.Format("SELECT IsPaid FROM {0} WHERE NUM_DOC = {1}", header, saved(0).Id), [GLOBAL].CONFIG.SystemConnectionString)))
         Assert.False(Member(Of BarItem)(screen, "SaveBarButtonItem").Enabled)
+
+        Click(screen, "ImportBarButtonItem", Workbook("otra.xls", "Facturas", InterfaceLine("03", sucursal, number, rfc, 4, Nothing)))
+        Assert.Equal({"Presione el botón para continuar: Información grabada correctamente como Pre-Facturas."}, Click(screen, "SaveBarButtonItem"))
+        Assert.Equal({"SIN DESCRIPCION"}, PreInvoices(serie.BookId, rfc)(2).Detalle.Select(Function(d) d.Descripcion))
     End Sub
 
     ''' <summary>

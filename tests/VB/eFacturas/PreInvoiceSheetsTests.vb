@@ -88,6 +88,34 @@ Public Class PreInvoiceSheetsTests
     End Sub
 
     ''' <summary>
+    ''' Contoso Media: the sheets of two imports are both saved; two imports, the first with a blank
+    ''' subtotal, are not reported saved.
+    ''' </summary>
+    <Fact>
+    Public Sub ContosoSheetsOfTwoImportsAreSavedAndAFailedSaveIsNotReportedSaved()
+        Dim serie As CLS_SerieInfo = SeriesOne()
+        Dim rfc As String = "COD" & Tag & "F6"
+        Dim rows As New List(Of Dictionary(Of Integer, Object))
+        For folio As Integer = 1 To 4
+            rows.Add(New Dictionary(Of Integer, Object) From {{5, "Anuncio"}, {13, folio}, {14, 116}, {16, 16}, {17, 100}, {24, "Contoso " & Tag}, {26, rfc}, {28, 100}})
+        Next
+        rows(2).Remove(28)
+        Dim twice As Action(Of Windows.Forms.Form) = Sub(screen)
+                                                          Member(Of BarItem)(screen, "bbtnImportar").PerformClick()
+                                                          Member(Of BarItem)(screen, "bbtnImportar").PerformClick()
+                                                          Member(Of BarItem)(screen, "bbtnGuardar").PerformClick()
+                                                      End Sub
+
+        Dim said As List(Of String) = Answering(AddressOf Member(Of BarItem)(Main, "eFacturasWatcherBarButtonItem").PerformClick, {Sheet("uno.xls", 29, rows(0)), Sheet("dos.xls", 29, rows(1))}, look:=twice)
+        Assert.Contains("Presione el botón para continuar: Informacion se guardo de forma correcta.", said)
+        Assert.Equal({"1", "2"}, PreInvoices(serie.BookId, rfc).Select(Function(o) o.NumeroControl))
+
+        said = Answering(AddressOf Member(Of BarItem)(Main, "eFacturasWatcherBarButtonItem").PerformClick, {Sheet("blanco.xls", 29, rows(2)), Sheet("cuatro.xls", 29, rows(3))}, look:=twice)
+        Assert.True(said.Any(Function(m) m.StartsWith(": SaveDataToPrefacturaMinetra : ")), String.Join(" | ", said))
+        Assert.DoesNotContain("Presione el botón para continuar: Informacion se guardo de forma correcta.", said)
+    End Sub
+
+    ''' <summary>
     ''' Cliente Ejemplo: each row shown, then saved as a pre-invoice of series 1 with those of its five
     ''' line slots whose unit value is set.
     ''' </summary>
@@ -113,6 +141,28 @@ Public Class PreInvoiceSheetsTests
     End Sub
 
     ''' <summary>
+    ''' Cliente Ejemplo: the sheets of two imports are both saved.
+    ''' </summary>
+    <Fact>
+    Public Sub ClienteEjemploSheetsOfTwoImportsAreBothSaved()
+        Dim serie As CLS_SerieInfo = SeriesOne()
+        Dim rfc As String = "EJF" & Tag & "G7"
+        Dim files As New List(Of String)
+        For folio As Integer = 1 To 2
+            files.Add(Sheet("ejemplo" & folio & ".xls", 47, New Dictionary(Of Integer, Object) From {{2, 1}, {19, folio}, {21, 116}, {23, 100}, {28, 16}, {39, rfc}, {41, 100}, {42, 100}}))
+        Next
+
+        Answering(AddressOf Member(Of BarItem)(Main, "ImportArchivosExcelBellaLiaBButtonItm").PerformClick, files.ToArray(),
+            look:=Sub(screen)
+                      For Each item As String In {"bbtnImportar", "bbtnImportar", "bbtnGuardar"}
+                          Member(Of BarItem)(screen, item).PerformClick()
+                      Next
+                  End Sub)
+
+        Assert.Equal({"1", "2"}, PreInvoices(serie.BookId, rfc).Select(Function(o) o.NumeroControl))
+    End Sub
+
+    ''' <summary>
     ''' A line of an interface sheet: folio, series (this test's), branch, customer number and RFC, the
     ''' invoice's amounts (subtotal 100, IVA 16 %, total 116) and the line's quantity, code, text, unit
     ''' value 50 and amount; More adds cells.
@@ -128,8 +178,8 @@ Public Class PreInvoiceSheetsTests
     End Function
 
     ''' <summary>
-    ''' [EXL_TMP]: the lines checked against the customers and shown, then saved as one unpaid
-    ''' pre-invoice per folio in the series' book, with the optional columns 21 to 24.
+    ''' [EXL_TMP]: the lines of two imports checked against the customers and shown, then both saved
+    ''' as one unpaid pre-invoice per folio in the series' book, with the optional columns 21 to 24.
     ''' </summary>
     <Fact>
     Public Sub InterfaceTmpSheetIsSavedAsOneUnpaidPreInvoicePerFolio()
@@ -138,12 +188,13 @@ Public Class PreInvoiceSheetsTests
         Dim number As Integer = Customer(rfc)
         Dim sucursal As Integer = Branch()
         Dim extra As New Dictionary(Of Integer, Object) From {{21, "PAGO 1"}, {22, "CTRL-" & Tag}, {23, "Obs5"}, {24, "Obs10"}}
-        Dim file As String = Sheet("tmp.xls", 25, Line(1, sucursal, number, rfc, 1, "A"), Line(1, sucursal, number, rfc, 2, "B"), Line(2, sucursal, number, rfc, 3, "C", extra))
+        Dim files As String() = {Sheet("tmp.xls", 25, Line(1, sucursal, number, rfc, 1, "A"), Line(1, sucursal, number, rfc, 2, "B")), Sheet("tmp2.xls", 25, Line(2, sucursal, number, rfc, 3, "C", extra))}
         Dim shown As List(Of String) = Nothing
         Dim enabled As Boolean
 
-        Dim said As List(Of String) = Answering(AddressOf Member(Of BarItem)(Main, "ImportacionFacturasExcelInterfaseTMPBButtonItm").PerformClick, {file},
+        Dim said As List(Of String) = Answering(AddressOf Member(Of BarItem)(Main, "ImportacionFacturasExcelInterfaseTMPBButtonItm").PerformClick, files,
             look:=Sub(screen)
+                      Member(Of BarItem)(screen, "ImportBarButtonItem").PerformClick()
                       Member(Of BarItem)(screen, "ImportBarButtonItem").PerformClick()
                       shown = Column(Member(Of GridView)(screen, "GridView1"), "Descripcion")
                       Member(Of BarItem)(screen, "SaveBarButtonItem").PerformClick()
@@ -214,6 +265,35 @@ Public Class PreInvoiceSheetsTests
         Dim detail As CLS_OperacionDetalleInfo = Assert.Single(op.Detalle)
         Assert.Equal({"43232400", "H87", "Software", "Pieza", "CP-1"}, {detail.ClaveProdServ, detail.ClaveUnidad, detail.DescripcionLarga, detail.Observaciones, detail.CuentaPredial})
         Assert.Equal({50D, 100D, 16D}, {detail.ExtraNumerico1, detail.ExtraNumerico2, detail.ExtraNumerico3})
+    End Sub
+
+    ''' <summary>
+    ''' [EXL_2018]: the sheets of two imports are both saved, not the sheet refused before them; a sheet
+    ''' imported after saving (its folio as text, a blank description) is saved too.
+    ''' </summary>
+    <Fact>
+    Public Sub Interface2018SheetsOfTwoImportsAreSavedButNotARefusedOne()
+        Dim serie As CLS_SerieInfo = DalvatixTests.NewSerie(Tag, New CLS_Book().GetId("eFact_Operaciones"))
+        Dim rfc As String = "EXM" & Tag & "F6"
+        Dim number As Integer = Customer(rfc)
+        Dim sucursal As Integer = Branch()
+        Dim made As Boolean
+        Call New CLS_Book().VerifyBookStruct(New DefaultBooks.CLS_ProductBAL().GetBookStructure("eFacturas"), made)
+        Dim later As Dictionary(Of Integer, Object) = Line(3, sucursal, number, rfc, 3, "C", New Dictionary(Of Integer, Object) From {{0, "03"}})
+        later.Remove(18)
+        Dim files As String() = {Sheet("mal.xls", 22, Line(8, sucursal, number, rfc, 1, "X"), Line(9, sucursal, number + 1000, rfc, 1, "Y")),
+            Sheet("uno.xls", 22, Line(1, sucursal, number, rfc, 1, "A")), Sheet("dos.xls", 22, Line(2, sucursal, number, rfc, 2, "B")), Sheet("tres.xls", 22, later)}
+
+        Answering(AddressOf Member(Of BarItem)(Main, "ImportacionFacturasExcelInterfase2018BButtonItm").PerformClick, files,
+            look:=Sub(screen)
+                      For Each item As String In {"ImportBarButtonItem", "ImportBarButtonItem", "ImportBarButtonItem", "SaveBarButtonItem", "ImportBarButtonItem", "SaveBarButtonItem"}
+                          Member(Of BarItem)(screen, item).PerformClick()
+                      Next
+                  End Sub)
+
+        Dim ops As List(Of CLS_OperacionInfo) = PreInvoices(serie.BookId, rfc)
+        Assert.Equal({"A", "B", "C"}, ops.Select(Function(o) o.Detalle(0).Identificacion))
+        Assert.Equal("SIN DESCRIPCION", ops(2).Detalle(0).Descripcion)
     End Sub
 
 End Class
