@@ -201,12 +201,7 @@ Public Class ImportScreensTests
             files.Add(Workbook("comercial" & folio & ".xls", "Ventas", row))
         Next
 
-        Answering(AddressOf Member(Of BarItem)(Main, "ImportArchivoExcelMiveViaBButtonItm").PerformClick, files.ToArray(),
-            look:=Sub(screen)
-                      For Each item As String In {"bbtnImportar", "bbtnImportar", "bbtnGuardar"}
-                          Member(Of BarItem)(screen, item).PerformClick()
-                      Next
-                  End Sub)
+        ImportTwoFilesAndSave("ImportArchivoExcelMiveViaBButtonItm", files.ToArray())
 
         Assert.Equal({"1", "2"}, PreInvoices(serie.BookId, rfc).Select(Function(o) o.NumeroControl))
     End Sub

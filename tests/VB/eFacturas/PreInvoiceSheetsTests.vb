@@ -152,12 +152,7 @@ Public Class PreInvoiceSheetsTests
             files.Add(Sheet("ejemplo" & folio & ".xls", 47, New Dictionary(Of Integer, Object) From {{2, 1}, {19, folio}, {21, 116}, {23, 100}, {28, 16}, {39, rfc}, {41, 100}, {42, 100}}))
         Next
 
-        Answering(AddressOf Member(Of BarItem)(Main, "ImportArchivosExcelBellaLiaBButtonItm").PerformClick, files.ToArray(),
-            look:=Sub(screen)
-                      For Each item As String In {"bbtnImportar", "bbtnImportar", "bbtnGuardar"}
-                          Member(Of BarItem)(screen, item).PerformClick()
-                      Next
-                  End Sub)
+        ImportTwoFilesAndSave("ImportArchivosExcelBellaLiaBButtonItm", files.ToArray())
 
         Assert.Equal({"1", "2"}, PreInvoices(serie.BookId, rfc).Select(Function(o) o.NumeroControl))
     End Sub

@@ -58,6 +58,18 @@ Public MustInherit Class ScreenTest
     End Function
 
     ''' <summary>
+    ''' Opens the screen of the main form's item and, with its buttons, imports each of two files, then saves.
+    ''' </summary>
+    Protected Sub ImportTwoFilesAndSave(ByVal item As String, ByVal files() As String)
+        Answering(AddressOf Member(Of BarItem)(Main, item).PerformClick, files,
+            look:=Sub(screen)
+                      For Each button As String In {"bbtnImportar", "bbtnImportar", "bbtnGuardar"}
+                          Member(Of BarItem)(screen, button).PerformClick()
+                      Next
+                  End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Runs a routine of MOD_General (the program's module), as its menus and command line do.
     ''' </summary>
     Protected Shared Sub Perform(ByVal routine As String, ParamArray args() As Object)
