@@ -330,7 +330,7 @@ Namespace Interfaces
                                     ' CLS_DateTime.ParseExact as above. The
                                     ' key is added only when the employee number and both dates
                                     ' are present; otherwise the row's ClaveNomina is left unset.
-                                    HashTable.Add("ClaveNomina", String.Format("{0}{1}{2}{3}", Me.RFC, Split(2), CDate(CLS_DateTime.ParseExact(Split(7))).ToString("yyyyMMdd"), CDate(CLS_DateTime.ParseExact(Split(8))).ToString("yyyyMMdd")))
+                                    HashTable.Add("ClaveNomina", String.Format("{0}{1}{2}{3}", Me.RFC, Split(2), CLS_DateTime.ParseExact(Split(7)).ToString("yyyyMMdd"), CLS_DateTime.ParseExact(Split(8)).ToString("yyyyMMdd")))
                                 End If
 
                             End If
