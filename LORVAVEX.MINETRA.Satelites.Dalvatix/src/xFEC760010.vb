@@ -359,83 +359,86 @@ Public Class xFEC760010
                                     Dim _configObject As LORVAVEX.PROCNASA.BusinessLayer.CLS_Config99
                                     _configObject = BOProjectLocal.GetConnectionStringsObject(proyectoINFO)
 
-                                    clave = ComprDetINFO(0).Clave.ToString
-                                    cantidad = CDbl(ComprDetINFO(0).Cantidad.ToString)
-                                    descripcion = ComprDetINFO(0).Descripcion.ToString
-                                    valorUnitario = CDbl(ComprDetINFO(0).valorUnitario.ToString)
-                                    ' importe is cantidad × valorUnitario, e.g. 3 × 12.50 = 37.50,
-                                    ' and it ends up in the Importe column.
-                                    importe = cantidad * valorUnitario
-                                    'Ver si tengo los articulos en existencia
-                                    Dim str As String = "clave = '" & clave.Replace("'", "''") & "' "
-                                    dtExistencia = BOAlmacen.GetExistenciaArticulo(str, _configObject.CONN_STRING_BOOK)
-                                    If dtExistencia IsNot Nothing AndAlso dtExistencia.Rows.Count > 0 Then
-                                        existenciaAlm = dtExistencia.Rows(0)(0).ToString
-                                        ' The second column of the stock row must be "S" for the
-                                        ' item to be checked and staged. Any other value leaves
-                                        ' the item out of both the shortage report and the
-                                        ' documents.
-                                        manejaExistencia = dtExistencia.Rows(0)(1).ToString
+                                    ' Each line of the invoice is checked and staged on its own.
+                                    For Each detalle In ComprDetINFO
+                                        clave = detalle.Clave.ToString
+                                        cantidad = CDbl(detalle.Cantidad.ToString)
+                                        descripcion = detalle.Descripcion.ToString
+                                        valorUnitario = CDbl(detalle.valorUnitario.ToString)
+                                        ' importe is cantidad × valorUnitario, e.g. 3 × 12.50 = 37.50,
+                                        ' and it ends up in the Importe column.
+                                        importe = cantidad * valorUnitario
+                                        'Ver si tengo los articulos en existencia
+                                        Dim str As String = "clave = '" & clave.Replace("'", "''") & "' "
+                                        dtExistencia = BOAlmacen.GetExistenciaArticulo(str, _configObject.CONN_STRING_BOOK)
+                                        If dtExistencia IsNot Nothing AndAlso dtExistencia.Rows.Count > 0 Then
+                                            existenciaAlm = dtExistencia.Rows(0)(0).ToString
+                                            ' The second column of the stock row must be "S" for the
+                                            ' item to be checked and staged. Any other value leaves
+                                            ' the item out of both the shortage report and the
+                                            ' documents.
+                                            manejaExistencia = dtExistencia.Rows(0)(1).ToString
 
-                                        'Validar si el articulo tiene inventario
-                                        If manejaExistencia = "S" Then
+                                            'Validar si el articulo tiene inventario
+                                            If manejaExistencia = "S" Then
 
-                                            'sumar cantidades en tabla temporal de domumentos (salidas)
-                                            dvDocumentos = dtDocumentos.DefaultView
-                                            Dim CantidadArticulosEnDocumento As Double = 0
-                                            Dim cantidades As New Object
-                                            ' Adds up what earlier checked invoices of the same
-                                            ' series already staged for this item, so stock is
-                                            ' compared with the running total rather than with
-                                            ' each invoice alone. Example: stock 10, 6 already
-                                            ' staged, this invoice asks for 5. The total is 11 >
-                                            ' 10, so the item is reported as a shortage and not
-                                            ' staged. When no rows match, Compute returns DBNull,
-                                            ' whose text is empty, so the sum stays 0.
-                                            cantidades = dvDocumentos.Table.Compute("SUM(Cantidad)", "Serie= '" & serie & "' AND Clave= '" & clave & "' ")
-                                            If cantidades IsNot Nothing AndAlso cantidades.ToString <> "" Then
-                                                CantidadArticulosEnDocumento = cantidades
-                                            End If
-                                            CantidadArticulosEnDocumento = CantidadArticulosEnDocumento + cantidad
+                                                'sumar cantidades en tabla temporal de domumentos (salidas)
+                                                dvDocumentos = dtDocumentos.DefaultView
+                                                Dim CantidadArticulosEnDocumento As Double = 0
+                                                Dim cantidades As New Object
+                                                ' Adds up what earlier checked invoices of the same
+                                                ' series, and earlier lines of this one, already staged
+                                                ' for this item, so stock is compared with the running
+                                                ' total rather than with each line alone. Example:
+                                                ' stock 10, 6 already staged, this line asks for 5. The
+                                                ' total is 11 > 10, so the item is reported as a
+                                                ' shortage and not staged. When no rows match, Compute
+                                                ' returns DBNull, whose text is empty, so the sum stays 0.
+                                                cantidades = dvDocumentos.Table.Compute("SUM(Cantidad)", "Serie= '" & serie & "' AND Clave= '" & clave & "' ")
+                                                If cantidades IsNot Nothing AndAlso cantidades.ToString <> "" Then
+                                                    CantidadArticulosEnDocumento = cantidades
+                                                End If
+                                                CantidadArticulosEnDocumento = CantidadArticulosEnDocumento + cantidad
 
-                                            'validar si la cantidad que pido es mayor a la existente
-                                            If CantidadArticulosEnDocumento > existenciaAlm Then
+                                                'validar si la cantidad que pido es mayor a la existente
+                                                If CantidadArticulosEnDocumento > existenciaAlm Then
 
-                                                btnBandera.Caption = "Problema de Existencia. Clic aquí para ver detalles."
-                                                btnBandera.Appearance.ForeColor = Color.Red
-                                                puedeGenerar = False
-                                                ' Each shortage adds a row with the item, stock,
-                                                ' requested quantity and series plus folio.
-                                                ' btnBandera_ItemClick shows these rows.
-                                                dtErroneos.Rows.Add(clave & " - " & descripcion, existenciaAlm, cantidad, serie & folio)
+                                                    btnBandera.Caption = "Problema de Existencia. Clic aquí para ver detalles."
+                                                    btnBandera.Appearance.ForeColor = Color.Red
+                                                    puedeGenerar = False
+                                                    ' Each shortage adds a row with the item, stock,
+                                                    ' requested quantity and series plus folio.
+                                                    ' btnBandera_ItemClick shows these rows.
+                                                    dtErroneos.Rows.Add(clave & " - " & descripcion, existenciaAlm, cantidad, serie & folio)
 
-                                            Else
+                                                Else
 
-                                                ' Columns 2 and 3 of the stock row feed the tax
-                                                ' values. valorIva = quantity × (column 2 / 100 ×
-                                                ' unit value), e.g. 3 × (16 / 100 × 12.50) = 6.00.
-                                                ' ValorIEPS is worked out the same way with column
-                                                ' 3. The row added below is positional, so its
-                                                ' values must keep the order of the columns declared
-                                                ' in the Load handler. GenerarDocumentos reads them
-                                                ' back by name.
-                                                porcIva = CDbl(dtExistencia.Rows(0)(2).ToString)
-                                                porcIeps = CDbl(dtExistencia.Rows(0)(3).ToString)
-                                                valorIva = cantidad * (porcIva / 100 * valorUnitario)
-                                                ValorIEPS = cantidad * (porcIeps / 100 * valorUnitario)
+                                                    ' Columns 2 and 3 of the stock row feed the tax
+                                                    ' values. valorIva = quantity × (column 2 / 100 ×
+                                                    ' unit value), e.g. 3 × (16 / 100 × 12.50) = 6.00.
+                                                    ' ValorIEPS is worked out the same way with column
+                                                    ' 3. The row added below is positional, so its
+                                                    ' values must keep the order of the columns declared
+                                                    ' in the Load handler. GenerarDocumentos reads them
+                                                    ' back by name.
+                                                    porcIva = CDbl(dtExistencia.Rows(0)(2).ToString)
+                                                    porcIeps = CDbl(dtExistencia.Rows(0)(3).ToString)
+                                                    valorIva = cantidad * (porcIva / 100 * valorUnitario)
+                                                    ValorIEPS = cantidad * (porcIeps / 100 * valorUnitario)
 
-                                                'Crear Tabla temporal para enviar datos a Facturar
-                                                dtDocumentos.Rows.Add(i, serie, CLI_COD_CONEXION, serie & folio, fecha, _
-                                                clave, cantidad, descripcion, valorUnitario, importe, _
-                                                porcIva, porcIeps, valorIva, ValorIEPS, subtotal, _
-                                                iva, ieps, total, _
-                                                _configObject.CONN_STRING_BOOK, DescripcionDepartamento, documento, RFCReceptor, RazonSocial)
-                                                'Creamos etiqueta para informar datos.
-                                                btnBandera.Caption = "Listo para generar documentos"
-                                                btnBandera.Appearance.ForeColor = Color.Black
+                                                    'Crear Tabla temporal para enviar datos a Facturar
+                                                    dtDocumentos.Rows.Add(i, serie, CLI_COD_CONEXION, serie & folio, fecha, _
+                                                    clave, cantidad, descripcion, valorUnitario, importe, _
+                                                    porcIva, porcIeps, valorIva, ValorIEPS, subtotal, _
+                                                    iva, ieps, total, _
+                                                    _configObject.CONN_STRING_BOOK, DescripcionDepartamento, documento, RFCReceptor, RazonSocial)
+                                                    'Creamos etiqueta para informar datos.
+                                                    btnBandera.Caption = "Listo para generar documentos"
+                                                    btnBandera.Appearance.ForeColor = Color.Black
+                                                End If
                                             End If
                                         End If
-                                    End If
+                                    Next
                                 End If
                             Next
                         End If
