@@ -564,6 +564,8 @@ Public Class xFEC760010
                     DocINFO.RSCliente = anteriorRazonSocial
                     'guardamos documento
                     folios.Add(BODoc.Save(DocINFO, CLI_COD_CONEXION).ToString)
+                    ' The folio's other rows went into this document, so the loop goes on after them.
+                    t = t + registrosEncontrados - 1
                 Next
                 folio = ""
                 ultimoFolio = ""
