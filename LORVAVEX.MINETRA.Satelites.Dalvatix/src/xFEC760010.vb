@@ -588,9 +588,14 @@ Public Class xFEC760010
             Else
                 MsgBox("Imposible Generar Documento(s)")
             End If
-            ' Empties the staging table so the per-item sums of the next run start from zero.
-            dtDocumentos.Rows.Clear()
         Catch ex As Exception
+            MessageBox.Show(String.Format("{0}", ex.Message))
+            ' The invoices whose documents were saved before the failure drop out of the list.
+            bbtnConsultar_ItemClick(Nothing, Nothing)
+        Finally
+            ' Empties the staging table, also after a failure, so the per-item sums of the next
+            ' run start from zero.
+            dtDocumentos.Rows.Clear()
         End Try
     End Sub
 
