@@ -448,6 +448,8 @@ Public Class xFEC760010
             '
         Catch ex As Exception
             MessageBox.Show(String.Format("{0}", ex.Message))
+            ' The invoices are then only partly staged, so GenerarDocumentos must make none.
+            puedeGenerar = False
         End Try
     End Sub
 
