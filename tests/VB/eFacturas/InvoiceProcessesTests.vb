@@ -39,11 +39,11 @@ Public Class InvoiceProcessesTests
 
     ''' <summary>
     ''' The warehouse of this test's series: a project of the saved project list (Projects.xml) on this
-    ''' run's system database, holding the article with its stock (16 % IVA), the department and the
-    ''' book of general documents; the warehouse configuration maps the series to it. Gives the
+    ''' run's system database, holding the articles with that stock each (16 % IVA), the department and
+    ''' the book of general documents; the warehouse configuration maps the series to it. Gives the
     ''' warehouse's connection string.
     ''' </summary>
-    Private Function Warehouse(ByVal article As String, ByVal stock As Integer) As String
+    Private Function Warehouse(ByVal stock As Integer, ParamArray articles() As String) As String
         Dim project As New CLS_ProjectInfo With {.Id = 700, .ProjectName = "Almacen", .Server = [GLOBAL].CONFIG.Server, .DbSystem = [GLOBAL].CONFIG.DbSystem,
                                                  .Username = [GLOBAL].CONFIG.Username, .Password = [GLOBAL].CONFIG.Password}
         Using writer As New IO.StreamWriter(IO.Path.Combine(CLS_Config99.SettingsDirectory(), "Projects.xml"))
@@ -59,8 +59,10 @@ Public Class InvoiceProcessesTests
         books.VerifyBookStruct(departments.GetBookStructure("InventCore"), made)
         departments.InsertaRegistrosDefault()
         Functions.InsertinBook(CLS_DepartamentoBAL.BookName, New List(Of CLS_FieldValues) From {New CLS_FieldValues("Clave", "V" & Tag), New CLS_FieldValues("Descripcion", "Ventas " & Tag)}, Nothing, connection)
-        Functions.InsertinBook("eProduct", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Clave", article), New CLS_FieldValues("Descripcion", "Artículo " & Tag),
-            New CLS_FieldValues("Exis_TeorU", stock), New CLS_FieldValues("Impuesto", 16), New CLS_FieldValues("IEPS", 0)}, Nothing, connection)
+        For Each article As String In articles
+            Functions.InsertinBook("eProduct", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Clave", article), New CLS_FieldValues("Descripcion", "Artículo " & Tag),
+                New CLS_FieldValues("Exis_TeorU", stock), New CLS_FieldValues("Impuesto", 16), New CLS_FieldValues("IEPS", 0)}, Nothing, connection)
+        Next
         Call New CLS_AlmacenaBAL().GetAlmacenInfo("1 = 0")
         Functions.InsertinBook("eFact_Almacen", New List(Of CLS_FieldValues) From {New CLS_FieldValues("SerieFactura", Tag), New CLS_FieldValues("IDAlmacen", "700"),
             New CLS_FieldValues("Departamento", "V" & Tag), New CLS_FieldValues("Documento", "7")}, Nothing)
@@ -68,13 +70,15 @@ Public Class InvoiceProcessesTests
     End Function
 
     ''' <summary>
-    ''' An invoice of today, stored as the CFD import stores an issued one, whose line takes that quantity
-    ''' of the article at 50.
+    ''' An invoice of today of the series, stored as the CFD import stores an issued one, whose lines take
+    ''' the quantities of the articles at 50 (lines: article, quantity, article, quantity...).
     ''' </summary>
-    Private Sub InvoiceOf(ByVal folio As Integer, ByVal article As String, ByVal quantity As Integer)
+    Private Sub InvoiceOf(ByVal serie As String, ByVal folio As Integer, ParamArray lines() As Object)
+        Dim concepts As String = String.Concat(Enumerable.Range(0, lines.Length \ 2).Select(Function(i) String.Format("<cfdi:Concepto NoIdentificacion=""{0}"" " &
+            "Cantidad=""{1}"" Descripcion=""Artículo {2}"" ValorUnitario=""50"" />", lines(2 * i), lines(2 * i + 1), serie)))
         Call New CLS_ComprobanteBAL().ImportCFD(String.Format("<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" Version=""3.3"" Serie=""{0}"" Folio=""{1}"" " &
-            "Fecha=""{2:yyyy-MM-ddTHH:mm:ss}""><cfdi:Receptor Rfc=""XAXX010101000"" Nombre=""Cliente {0}"" /><cfdi:Conceptos><cfdi:Concepto NoIdentificacion=""{3}"" " &
-            "Cantidad=""{4}"" Descripcion=""Artículo {0}"" ValorUnitario=""50"" /></cfdi:Conceptos></cfdi:Comprobante>", Tag, folio, Now, article, quantity), CLS_ComprobanteInfo.eCFDDirection.Emitidas)
+            "Fecha=""{2:yyyy-MM-ddTHH:mm:ss}""><cfdi:Receptor Rfc=""XAXX010101000"" Nombre=""Cliente {0}"" /><cfdi:Conceptos>{3}</cfdi:Conceptos></cfdi:Comprobante>",
+            serie, folio, Now, concepts), CLS_ComprobanteInfo.eCFDDirection.Emitidas)
     End Sub
 
     ''' <summary>
@@ -86,17 +90,31 @@ Public Class InvoiceProcessesTests
     End Function
 
     ''' <summary>
-    ''' The warehouse holding the stock of the article and two invoices of today taking 2 and 3 of it,
-    ''' queried on the stock-exit screen (H. Salida de Inventarios).
+    ''' The lines of a general document of the warehouse.
     ''' </summary>
-    Private Function TodaysInvoices(ByVal article As String, ByVal stock As Integer, ByRef connection As String) As xFEC760010
-        connection = Warehouse(article, stock)
-        InvoiceOf(1, article, 2)
-        InvoiceOf(2, article, 3)
+    Private Shared Function Lines(ByVal connection As String, ByVal document As DataRow) As DataRowCollection
+        Return DataAccess.SqlHelper.ExecuteDatatable(String.Format("SELECT * FROM {0} WHERE num_doc = {1} ORDER BY idDet", Functions.GetDetailTableName(CLS_DocumentoGeneralBAL.BookName, connection), document("NUM_DOC")), connection).Rows
+    End Function
+
+    ''' <summary>
+    ''' The day's invoices queried on the stock-exit screen (H. Salida de Inventarios).
+    ''' </summary>
+    Private Function Queried() As xFEC760010
         Click(Main, "rbbtnSalidaInventarios")
         Dim screen As xFEC760010 = Opened(Of xFEC760010)()
         Click(screen, "bbtnConsultar")
         Return screen
+    End Function
+
+    ''' <summary>
+    ''' The warehouse holding the stock of the article and two invoices of today taking 2 and 3 of it,
+    ''' queried on the stock-exit screen.
+    ''' </summary>
+    Private Function TodaysInvoices(ByVal article As String, ByVal stock As Integer, ByRef connection As String) As xFEC760010
+        connection = Warehouse(stock, article)
+        InvoiceOf(Tag, 1, article, 2)
+        InvoiceOf(Tag, 2, article, 3)
+        Return Queried()
     End Function
 
     ''' <summary>
@@ -123,7 +141,7 @@ Public Class InvoiceProcessesTests
         Assert.Equal({"7", "V" & Tag, "Ventas " & Tag, "XAXX010101000", "150", "24", "174"},
                      {CInt(second("TipodeDocumento")).ToString(), second("ClaveDepartamen").ToString(), second("NombreDepartame").ToString(), second("RFCCliente").ToString(),
                       CDbl(second("TotalSubTotal")).ToString(), CDbl(second("TotalImpuestos")).ToString(), CDbl(second("GranTotal")).ToString()})
-        Dim line As DataRow = DataAccess.SqlHelper.ExecuteDatatable(String.Format("SELECT * FROM {0} WHERE num_doc = {1}", Functions.GetDetailTableName(CLS_DocumentoGeneralBAL.BookName, connection), second("NUM_DOC")), connection).Rows(0)
+        Dim line As DataRow = Lines(connection, second)(0)
         Assert.Equal({article, "3", "50"}, {line("Codigo").ToString(), CDbl(line("Cantidad")).ToString(), CDbl(line("PrecioUnitario")).ToString()})
     End Sub
 
@@ -144,6 +162,76 @@ Public Class InvoiceProcessesTests
         Answering(AddressOf Member(Of BarItem)(screen, "btnBandera").PerformClick,
                   look:=Sub(dialog) listed = Member(Of ListView)(dialog, "lstDetalles").Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text))).ToArray())
         Assert.Equal({String.Format("{0} - Artículo {1}|4|3|{1}2", article, Tag)}, listed)
+    End Sub
+
+    ''' <summary>
+    ''' An invoice of two lines becomes one exit holding both lines; the other invoice, its own.
+    ''' </summary>
+    <Fact>
+    Public Sub InvoiceOfTwoLinesBecomesOneExitWithBoth()
+        Dim article As String = "L" & Tag, other As String = "M" & Tag
+        Dim connection As String = Warehouse(6, article, other)
+        InvoiceOf(Tag, 1, article, 2, other, 1)
+        InvoiceOf(Tag, 2, article, 3)
+        Dim screen As xFEC760010 = Queried()
+        Tick(Member(Of GridView)(screen, "GridView1"), "FolioSeries", Tag)
+
+        Assert.Matches("Correctamente\.\s+Folios del \d+ hasta \d+", Assert.Single(Click(screen, "btnSalidasInventario")))
+        Dim documents As DataTable = Exits(connection)
+        Assert.Equal({Tag & "1", Tag & "2"}, documents.Rows.Cast(Of DataRow)().Select(Function(r) r("Observaciones2").ToString()))
+        Assert.Equal({article & " 2", other & " 1"}, Lines(connection, documents.Rows(0)).Cast(Of DataRow)().Select(Function(l) l("Codigo").ToString() & " " & CDbl(l("Cantidad")).ToString()))
+        Assert.Equal({150D, 24D}, {CDbl(documents.Rows(0)("TotalSubTotal")), CDbl(documents.Rows(0)("TotalImpuestos"))})
+    End Sub
+
+    ''' <summary>
+    ''' A stock check that fails (an article of the invoice kept without its IEPS): the error is shown
+    ''' and no exit is made, not even of the lines checked before it.
+    ''' </summary>
+    <Fact>
+    Public Sub FailedStockCheckMakesNoExit()
+        Dim article As String = "C" & Tag, other As String = "D" & Tag
+        Dim connection As String = Warehouse(6, article)
+        Functions.InsertinBook("eProduct", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Clave", other), New CLS_FieldValues("Descripcion", "Sin IEPS " & Tag),
+            New CLS_FieldValues("Exis_TeorU", 6), New CLS_FieldValues("Impuesto", 16)}, Nothing, connection)
+        InvoiceOf(Tag, 1, article, 2, other, 1)
+        Dim screen As xFEC760010 = Queried()
+        Dim view As GridView = Member(Of GridView)(screen, "GridView1")
+        Tick(view, "FolioSeries", Tag)
+
+        Dim said As List(Of String) = Click(screen, "btnSalidasInventario")
+        Assert.Equal(": Imposible Generar Documento(s)", said.Last().Substring(said.Last().IndexOf(":"c)))
+        Assert.Equal(2, said.Count)
+        Assert.Empty(Exits(connection).Rows)
+        Assert.Equal({1}, Folios(view))
+    End Sub
+
+    ''' <summary>
+    ''' An exit that cannot be saved (the department of its series missing from the warehouse): the
+    ''' error is shown and the invoice saved before it leaves the list; once the department is there,
+    ''' the invoice left makes its exit, and the one saved none again.
+    ''' </summary>
+    <Fact>
+    Public Sub FailedSaveIsShownAndTheInvoiceLeftIsSavedAfter()
+        Dim article As String = "F" & Tag, serie As String = Tag & "Z"
+        Dim connection As String = Warehouse(6, article)
+        Functions.InsertinBook("eFact_Almacen", New List(Of CLS_FieldValues) From {New CLS_FieldValues("SerieFactura", serie), New CLS_FieldValues("IDAlmacen", "700"),
+            New CLS_FieldValues("Departamento", "N" & Tag), New CLS_FieldValues("Documento", "7")}, Nothing)
+        InvoiceOf(Tag, 1, article, 2)
+        InvoiceOf(serie, 1, article, 1)
+        Dim screen As xFEC760010 = Queried()
+        Dim view As GridView = Member(Of GridView)(screen, "GridView1")
+        Tick(view, "FolioSeries", Tag)
+        Tick(view, "FolioSeries", serie)
+
+        Dim said As String = Assert.Single(Click(screen, "btnSalidasInventario"))
+        Assert.DoesNotContain("Generado", said)
+        Assert.Equal({Tag & "1"}, Exits(connection).Rows.Cast(Of DataRow)().Select(Function(r) r("Observaciones2").ToString()))
+        Assert.Empty(Folios(view))
+
+        Functions.InsertinBook(CLS_DepartamentoBAL.BookName, New List(Of CLS_FieldValues) From {New CLS_FieldValues("Clave", "N" & Tag), New CLS_FieldValues("Descripcion", "Norte " & Tag)}, Nothing, connection)
+        Assert.Equal(1, Tick(view, "FolioSeries", serie))
+        Assert.Matches("Correctamente\.\s+Folio \d+", Assert.Single(Click(screen, "btnSalidasInventario")))
+        Assert.Equal({Tag & "1", serie & "1"}, Exits(connection).Rows.Cast(Of DataRow)().Select(Function(r) r("Observaciones2").ToString()))
     End Sub
 
     ''' <summary>
