@@ -174,7 +174,8 @@ Public Class PreInvoiceSheetsTests
 
     ''' <summary>
     ''' [EXL_TMP]: the lines of two imports checked against the customers and shown, then both saved
-    ''' as one unpaid pre-invoice per folio in the series' book, with the optional columns 21 to 24.
+    ''' as one unpaid pre-invoice per folio in the series' book, with the optional columns 21 to 24; a
+    ''' sheet imported after saving is saved too.
     ''' </summary>
     <Fact>
     Public Sub InterfaceTmpSheetIsSavedAsOneUnpaidPreInvoicePerFolio()
@@ -183,7 +184,7 @@ Public Class PreInvoiceSheetsTests
         Dim number As Integer = Customer(rfc)
         Dim sucursal As Integer = Branch()
         Dim extra As New Dictionary(Of Integer, Object) From {{21, "PAGO 1"}, {22, "CTRL-" & Tag}, {23, "Obs5"}, {24, "Obs10"}}
-        Dim files As String() = {Sheet("tmp.xls", 25, Line(1, sucursal, number, rfc, 1, "A"), Line(1, sucursal, number, rfc, 2, "B")), Sheet("tmp2.xls", 25, Line(2, sucursal, number, rfc, 3, "C", extra))}
+        Dim files As String() = {Sheet("tmp.xls", 25, Line(1, sucursal, number, rfc, 1, "A"), Line(1, sucursal, number, rfc, 2, "B")), Sheet("tmp2.xls", 25, Line(2, sucursal, number, rfc, 3, "C", extra)), Sheet("tmp3.xls", 25, Line(3, sucursal, number, rfc, 4, "D"))}
         Dim shown As List(Of String) = Nothing
         Dim enabled As Boolean
 
@@ -194,6 +195,8 @@ Public Class PreInvoiceSheetsTests
                       shown = Column(Member(Of GridView)(screen, "GridView1"), "Descripcion")
                       Member(Of BarItem)(screen, "SaveBarButtonItem").PerformClick()
                       enabled = Member(Of BarItem)(screen, "SaveBarButtonItem").Enabled
+                      Member(Of BarItem)(screen, "ImportBarButtonItem").PerformClick()
+                      Member(Of BarItem)(screen, "SaveBarButtonItem").PerformClick()
                   End Sub)
 
         Assert.Equal({"Producto A", "Producto B", "Producto C"}, shown.OrderBy(Function(d) d))
@@ -203,8 +206,9 @@ Public Class PreInvoiceSheetsTests
         Assert.Equal({"A", "B"}, ops(0).Detalle.Select(Function(d) d.Identificacion))
         Assert.Equal({3D}, ops(1).Detalle.Select(Function(d) d.Cantidad))
         Assert.Equal(sucursal, ops(0).Sucursal.Id)
-        Assert.Equal({"", "CTRL-" & Tag}, ops.Select(Function(o) o.NumeroControl))
+        Assert.Equal({"", "CTRL-" & Tag, ""}, ops.Select(Function(o) o.NumeroControl))
         Assert.Equal({"Obs10", CStr(number)}, {ops(1).Observaciones10, ops(1).ExtraNumerico10.ToString()})
+        Assert.Equal("D", ops(2).Detalle.Single().Identificacion)
         Dim header As String = New CLS_Book().GetBook(serie.BookId).HeaderTableName
         Assert.False(CBool(DataAccess.SqlHelper.ExecuteScalar(String.Format("SELECT IsPaid FROM {0} WHERE NUM_DOC = {1}", header, ops(1).Id), [GLOBAL].CONFIG.SystemConnectionString)))
     End Sub
