@@ -138,10 +138,11 @@ Public Class CLS_BasicReportDAL
                             ProveedorInfo = ProveedorBAL.GetSupplier(CInt(Proveedor))
 
                             'Preguntando por el documento de Orden de compra en Estatus "N" del Proveedor
-                            DocOC = DocBAL.GetEntityObject(String.Format("{0}='{1}' and {2}='{3}' and {4}={5} and {6}={7}", "ClaveProveedor", Replace(ProveedorInfo.RFC, "'", "''"), "Estatus", "N", "TipodeDocumento", ConfigInfo.ID_OC.ToString, "Definitiva", "0"))
+                            If ProveedorInfo IsNot Nothing Then DocOC = DocBAL.GetEntityObject(String.Format("{0}='{1}' and {2}='{3}' and {4}={5} and {6}={7}", "ClaveProveedor", Replace(ProveedorInfo.RFC, "'", "''"), "Estatus", "N", "TipodeDocumento", ConfigInfo.ID_OC.ToString, "Definitiva", "0"))
                             ' An open order for the same supplier RFC is reused, meaning status N,
                             ' Definitiva 0 and type ID_OC. The new lines are appended to it
-                            ' instead of starting a second order for that supplier.
+                            ' instead of starting a second order for that supplier. A folio with
+                            ' no supplier record is not looked up and starts an order of its own.
                             If DocOC.Id > 0 Then
                                 'Si ya existia uno en "N"
                                 NewDocOC = DocOC
