@@ -292,6 +292,21 @@ Public Class ComprasTests
     End Sub
 
     ''' <summary>
+    ''' A line whose supplier folio has no supplier record still goes on a purchase order of its
+    ''' own, and the requisition is closed.
+    ''' </summary>
+    <Fact>
+    Public Sub AuthorizingALineOfAnUnknownSupplierMakesItsOrder()
+        Dim req As CLS_DocumentoGeneralInfo = Documento(5, "N", Linea("F1", 50, 4, 999999))
+        Dim texts As List(Of String) = Messages(Sub() Call New CLS_BasicReportDAL().ExecuteAutorizaOrdenCompra(req.Id))
+
+        Dim oc As CLS_DocumentoGeneralInfo = New CLS_DocumentoGeneralBAL().GetEntityObject(String.Format("DoctoOrigen = {0} AND TipodeDocumento = 2", req.Id))
+        Assert.Equal({String.Format("Se ha generado correctamente la Orden de Compra: {0} (Folio: {1})", oc.OrdendeCompra, oc.Id)}, texts)
+        Assert.Equal("F1", Assert.Single(oc.Detalle).Codigo)
+        Assert.Equal("AC", New CLS_DocumentoGeneralBAL().GetEntityObject(req.Id).Estatus)
+    End Sub
+
+    ''' <summary>
     ''' The inventory module's settings (issue type 9) and general document book, and an article in
     ''' stock (10 units worth 1500) for the fill of a requisition.
     ''' </summary>
