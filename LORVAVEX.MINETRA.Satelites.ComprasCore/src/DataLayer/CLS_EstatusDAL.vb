@@ -273,9 +273,11 @@ Public Class CLS_EstatusDAL
             If HeaderTable IsNot Nothing AndAlso HeaderTable.Rows.Count > 0 Then
                 Update(EntityObject, ConnString)
             Else
-                ' Insert sends only Clave and Descripcion, so the source Id is not written to the
-                ' new row in the target database.
-                Insert(EntityObject, ConnString)
+                ' Insert sends only Clave and Descripcion and the new row takes the target book's
+                ' next number, so the source Id is written over it for a later replication to find.
+                Dim NewId As Integer = Insert(EntityObject, ConnString)
+                Dim Target As New CLS_BaseDataObject With {.ConnectionString = ConnString}
+                Target.ExecuteNonQuery(String.Format("Update {0} set num_doc = @Id where num_doc = @NewId", sHeaderTableName), {"@Id", "@NewId"}, {EntityObject.Id, NewId})
             End If
 
             Return iresult
