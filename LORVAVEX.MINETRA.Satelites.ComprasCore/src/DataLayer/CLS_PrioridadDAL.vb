@@ -204,7 +204,11 @@ Public Class CLS_PrioridadDAL
             If Not oTable Is Nothing AndAlso oTable.Rows.Count > 0 Then
                 Update(EntityObject, ConnString)
             Else
-                Insert(EntityObject, ConnString)
+                ' The new row takes the target book's next number, so the source Id is written
+                ' over it for a later replication to find.
+                Dim NewId As Integer = Insert(EntityObject, ConnString)
+                Dim Target As New CLS_BaseDataObject With {.ConnectionString = ConnString}
+                Target.ExecuteNonQuery(String.Format("Update {0} set num_doc = @Id where num_doc = @NewId", sHeaderTableName), {"@Id", "@NewId"}, {EntityObject.Id, NewId})
             End If
             Return Result
         Catch ex As Exception
