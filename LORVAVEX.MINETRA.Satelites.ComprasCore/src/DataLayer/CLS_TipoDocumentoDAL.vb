@@ -255,7 +255,11 @@ Public Class CLS_TipoDocumentoDAL
             If Not dt Is Nothing AndAlso dt.Rows.Count > 0 Then
                 Update(EntityObject, ConnString)
             Else
-                Insert(EntityObject, ConnString)
+                ' The new row takes the target book's next number, so the source Id is written
+                ' over it for a later replication to find.
+                Dim NewId As Integer = Insert(EntityObject, ConnString)
+                Dim Target As New CLS_BaseDataObject With {.ConnectionString = ConnString}
+                Target.ExecuteNonQuery(String.Format("Update {0} set num_doc = @Id where num_doc = @NewId", strHeaderTable), {"@Id", "@NewId"}, {EntityObject.Id, NewId})
             End If
 
 
