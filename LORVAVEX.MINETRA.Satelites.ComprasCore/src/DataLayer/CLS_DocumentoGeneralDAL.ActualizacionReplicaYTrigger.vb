@@ -156,7 +156,13 @@ Partial Public Class CLS_DocumentoGeneralDAL
             If _Dt Is Nothing = False AndAlso _Dt.Rows.Count > 0 Then
                 Me.Update(EntityObject, ConnString)
             Else
-                Me.Insert(EntityObject, ConnString)
+                ' The new document and its lines take the target book's next number, so the
+                ' source Id is written over it for a later replication to find.
+                Dim _NewId As Integer = Me.Insert(EntityObject, ConnString)
+                Dim _Target As New CLS_BaseDataObject With {.ConnectionString = ConnString}
+                For Each _Table As String In {_Tbl, eBOOK.DataLayer.Functions.GetDetailTableName(CLS_DocumentoGeneralDAL.BookName, ConnString)}
+                    _Target.ExecuteNonQuery(String.Format("Update {0} set num_doc = @Id where num_doc = @NewId", _Table), {"@Id", "@NewId"}, {EntityObject.Id, _NewId})
+                Next
             End If
             ' This always returns 0, whichever branch ran; the results of Update and Insert are
             ' not passed back.
