@@ -223,6 +223,47 @@ Public Class ComprasTests
     End Sub
 
     ''' <summary>
+    ''' A status replicated into a database that lacks it keeps its number there, so replicating
+    ''' it again updates that row.
+    ''' </summary>
+    <Fact>
+    Public Sub StatusReplicatedTwiceIsOneRowUnderItsNumber()
+        Dim dal As New CLS_EstatusDAL
+        Dim status As New CLS_EstatusInfo With {.Id = 900001, .Clave = Tag, .Descripcion = "REPLICADO"}
+        dal.Replicate(status, [GLOBAL].CONFIG.SystemConnectionString)
+        status.Descripcion = "REPLICADO DE NUEVO"
+        dal.Replicate(status, [GLOBAL].CONFIG.SystemConnectionString)
+        Assert.Equal({status.Id}, dal.GetEstatus().Where(Function(e) e.Clave = Tag).Select(Function(e) e.Id).ToArray())
+        Assert.Equal("REPLICADO DE NUEVO", dal.GetEntityObject(status.Id).Descripcion)
+    End Sub
+
+    ''' <summary>
+    ''' A priority, a document type and a document with its line replicated twice into a database
+    ''' that lacks them are one row each there, under their own number.
+    ''' </summary>
+    <Fact>
+    Public Sub PrioritiesTypesAndDocumentsReplicatedTwiceAreOneRowUnderTheirNumber()
+        Dim cs As String = [GLOBAL].CONFIG.SystemConnectionString
+        Dim prioridad As New CLS_PrioridadInfo With {.Id = 900002, .Clave = Tag, .Descripcion = "REPLICADA"}
+        Dim tipo As New CLS_TipoDocumentoInfo With {.Id = 900003, .Nombre = "TIPO " & Tag, .Modificable = "N", .ControldePrecio = "N", .TipodeDocumento = 77, .NextFolio = 1, .GeneraPoliza = "N"}
+        Dim doc As New CLS_DocumentoGeneralInfo With {.Id = 900004, .TipodeDocumento = 6, .Estatus = "N", .FechaDocumento = New Date(2024, 3, 5), .FechaEntrega = New Date(2024, 3, 12), .Observaciones1 = Tag}
+        doc.Detalle.Add(Linea("G" & Tag, 10))
+        Try
+            For i As Integer = 1 To 2
+                Call New CLS_PrioridadDAL().Replicate(prioridad, cs)
+                Call New CLS_TipoDocumentoDAL().Replicate(tipo, cs)
+                Call New CLS_DocumentoGeneralDAL().Replicate(doc, cs)
+            Next
+            Assert.Equal({prioridad.Id}, New CLS_PrioridadBAL().GetPrioridad().Where(Function(p) p.Clave = Tag).Select(Function(p) p.Id).ToArray())
+            Assert.Equal({tipo.Id}, New CLS_TipoDocumentoBAL().GetTipoDocumento().Where(Function(t) t.Nombre = tipo.Nombre).Select(Function(t) t.Id).ToArray())
+            Assert.Equal({doc.Id}, New CLS_DocumentoGeneralDAL().GetDocumentosXFiltro(String.Format("Observaciones1 = '{0}'", Tag)).Select(Function(d) d.Id).ToArray())
+            Assert.Equal({doc.Id}, Sql(String.Format("SELECT num_doc FROM {0} WHERE Codigo = 'G{1}'", CLS_DocumentoGeneralDAL.DetailTableName, Tag)).Rows.Cast(Of DataRow)().Select(Function(r) CInt(r("num_doc"))).ToArray())
+        Finally
+            DataAccess.SqlHelper.ExecuteNonQuery("DELETE FROM " & CLS_TipoDocumentoDAL.HeaderTableName & " WHERE TipodeDocumento = 77", [GLOBAL].CONFIG.SystemConnectionString)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' A supplier's price of an article is written, changed and found by filter.
     ''' </summary>
     <Fact>
