@@ -42,10 +42,10 @@ namespace LORVAVEX.MINETRA.Satelites.KioskoCore.EntityObjects.Digitalizador
         private string mFileFullName = "";
         private int mFileSize;
         /// <summary>
-        /// FileData is a single byte, not a byte array, so it cannot hold a document's contents;
-        /// FileSize is stored separately and nothing ties the two together.
+        /// FileData holds a document's contents; FileSize is stored separately and nothing ties
+        /// the two together.
         /// </summary>
-        private byte mFileData;
+        private byte[] mFileData;
         private string mObservaciones;
         /// <summary>
         /// Defaults to false until set; no column value is read here.
@@ -114,7 +114,7 @@ namespace LORVAVEX.MINETRA.Satelites.KioskoCore.EntityObjects.Digitalizador
             set { mFileSize = value; } 
         }
 
-        public byte FileData 
+        public byte[] FileData 
         {
             get{ return mFileData; } 
             set { mFileData = value; } 
