@@ -325,6 +325,8 @@ Public Class xEBC570011
                                     LoadEmailTemplates()
                                 End If
                             Catch ex As Exception
+                                ' The row gets its Id back, so that it is edited or deleted again as itself.
+                                clMailTemplate.Id *= -1
                                 MessageBox.Show(ex.Message)
                             End Try
                         End If
