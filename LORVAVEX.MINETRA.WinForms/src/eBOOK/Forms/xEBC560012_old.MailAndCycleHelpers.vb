@@ -289,9 +289,9 @@ Partial Public Class xEBC560012_old
 
             SplashScreenManager1.SetWaitFormDescription("Ejecutando Proceso Terminal...")
             For i As Integer = 0 To SubSetGridView.RowCount - 1
-                ' Only rows whose Validado cell equals True are sent to the procedure. The rest
-                ' are just counted past.
-                If SubSetGridView.GetRowCellValue(i, ColumnaValidado) = True Then
+                ' Only rows whose Validado cell equals True are sent to the procedure. The rest,
+                ' an empty cell among them, are just counted past.
+                If Not IsDBNull(SubSetGridView.GetRowCellValue(i, ColumnaValidado)) AndAlso SubSetGridView.GetRowCellValue(i, ColumnaValidado) = True Then
                     Dim ht As New Hashtable
                     For Each par As CoreFoundation.eBook.EntityObjects.InternalBooks.CLS_ProgramParametersInfo In colparamsinfo
                         For Each a As GridColumn In SubSetGridView.Columns
