@@ -538,6 +538,7 @@ Partial Public Class xEBC560012_old
                 End If
             End If
         Catch ex As Exception
+            MessageBox.Show(String.Format("ProcessButtonItem_ItemClick: {0}", ex.Message))
         Finally
             SetProgramMessage("")
             ' Checked rows are cleared after every multi-select run, whether or not the process
