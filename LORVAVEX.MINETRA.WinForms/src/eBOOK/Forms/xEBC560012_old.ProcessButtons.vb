@@ -543,7 +543,7 @@ Partial Public Class xEBC560012_old
             SetProgramMessage("")
             ' Checked rows are cleared after every multi-select run, whether or not the process
             ' succeeded.
-            If m_Subset.MultiSelect Then TempGridCheckMarksSelection.ClearSelection()
+            If Not m_Subset Is Nothing AndAlso m_Subset.MultiSelect Then TempGridCheckMarksSelection.ClearSelection()
 
             Me.Cursor = Cursors.Default
         End Try
