@@ -651,7 +651,7 @@ Partial Public Class xEBC560012_old
                 ' unvalidated row aborts the whole batch.
                 For i As Integer = 0 To TempGridCheckMarksSelection.SelectedCount - 1
 
-                    If (CType(TempGridCheckMarksSelection.GetSelectedRow(i), DataRowView)(P_ColumnValidado.FieldName)) = False Then
+                    If IsDBNull(CType(TempGridCheckMarksSelection.GetSelectedRow(i), DataRowView)(P_ColumnValidado.FieldName)) OrElse (CType(TempGridCheckMarksSelection.GetSelectedRow(i), DataRowView)(P_ColumnValidado.FieldName)) = False Then
                         MessageBox.Show("Se seleccionó al menos un documento que no ha sido validado", "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Exit Sub
                     End If
