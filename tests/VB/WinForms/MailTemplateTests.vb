@@ -168,6 +168,27 @@ Public Class MailTemplateTests
     End Sub
 
     ''' <summary>
+    ''' Eliminar whose deletion fails (another table refers to the template) says why and keeps the
+    ''' template, which Eliminar deletes once nothing refers to it.
+    ''' </summary>
+    <Fact>
+    Public Sub AdminDeleteThatFailsCanBeDoneAgain()
+        Dim id As Integer = NewTemplate("Borrable " & Sec)
+        Dim cs As String = [GLOBAL].CONFIG.SystemConnectionString
+        Dim referrer As String = "PruebaPlantilla" & Sec
+        SqlHelper.ExecuteNonQuery(String.Format("CREATE TABLE {0} (Plantilla int, FOREIGN KEY (Plantilla) REFERENCES iEmailTemplates (CVE_ENC))", referrer), cs)
+        SqlHelper.ExecuteNonQuery(String.Format("INSERT INTO {0} SELECT CVE_ENC FROM iEmailTemplates WHERE NUM_DOC = {1}", referrer, id), cs)
+        Using admin As xEBC570011 = OpenAdmin()
+            Dim delete As BarItem = Member(Of BarItem)(admin, "DeleteBarButtonItem")
+            Assert.Equal(2, WithDialogs(AddressOf delete.PerformClick, Sub(dialog) dialog.DialogResult = DialogResult.Yes).Count)
+            Assert.Single(Templates())
+            SqlHelper.ExecuteNonQuery("DROP TABLE " & referrer, cs)
+            WithDialogs(AddressOf delete.PerformClick, Sub(dialog) dialog.DialogResult = DialogResult.Yes)
+            Assert.Empty(Templates())
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Editar ticks the template's recipients (two ticked in the editor are stored as one line) when
     ''' their list opens: opening and closing it unchanged and saving keeps both.
     ''' </summary>
