@@ -280,7 +280,8 @@ Public Class SubsetViewerTests
 
     ''' <summary>
     ''' A process button of the subset runs its stored procedure with the checked rows' values and
-    ''' the grid shows what it changed.
+    ''' the grid shows what it changed; one whose procedure fails says why, and one clicked once the
+    ''' viewer holds no subset does nothing.
     ''' </summary>
     <Fact>
     Public Sub ProcessButtonRunsItsProcedureOnTheCheckedRows()
@@ -297,12 +298,23 @@ Public Class SubsetViewerTests
             picture.Save(icon, Drawing.Imaging.ImageFormat.Png)
             Call New CLS_FileAttach().Save(New CLS_FileAttachInfo With {.ProgramSec = "iButtons", .IdSec = button, .AttachDate = Now, .FileName = "icono.png", .FileData = icon.ToArray(), .ContentType = "image/png"})
         End Using
+        Functions.InsertinBook("iButtons", New List(Of CLS_FieldValues) From {New CLS_FieldValues("IdConfiguracion", subsetId), New CLS_FieldValues("ProgramName", "eBC560012"),
+            New CLS_FieldValues("ProgramSectionName", "Consultas"), New CLS_FieldValues("Prompt", "Falla" & Key), New CLS_FieldValues("ProcessType", CInt(CLS_ButtonInfo.eType.Minetra)),
+            New CLS_FieldValues("MinetraOptionType", CInt(LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_OptionTypeInfo.eMinetraElement.Procedimiento))}, Nothing)
 
         Dim view As GridView = Open(New CLS_SubsetInfo With {.MultiSelect = True})
         Check(view, "uno", "tres")
         Dim group As DevExpress.XtraBars.Ribbon.RibbonPageGroup = Member(Of DevExpress.XtraBars.Ribbon.RibbonPageGroup)(Viewer, "ProcessesRibbonPageGroup")
         WithDialogs(AddressOf group.ItemLinks.Cast(Of BarItemLink)().Single(Function(l) l.Item.Caption = "Marca" & Key).Item.PerformClick, Sub(dialog) dialog.Close())
         Assert.Equal({"marcado", "dos@cliente.example", "marcado"}, {"uno", "dos", "tres"}.Select(Function(c) CStr(Cell(view, c, "Email"))))
+
+        Dim failing As BarItem = group.ItemLinks.Cast(Of BarItemLink)().Single(Function(l) l.Item.Caption = "Falla" & Key).Item
+        Assert.StartsWith("ProcessButtonItem_ItemClick: ", WithDialogs(AddressOf failing.PerformClick, Sub(dialog) dialog.Close()).Single())
+        Dim subset As CLS_SubsetInfo = Viewer.SubSet
+        Viewer.SubSet = Nothing
+        Assert.Empty(WithDialogs(AddressOf failing.PerformClick, Sub(dialog) dialog.Close()))
+        Assert.Equal(Cursors.Default, Viewer.Cursor)
+        Viewer.SubSet = subset
     End Sub
 
     ''' <summary>
@@ -363,6 +375,23 @@ Public Class SubsetViewerTests
         cycle.AutoFinalizaProceso = True
         OpenOnCycle(cycle)
         Assert.Equal({"terminado", "terminado", "tres@cliente.example"}, {"uno", "dos", "tres"}.Select(Function(c) CStr(Stored(c)("Email"))))
+    End Sub
+
+    ''' <summary>
+    ''' A document whose validation mark is empty is not validated: the cycle that ends by itself passes
+    ''' over it to the validated ones after it, and Terminar Ciclo says so when it is checked.
+    ''' </summary>
+    <Fact>
+    Public Sub EmptyValidationMarkIsNotValidated()
+        SqlHelper.ExecuteNonQuery(String.Format("UPDATE {0}ENC SET Validado = NULL WHERE Clave = 'uno'", Key), [GLOBAL].CONFIG.SystemConnectionString)
+        Dim cycle As CLS_CicloDeFirmasInfo = NewCycle(CLS_CicloDeFirmasInfo.eTipoDeCiclo.Autorizador, {New Object() {"AUT", 1, "UP"}}, TerminalProcedure())
+        cycle.AutoFinalizaProceso = True
+        Dim view As GridView = Nothing
+        Assert.Empty(WithDialogs(Sub() view = OpenOnCycle(cycle), Sub(dialog) dialog.Close()))
+        Assert.Equal({"uno@cliente.example", "terminado", "tres@cliente.example"}, {"uno", "dos", "tres"}.Select(Function(c) CStr(Stored(c)("Email"))))
+        Check(view, "uno", "dos")
+        Assert.Equal({"Se seleccionó al menos un documento que no ha sido validado"}, Click("TerminarCicloBarButtonItem"))
+        Assert.Equal("uno@cliente.example", Stored("uno")("Email"))
     End Sub
 
     ''' <summary>
