@@ -1615,8 +1615,9 @@ Namespace BusinessLayer
         End Function
 
         ''' <summary>
-        ''' Builds the original string by writing an XSLT resource and an output file into eFactTMP,
-        ''' transforming the XML, and reading the result back. Neither temp file is deleted here.
+        ''' Builds the original string of a 3.2 file by writing the 3.2 XSLT resource and an output
+        ''' file into eFactTMP, transforming the XML, and reading the result back. Neither temp file
+        ''' is deleted here. A 3.3 file takes CLS_SelloDigitalBAL.CadenaOriginal instead.
         ''' </summary>
         Private Function GetOriginalString(ByVal XMLPath As String, numrnd As Integer) As String
 
@@ -1667,6 +1668,9 @@ Namespace BusinessLayer
                 Dim facHandl As New FacturaHandler
 
                 TFDV = facHandl.GetDocumentAttribute(xmlDoc, "version")
+                ' A CFDI 3.3 names its version "Version", and no 3.3 stylesheet ships: its original
+                ' string follows the 3.3 rule the issuing uses. The stylesheet below is the 3.2 one.
+                If facHandl.GetDocumentAttribute(xmlDoc, "Version") = "3.3" Then Return CLS_SelloDigitalBAL.CadenaOriginal(XDocument.Parse(XML).Root)
                 If Not System.IO.Directory.Exists(DirTmp) Then
 
                     System.IO.Directory.CreateDirectory(DirTmp)
