@@ -24,21 +24,31 @@ Namespace BusinessLayer
 
         ''' <summary>
         ''' Returns 0 on success; every failure reaches the caller as an exception. The same file is
-        ''' read three times: as a cfdv3_3 object, as a DataSet in CreateNominaObject, and as raw
-        ''' text inside CreateComprobante33.
+        ''' read four times: as a DataSet for its version, as a cfdv3_3 or cfdv3_2 object, as a
+        ''' DataSet in CreateNominaObject, and as raw text inside CreateComprobante33 or
+        ''' CreateComprobante.
         ''' </summary>
         Function ImportXML(FileName As String) As Integer
 
             Try
-                ' Because this variable is typed cfdv3_3, the call below binds to the cfdv3_3
-                ' overload of CreateRecibosBookDataSet at compile time.
-                Dim oComprobante33 As cfdv3_3.Comprobante = cfdv3_3.Comprobante.LoadFromFile(FileName)
+                ' The version picks the model as GetXmlFileInfo decides it: "3.3" exactly, else
+                ' 3.2. Each variable is typed, so each call below binds to its own overload of
+                ' CreateRecibosBookDataSet at compile time.
+                Dim xmlDoc As New DataSet
+                xmlDoc.ReadXml(FileName)
+                Dim Version33 As Boolean = xmlDoc.Tables("Comprobante").Rows(0).Item("Version").ToString() = "3.3"
 
                 Dim nomina As NominaEntity = CreateNominaObject(FileName)
 
                 If nomina IsNot Nothing Then
 
-                    CreateRecibosBookDataSet(oComprobante33, nomina, FileName)
+                    If Version33 Then
+                        Dim oComprobante33 As cfdv3_3.Comprobante = cfdv3_3.Comprobante.LoadFromFile(FileName)
+                        CreateRecibosBookDataSet(oComprobante33, nomina, FileName)
+                    Else
+                        Dim oComprobante32 As cfdv3_2.Comprobante = cfdv3_2.Comprobante.LoadFromFile(FileName)
+                        CreateRecibosBookDataSet(oComprobante32, nomina, FileName)
+                    End If
 
 
                 Else
