@@ -119,6 +119,15 @@ Namespace Interfaces
                                 ' the loop reaches ClaveNomina the value is already set on Row.
                                 CreateClaveNomina(Row)
 
+                                ' A blank cell reads as DBNull. In a column the header table has, it
+                                ' becomes the empty text it shows, so validateFields runs the rules
+                                ' for an empty value (RegistroPatronal with TipoContrato 01 to 08,
+                                ' Banco with an account), and a rule reading another blank column
+                                ' reads it as text.
+                                For Each columna As DataColumn In dt.Columns
+                                    If IsDBNull(Row(columna)) AndAlso NewCEMUA_HeaderRow.Table.Columns.Contains(columna.ColumnName) Then Row(columna) = String.Empty
+                                Next
+
                                 For Each columna As DataColumn In dt.Columns
                                     ' Kept outside the loop so that, when any step throws, the
                                     ' Catch can name the column being processed.
@@ -218,11 +227,11 @@ Namespace Interfaces
                                     End If
 
                                     ' validateFields runs only for columns that also exist in the
-                                    ' header table and are not DBNull, so a spreadsheet column the
-                                    ' header table lacks is copied nowhere and never checked. It
-                                    ' also runs before the copy below, so the header receives the
-                                    ' padded and trimmed values that validateFields writes back
-                                    ' into Row.
+                                    ' header table (their blank cells are empty text by now), so a
+                                    ' spreadsheet column the header table lacks is copied nowhere
+                                    ' and never checked. It also runs before the copy below, so the
+                                    ' header receives the padded and trimmed values that
+                                    ' validateFields writes back into Row.
                                     If NewCEMUA_HeaderRow.Table.Columns.Contains(columna.ColumnName) AndAlso Not IsDBNull(Row(columna.ColumnName)) Then
                                         ' A required column that was found empty skips
                                         ' validateFields. That is why the catalog checks for
@@ -260,10 +269,10 @@ Namespace Interfaces
                                         End If
                                     Else
                                         ' Reached only when the header table has no column with
-                                        ' this name, because a DBNull value in an existing column
-                                        ' is already excluded by the inner check. Spreadsheet
-                                        ' columns FormaDePago and MetodoDePago are mapped to the
-                                        ' header's FormaPago and MetodoPago names here.
+                                        ' this name: a blank cell of an existing column is empty
+                                        ' text by now. Spreadsheet columns FormaDePago and
+                                        ' MetodoDePago are mapped to the header's FormaPago and
+                                        ' MetodoPago names here.
                                         If Not IsDBNull(Row(columna.ColumnName)) Then
                                             Select Case columna.ColumnName.ToUpper
                                                 Case "FORMADEPAGO"
