@@ -644,7 +644,7 @@ Namespace Interfaces
                     End If
                 Case "DIASHORASEXTRA"
                     If Row("TipoMovimiento").ToString.Trim = "H" AndAlso
-                        (String.IsNullOrWhiteSpace(Row("DiasHorasExtra")) OrElse Val(Row("DiasHorasExtra") = 0) <> 0) Then
+                        (String.IsNullOrWhiteSpace(Row("DiasHorasExtra")) OrElse Val(Row("DiasHorasExtra").ToString.Trim) <= 0.0) Then
                         Dim ErrorMessage As String = "Verificar el campo DiasHorasExtra " &
                             "del NumEmpleado [" & Row("NumEmpleado").ToString.Trim &
                             "] debe ser mayor a cero. "
