@@ -377,6 +377,35 @@ Public Class ReciboNetTests
         Assert.Equal(41L, New LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer.CLS_SerieBAL().GetSeriesBySerie(Tag).NextFolio)
         ' The file is now in the database: its preview says so.
         Assert.Equal("Ya existe el comprobante en la base de datos.", New CLS_ImportXml2ReciboBAL().GetXmlFileInfo(VistaPrevia().NewRow(), file)("ResultMessage").ToString())
+        ' Its original string is the 3.3 one.
+        Assert.StartsWith("||3.3|" & Tag & "|41|2017-01-15T10:00:00|99|00001000000400000000|1000.00|", voucher.OriginalString)
+
+        ' A stamped 3.2 file (payroll complement 1.1) that the preview accepts is saved through the 3.2 model.
+        uuid = Guid.NewGuid().ToString().ToUpperInvariant()
+        file = Path.Combine(Folder, "recibo32.xml")
+        IO.File.WriteAllText(file, String.Format(
+"<?xml version=""1.0"" encoding=""utf-8""?>
+<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" xmlns:nomina=""http://www.sat.gob.mx/nomina"" xmlns:tfd=""http://www.sat.gob.mx/TimbreFiscalDigital"" version=""3.2"" serie=""{0}"" folio=""7"" fecha=""2017-01-15T10:00:00"" sello=""SELLO"" formaDePago=""En una sola exhibicion"" noCertificado=""00001000000400000000"" subTotal=""1000.00"" descuento=""100.00"" Moneda=""MXN"" total=""900.00"" tipoDeComprobante=""egreso"" metodoDePago=""NA"" LugarExpedicion=""MONTERREY"">
+ <cfdi:Emisor rfc=""{1}"" nombre=""EMPRESA""><cfdi:DomicilioFiscal calle=""CALLE UNO"" municipio=""MONTERREY"" estado=""NUEVO LEON"" pais=""MEXICO"" codigoPostal=""64000""/><cfdi:ExpedidoEn pais=""MEXICO"" codigoPostal=""64000""/><cfdi:RegimenFiscal Regimen=""601""/></cfdi:Emisor>
+ <cfdi:Receptor rfc=""PEPJ800101AB1"" nombre=""JUAN PEREZ""><cfdi:Domicilio pais=""MEXICO""/></cfdi:Receptor>
+ <cfdi:Conceptos><cfdi:Concepto cantidad=""1"" unidad=""ACT"" descripcion=""Pago de nomina"" valorUnitario=""1000.00"" importe=""1000.00""/></cfdi:Conceptos>
+ <cfdi:Impuestos totalImpuestosRetenidos=""100.00""><cfdi:Retenciones><cfdi:Retencion impuesto=""ISR"" importe=""100.00""/></cfdi:Retenciones></cfdi:Impuestos>
+ <cfdi:Complemento>
+  <nomina:Nomina Version=""1.1"" RegistroPatronal=""A1234567890"" NumEmpleado=""15"" CURP=""PEPJ800101HNLRRN09"" TipoRegimen=""2"" FechaPago=""2017-01-15"" FechaInicialPago=""2017-01-01"" FechaFinalPago=""2017-01-15"" NumDiasPagados=""15"" PeriodicidadPago=""quincenal"">
+   <nomina:Percepciones TotalGravado=""900"" TotalExento=""100""><nomina:Percepcion TipoPercepcion=""001"" Clave=""001"" Concepto=""Sueldo"" ImporteGravado=""900"" ImporteExento=""100""/></nomina:Percepciones>
+   <nomina:Deducciones TotalGravado=""100"" TotalExento=""0""><nomina:Deduccion TipoDeduccion=""002"" Clave=""002"" Concepto=""ISR"" ImporteGravado=""100"" ImporteExento=""0""/></nomina:Deducciones>
+  </nomina:Nomina>
+  <tfd:TimbreFiscalDigital version=""1.0"" UUID=""{2}"" FechaTimbrado=""2017-01-15T10:05:00"" selloCFD=""S"" noCertificadoSAT=""1"" selloSAT=""S""/>
+ </cfdi:Complemento>
+</cfdi:Comprobante>", Tag, voucher.EmisorRFC, uuid))
+        Assert.Equal(ShowInXml.Valid.ToString(), New CLS_ImportXml2ReciboBAL().GetXmlFileInfo(VistaPrevia().NewRow(), file)("IsValid").ToString())
+        Assert.Equal(0, New CLS_ImportXml2ReciboBAL().ImportXML(file))
+        voucher = New ComprobanteBAL().GetComprobante(uuid)
+        Assert.Equal({"3.2", "PEPJ800101AB1", "900"}, {voucher.Version, voucher.ReceptorRfc, voucher.Total.ToString("0")})
+        Assert.StartsWith("||3.2|2017-01-15T10:00:00|egreso|", voucher.OriginalString)
+        rows = New CLS_ReciboBAL().GetRecibosBySeriesFolios(Tag & "7")
+        Assert.Equal(2, rows.Rows.Count)
+        Assert.All(rows.Select(), Sub(r) Assert.Equal(voucher.Id, CInt(r("ComprobanteId"))))
     End Sub
 
     ''' <summary>
