@@ -310,7 +310,7 @@ Public Class ReciboNetTests
         Dim columns As String() = {"RFC", "NumEmpleado", "RazonSocial", "Moneda", "FormaDePago", "MetodoDePago", "FechaPago", "FechaInicialPago", "FechaFinalPago",
                                    "NumDiasPagados", "ConceptoPago", "TipoNomina", "TipoContrato", "TipoRegimen", "CURP", "PeriodicidadPago", "ClaveEntFed",
                                    "RegistroPatronal", "Banco", "CuentaBancaria", "TipoMovimiento", "TipoPercepcion_Deduccion", "Clave", "Concepto",
-                                   "ImporteGravado", "ImporteExento", "Subtotal", "Total"}
+                                   "ImporteGravado", "ImporteExento", "Subtotal", "Total", "DiasHorasExtra", "TipoHorasExtra"}
         ' The employee number and the dates are typed cells, as in a workbook made by hand.
         For Each column As String In columns
             sheet.Columns.Add(column, If(column = "NumEmpleado", GetType(Integer), If(column.StartsWith("Fecha"), GetType(Date), GetType(String))))
@@ -320,6 +320,9 @@ Public Class ReciboNetTests
                        "PEPJ800101HNLRRN09", "4", "NLE", "A1234567890", "2", "002010077777777771", "P", "1", "1", "Sueldo", "900.00", "100.00", "1000.00", "900.00")
         sheet.Rows.Add("PEPJ800101AB1", empleado, "JUAN PEREZ", "MXN", "99", "PUE", "15/01/2017", "01/01/2017", "15/01/2017", "15", "Quincena", "O", "01", "02",
                        "", "04", "NLE", "A1234567890", "999", "002010077777777772", "D", "002", "002", "ISR", "100.00", "0", "1000.00", "900.00")
+        ' Blank cells the rules ask for (the employer registration of contract 01, the bank of an account) and negative days.
+        sheet.Rows.Add("PEPJ800101AB1", empleado, "JUAN PEREZ", "MXN", "99", "PUE", "15/01/2017", "01/01/2017", "15/01/2017", "15", "Quincena", "O", "01", "02",
+                       "PEPJ800101HNLRRN09", "04", "NLE", Nothing, Nothing, "12345678901", "H", "019", "019", "Horas extra", "100.00", "0", "1000.00", "900.00", "-2", "01")
         Dim file As String = Path.Combine(Folder, "nomina.xlsx")
         BusinessLayer.CLS_Excel.Save2ExcelFile(sheet, file)
 
@@ -329,7 +332,7 @@ Public Class ReciboNetTests
         importer.SaveDocument(data)
 
         Dim rows As DataRow() = Recibos(CInt(data.HeaderTable.Rows(0)("IdBitacora")))
-        Assert.Equal(2, rows.Length)
+        Assert.Equal(3, rows.Length)
         Assert.Equal("PEPJ800101AB1" & empleado & "2017010120170115Quincena", rows(0)("ClaveNomina").ToString())
         Assert.Equal("002", rows(0)("Banco").ToString())
         Assert.Equal("001", rows(0)("TipoPercepcion_Deduccion").ToString())
@@ -338,7 +341,10 @@ Public Class ReciboNetTests
         Assert.Contains("CURP", rows(1)("ErrorMessage").ToString())
         Assert.Contains("no existe en el catalogo de bancos", rows(1)("ErrorMessage").ToString())
         Assert.Contains("control de la CLABE es incorrecto", rows(1)("ErrorMessage").ToString())
-        Assert.Equal(2, New CLS_BitacoraBAL().GetentityObject(CInt(rows(0)("IdBitacora"))).NumRegistros)
+        Assert.Contains("no debe ir vacio si el TipoContrato es entre 01 y 08", rows(2)("ErrorMessage").ToString())
+        Assert.Contains("el campo banco esta vacio y especifico una cuenta bancaria", rows(2)("ErrorMessage").ToString())
+        Assert.Contains("DiasHorasExtra del NumEmpleado " & empleado & " debe ser mayor a cero", rows(2)("ErrorMessage").ToString())
+        Assert.Equal(3, New CLS_BitacoraBAL().GetentityObject(CInt(rows(0)("IdBitacora"))).NumRegistros)
     End Sub
 
     <Fact>
