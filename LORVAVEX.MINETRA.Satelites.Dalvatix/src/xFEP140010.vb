@@ -112,9 +112,12 @@ Public Class xFEP140010
 
                         SplashScreenManager1.SetWaitFormDescription("Espere por Favor.." & i + 1 & " de " & CheckMarkSelection.SelectedCount)
 
-                        ' codigo and Costo are declared outside both loops. A missing attribute
-                        ' keeps the value from the previous line or invoice.
+                        ' codigo and Costo are declared outside both loops and start again from
+                        ' "" and 0 on each line, so a missing attribute keeps no value from the
+                        ' previous line or invoice.
                         For Each row As DataRow In oDataSet.Tables("Concepto").Rows
+                            codigo = ""
+                            Costo = 0
                             ' Contains gives a Boolean; ToString makes it "True" or "False", which
                             ' VB converts back for the If.
                             If oDataSet.Tables("Concepto").Columns.Contains("noIdentificacion").ToString Then
