@@ -71,8 +71,7 @@ Public Class xFEC700010
                 Dim obal As New CLS_PrintRuleBAL()
                 m_RuleInfo.Nombre = Me.txtNombre.Text
                 m_RuleInfo.TemplateName = Me.lupePlantilla.Text
-                ' ValidaDatos does not check the template; with none chosen EditValue is Nothing
-                ' and CInt gives 0.
+                ' ValidaDatos has checked that a template is chosen, so EditValue holds its NUM_DOC.
                 m_RuleInfo.TemplateId = CInt(Me.lupePlantilla.EditValue)
                 ' The spin editor allows only whole numbers up to 99, and ClearControls resets it
                 ' to 1.
@@ -338,8 +337,8 @@ Public Class xFEC700010
     End Sub
 
     ''' <summary>
-    ''' Checks name, printer and at least one condition; after an exception the function returns the
-    ''' default False.
+    ''' Checks name, printer, at least one condition and the template; after an exception the function
+    ''' returns the default False.
     ''' </summary>
     Private Function ValidaDatos() As Boolean
         Try
@@ -358,6 +357,12 @@ Public Class xFEC700010
             Dim dt As DataTable = CType(Me.FieldsGridControl.DataSource, DataTable)
             If dt.Rows.Count <= 0 Then
                 MessageBox.Show("Seleccione por lo menos un campo para condición.", "Presione el botón para continuar", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Return False
+            End If
+
+            If Me.lupePlantilla.EditValue Is Nothing OrElse IsDBNull(Me.lupePlantilla.EditValue) Then
+                MessageBox.Show("Seleccione Plantilla de Impresión", "Presione el botón para continuar", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                lupePlantilla.Focus()
                 Return False
             End If
 
