@@ -350,6 +350,30 @@ Public Class InvoiceProcessesTests
     End Sub
 
     ''' <summary>
+    ''' Two invoices rebuilt together, the second's concept without a code: its pre-invoice's line keeps
+    ''' its unit value, and takes nothing under the first invoice's code.
+    ''' </summary>
+    <Fact>
+    Public Sub ConceptWithoutCodeTakesNoneFromTheInvoiceBefore()
+        Dim serie As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(Tag)
+        Dim operations As New List(Of Integer)
+        For Each folio As Integer In {31, 32}
+            Dim op As New CLS_OperacionInfo With {.FechaFactura = New Date(2014, 5, 10)}
+            op.Detalle.Add(New CLS_OperacionDetalleInfo With {.Identificacion = "A1", .Cantidad = 2, .ValorUnitario = 10, .Importe = 20, .Descripcion = "Uno"})
+            operations.Add(New LORVAVEX.MINETRA.Satelites.Dalvatix.CLS_OperacionBAL().Save(serie, op))
+            Dim info As CLS_ComprobanteInfo = Voucher(folio, New Date(2014, 5, 11, 9, 0, 0))
+            info.OperationId = operations.Last()
+            info.OperationBookId = serie.BookId
+            info.CFDXML = "<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3""><cfdi:Conceptos><cfdi:Concepto cantidad=""2"" " & If(folio = 31, "noIdentificacion=""A1"" ", "") &
+                "descripcion=""Uno"" valorUnitario=""" & folio & """ importe=""" & 2 * folio & """ /></cfdi:Conceptos></cfdi:Comprobante>"
+            Call New CLS_ComprobanteBAL().Save(info)
+        Next
+
+        Assert.Contains("Reconstruidos: Pre-facturas Reconstruidas: 1", Rebuild(True))
+        Assert.Equal({31D, 10D}, operations.Select(Function(id) New LORVAVEX.MINETRA.Satelites.Dalvatix.CLS_OperacionBAL().GetOperacion(serie, id).Detalle.Single().ValorUnitario))
+    End Sub
+
+    ''' <summary>
     ''' Rebuilding with no invoice ticked: the user is told, and nothing is rebuilt.
     ''' </summary>
     <Fact>
