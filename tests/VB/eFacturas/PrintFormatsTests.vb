@@ -77,7 +77,7 @@ Public Class PrintFormatsTests
     End Sub
 
     ''' <summary>
-    ''' The rule's checks: no printer chosen, or no condition, and nothing is saved.
+    ''' The rule's checks: no printer chosen, no condition, or no template, and nothing is saved.
     ''' </summary>
     <Fact>
     Public Sub PrintRuleWithoutPrinterOrConditionIsNotSaved()
@@ -92,6 +92,11 @@ Public Class PrintFormatsTests
         Dim printers As ComboBoxEdit = Member(Of ComboBoxEdit)(screen, "cmbPrinterList")
         printers.SelectedIndex = printers.Properties.Items.IndexOf(Printer)
         Assert.Contains("Presione el botón para continuar: Seleccione por lo menos un campo para condición.", Answering(AddressOf save.PerformClick))
+        Dim fields As ListBoxControl = Member(Of ListBoxControl)(screen, "lstFields")
+        fields.SelectedItem = "CFD.FolioSeries"
+        DoubleClick(fields)
+        Member(Of GridView)(screen, "FieldsGridView").SetRowCellValue(0, "RuleFieldValue", Tag)
+        Assert.Contains("Presione el botón para continuar: Seleccione Plantilla de Impresión", Answering(AddressOf save.PerformClick))
         Assert.Empty(New CLS_PrintRuleBAL().GetPrintRulesTable().Select("RuleName = 'Sin " & Tag & "'"))
     End Sub
 
