@@ -260,7 +260,8 @@ Public Class InvoiceProcessesTests
 
     ''' <summary>
     ''' Sending to the customer (A. Enviar CFD a Cliente): the month's invoices listed, the focused one
-    ''' previewed, then mailed with its XML because its customer has an addenda type; it is then sent.
+    ''' previewed, then mailed with its XML because its customer has an addenda type; it is then sent,
+    ''' and sending it again asks first.
     ''' </summary>
     <Fact>
     Public Sub InvoiceIsPreviewedAndSentToItsAddendaCustomer()
@@ -278,6 +279,9 @@ Public Class InvoiceProcessesTests
         Dim mail As String = Assert.Single(Mails("cliente" & Tag & "@example.com"))
         Assert.Contains(Tag & "21.xml", mail)
         Assert.True(Stored(info).IsSent)
+        ' Sent again: the user is asked first (answered Yes here), then it is mailed once more.
+        Assert.Equal({"Pregunta: El comprobante ya fue enviado previamente. ¿Desea continuar de todas formas?"}, Click(screen, "Send2CustomerBarLargeButtonItem"))
+        Assert.Equal(2, Mails("cliente" & Tag & "@example.com").Count)
     End Sub
 
     ''' <summary>
