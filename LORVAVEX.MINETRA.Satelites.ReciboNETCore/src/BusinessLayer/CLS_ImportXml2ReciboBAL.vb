@@ -24,21 +24,31 @@ Namespace BusinessLayer
 
         ''' <summary>
         ''' Returns 0 on success; every failure reaches the caller as an exception. The same file is
-        ''' read three times: as a cfdv3_3 object, as a DataSet in CreateNominaObject, and as raw
-        ''' text inside CreateComprobante33.
+        ''' read four times: as a DataSet for its version, as a cfdv3_3 or cfdv3_2 object, as a
+        ''' DataSet in CreateNominaObject, and as raw text inside CreateComprobante33 or
+        ''' CreateComprobante.
         ''' </summary>
         Function ImportXML(FileName As String) As Integer
 
             Try
-                ' Because this variable is typed cfdv3_3, the call below binds to the cfdv3_3
-                ' overload of CreateRecibosBookDataSet at compile time.
-                Dim oComprobante33 As cfdv3_3.Comprobante = cfdv3_3.Comprobante.LoadFromFile(FileName)
+                ' The version picks the model as GetXmlFileInfo decides it: "3.3" exactly, else
+                ' 3.2. Each variable is typed, so each call below binds to its own overload of
+                ' CreateRecibosBookDataSet at compile time.
+                Dim xmlDoc As New DataSet
+                xmlDoc.ReadXml(FileName)
+                Dim Version33 As Boolean = xmlDoc.Tables("Comprobante").Rows(0).Item("Version").ToString() = "3.3"
 
                 Dim nomina As NominaEntity = CreateNominaObject(FileName)
 
                 If nomina IsNot Nothing Then
 
-                    CreateRecibosBookDataSet(oComprobante33, nomina, FileName)
+                    If Version33 Then
+                        Dim oComprobante33 As cfdv3_3.Comprobante = cfdv3_3.Comprobante.LoadFromFile(FileName)
+                        CreateRecibosBookDataSet(oComprobante33, nomina, FileName)
+                    Else
+                        Dim oComprobante32 As cfdv3_2.Comprobante = cfdv3_2.Comprobante.LoadFromFile(FileName)
+                        CreateRecibosBookDataSet(oComprobante32, nomina, FileName)
+                    End If
 
 
                 Else
@@ -1615,8 +1625,9 @@ Namespace BusinessLayer
         End Function
 
         ''' <summary>
-        ''' Builds the original string by writing an XSLT resource and an output file into eFactTMP,
-        ''' transforming the XML, and reading the result back. Neither temp file is deleted here.
+        ''' Builds the original string of a 3.2 file by writing the 3.2 XSLT resource and an output
+        ''' file into eFactTMP, transforming the XML, and reading the result back. Neither temp file
+        ''' is deleted here. A 3.3 file takes CLS_SelloDigitalBAL.CadenaOriginal instead.
         ''' </summary>
         Private Function GetOriginalString(ByVal XMLPath As String, numrnd As Integer) As String
 
@@ -1667,6 +1678,9 @@ Namespace BusinessLayer
                 Dim facHandl As New FacturaHandler
 
                 TFDV = facHandl.GetDocumentAttribute(xmlDoc, "version")
+                ' A CFDI 3.3 names its version "Version", and no 3.3 stylesheet ships: its original
+                ' string follows the 3.3 rule the issuing uses. The stylesheet below is the 3.2 one.
+                If facHandl.GetDocumentAttribute(xmlDoc, "Version") = "3.3" Then Return CLS_SelloDigitalBAL.CadenaOriginal(XDocument.Parse(XML).Root)
                 If Not System.IO.Directory.Exists(DirTmp) Then
 
                     System.IO.Directory.CreateDirectory(DirTmp)

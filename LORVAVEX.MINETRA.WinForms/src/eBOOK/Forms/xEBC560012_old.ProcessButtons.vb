@@ -538,11 +538,12 @@ Partial Public Class xEBC560012_old
                 End If
             End If
         Catch ex As Exception
+            MessageBox.Show(String.Format("ProcessButtonItem_ItemClick: {0}", ex.Message))
         Finally
             SetProgramMessage("")
             ' Checked rows are cleared after every multi-select run, whether or not the process
             ' succeeded.
-            If m_Subset.MultiSelect Then TempGridCheckMarksSelection.ClearSelection()
+            If Not m_Subset Is Nothing AndAlso m_Subset.MultiSelect Then TempGridCheckMarksSelection.ClearSelection()
 
             Me.Cursor = Cursors.Default
         End Try
