@@ -638,12 +638,18 @@ Module MOD_General
             Dim splashScreenManager As New DevExpress.XtraSplashScreen.SplashScreenManager()
             DevExpress.XtraSplashScreen.SplashScreenManager.ShowForm(GetType(WaitForm1))
             Dim CertificadoBll As New CLS_CertificadoBAL
-            ' The success message appears while the wait form is still up. The wait form closes
-            ' after that message is dismissed, or straight away when the download returns False.
-            If CertificadoBll.DownloadCertificatesFromSAT Then
-                MessageBox.Show("Se registraron los certificados correctamente.")
-            End If
-            DevExpress.XtraSplashScreen.SplashScreenManager.CloseForm()
+            ' The success message, or a failure's, appears while the wait form is still up. The
+            ' wait form closes after that message is dismissed, or straight away when the download
+            ' returns False.
+            Try
+                If CertificadoBll.DownloadCertificatesFromSAT Then
+                    MessageBox.Show("Se registraron los certificados correctamente.")
+                End If
+            Catch ex As Exception
+                MessageBox.Show(String.Format("PerformDownloadCertificates: {0}", ex.Message))
+            Finally
+                DevExpress.XtraSplashScreen.SplashScreenManager.CloseForm()
+            End Try
         End If
     End Sub
 
