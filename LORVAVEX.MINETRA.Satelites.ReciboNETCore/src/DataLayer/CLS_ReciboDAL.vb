@@ -776,9 +776,7 @@ Namespace DataLayer
                 Dim Sql As String = String.Format("Update eRecibos Set IsCanceled = 1, ClaveNomina = '', IsCancelledInGuardata = 1 where ComprobanteId = {0} and ComprobanteBookId = {1} and RFC = '{2}' and num_Doc >0 select @@RowCount", ComprobanteId, ComprobanteBookId, SqlText(RFC))
                 Return LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteScalar(Sql, Me.ConnectionString)
             Catch ex As Exception
-                ' Any failure returns Nothing, which becomes 0 for an Integer result. A caller
-                ' cannot tell a failed statement from one that matched no rows.
-                Return Nothing
+                Throw New System.Exception(ex.Message)
             End Try
         End Function
         ''' <summary>
