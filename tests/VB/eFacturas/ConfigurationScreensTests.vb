@@ -133,18 +133,22 @@ Public Class ConfigurationScreensTests
 
     ''' <summary>
     ''' The SAT's lists, as downloaded: Listado Sellos y Folios SAT shows the seals or the folios of an RFC, Lista
-    ''' folios SAT the folios of an RFC and a series.
+    ''' folios SAT the folios of an RFC and a series. Descarga Certificados reports a list it cannot download
+    ''' and closes its wait form.
     ''' </summary>
     <Fact>
     Public Sub SatListsShowTheRowsOfTheirFilters()
         Dim rfc As String = "SAT" & Tag & "AB1"
         Dim sat As String = IO.Path.Combine(Environment.GetEnvironmentVariable("SAT_FTP_DIR"), "agti_servicio_ftp", "verifica_comprobante_ftp")
+        IO.File.Delete(IO.Path.Combine(sat, "CSD.txt"))
+        Assert.StartsWith(": PerformDownloadCertificates: CLS_CertificadoBAL.DownloadCertificatesFromSAT: ", Click(Main, "DescargaCertificadosBButtonItm").Last())
+        Assert.Empty(Application.OpenForms.OfType(Of DevExpress.XtraWaitForm.WaitForm)())
         IO.File.WriteAllLines(IO.Path.Combine(sat, "CSD.txt"), {"no_serie|fec_inicial_cert|fec_final_cert|RFC|edo_certificado",
             "30001" & Tag & "|2020-01-01 00:00:00|2030-01-01 00:00:00|" & rfc & "|A", "30002" & Tag & "|2020-01-01 00:00:00|2030-01-01 00:00:00|" & rfc & "|R",
             "30003" & Tag & "|2020-01-01 00:00:00|2030-01-01 00:00:00|OTR010101AB1|A"})
         IO.File.WriteAllLines(IO.Path.Combine(sat, "foliosCFD.txt"), {"RFC|NoAprobacion|AnoAprobacion|Serie|FolioInicial|FolioFinal",
             rfc & "|11|2011|A|1|500", rfc & "|12|2012|B|501|900", "OTR010101AB1|13|2013|A|1|100"})
-        Call New CLS_CertificadoBAL().DownloadCertificatesFromSAT()
+        Assert.Equal(": Se registraron los certificados correctamente.", Click(Main, "DescargaCertificadosBButtonItm").Last())
         Call New CLS_SerieBAL().DownloadFoliosFromSAT()
 
         Use(Of xFEC230310)("ListaSellosFoliosBButtonItm",
