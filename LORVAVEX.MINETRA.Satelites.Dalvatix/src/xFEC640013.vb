@@ -279,6 +279,8 @@ Public Class xFEC640013
                 dr("Procesado") = 0
                 ' The ID is the folio cell trimmed, so " 7" and "7" fall in the same folio.
                 If dt.Columns.Contains("ID") Then dr("ID") = dr(0).ToString().Trim()
+                ' A folio no longer in the grid was saved by an earlier click and is not saved again.
+                If dtFILES.Select(String.Format("Folio = {0}", Val(dr("ID")))).Length = 0 Then dr("Procesado") = 1
 
 
             Next
@@ -328,7 +330,7 @@ Public Class xFEC640013
                                         MessageBoxButtons.OK,
                                         MessageBoxIcon.Information)
                                 ' Throwing stops the whole save. Folios already saved through
-                                ' OperacionBAL.Save before this point stay saved.
+                                ' OperacionBAL.Save before this point have left the grid.
                                 Throw New Exception
                             End If
 
@@ -382,6 +384,11 @@ Public Class xFEC640013
                         ' Save returns the num_doc of the new header row, which the update below
                         ' uses to mark it unpaid in the book's header table.
                         Dim NUM_DOC As Integer = OperacionBAL.Save(Serie, Operacion)
+                        ' The saved folio leaves the grid, so saving again after a later folio fails
+                        ' does not store it twice.
+                        For Each drOld As DataRow In dtFILES.Select(String.Format("Folio = {0}", Val(ID)))
+                            dtFILES.Rows.Remove(drOld)
+                        Next
 
                         'obtenemos el eBook
                         Dim eBookBAL As New CLS_Book
