@@ -274,11 +274,12 @@ Public Class ImportScreensTests
 
     ''' <summary>
     ''' The interface sheet's rules: a customer missing from the catalogue or whose number does not match
-    ''' its RFC stops the check with Save off; a branch that does not exist stops the saving.
+    ''' its RFC stops the check with Save off; a branch or a series that does not exist stops the saving,
+    ''' and saving again once the series exists stores the folio saved before it once.
     ''' </summary>
     <Fact>
     Public Sub InterfaceSheetWithUnknownCustomerOrBranchIsRefused()
-        DalvatixTests.NewSerie(Tag, New CLS_Book().GetId("eFact_Operaciones"))
+        Dim bookId As Integer = DalvatixTests.NewSerie(Tag, New CLS_Book().GetId("eFact_Operaciones")).BookId
         Dim rfc As String = "REF" & Tag & "D4"
         Dim number As Integer = Customer(rfc)
         Dim sucursal As Integer = Branch()
@@ -299,6 +300,14 @@ Public Class ImportScreensTests
         Dim said As List(Of String) = Click(screen, "SaveBarButtonItem")
         Assert.Equal(String.Format(": Sucursal ( {0} ) no existe en F@cturak, se interrumpió el Proceso.", sucursal + 1000), said(0))
         Assert.Empty(PreInvoices(New CLS_SerieBAL().GetSeriesBySerie(Tag).BookId, rfc))
+
+        Dim other As Object() = InterfaceLine(2, sucursal, number, rfc, 2, "Dos")
+        other(1) = "Z" & Tag
+        Click(screen, "ImportBarButtonItem", Workbook("serie.xls", "Facturas", InterfaceLine(1, sucursal, number, rfc, 1, "Uno"), other))
+        Assert.Equal(String.Format(": Serie ( Z{0} ) no existe en F@cturak, se interrumpió el Proceso.", Tag), Click(screen, "SaveBarButtonItem")(0))
+        DalvatixTests.NewSerie("Z" & Tag, bookId)
+        Click(screen, "SaveBarButtonItem")
+        Assert.Equal({"Uno", "Dos"}, PreInvoices(bookId, rfc).Select(Function(o) o.Detalle(0).Descripcion))
     End Sub
 
 End Class
