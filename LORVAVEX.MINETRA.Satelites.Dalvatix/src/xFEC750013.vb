@@ -234,6 +234,9 @@ Public Class xFEC750013
                     ' "12".
                     row("ID") = row(0).ToString.Trim()
                 End If
+                ' A folio no longer in the grid was saved by an earlier click and is not saved
+                ' again.
+                If FolioRows(FileExcel, row("ID")).Length = 0 Then row("Procesado") = 1
             Next
 
             For Each importRow As DataRow In dt.Rows
@@ -272,7 +275,7 @@ Public Class xFEC750013
                             newOpInfo.Sucursal = branchBAL.GetSucursal(rows(0)(2))
 
                             ' Throwing stops the whole save. Folios before this one have already
-                            ' gone through Save.
+                            ' gone through Save and left the grid.
                             If newOpInfo.Sucursal Is Nothing Then
                                 System.Windows.Forms.MessageBox.Show("Sucursal ( " & rows(0)(2) & " ) no existe en F@cturak, se interrumpió el Proceso.", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 ' The exception has no message, so the caller's box shows only its
@@ -335,6 +338,11 @@ Public Class xFEC750013
                         Dim opeBAL As New CLS_OperacionBAL
                         ' num_doc identifies the saved operation for the IsPaid update below.
                         Dim num_doc As Integer = opeBAL.Save(serInfo, newOpInfo)
+                        ' The saved folio leaves the grid, so saving again after a later folio fails
+                        ' does not store it twice.
+                        For Each rowOld As DataRow In FolioRows(FileExcel, importRow("ID"))
+                            dtFILES.Rows.Remove(rowOld)
+                        Next
 
                         Dim book As New CoreFoundation.eBook.BusinessLayer.CLS_Book
                         Dim bookInfo As CoreFoundation.eBook.EntityObjects.CLS_BookInfo = book.GetBook(serInfo.BookId)
@@ -363,6 +371,10 @@ Public Class xFEC750013
             dtFILES.Rows.Remove(rowOld)
         Next
     End Sub
+
+    Private Function FolioRows(ByVal FileExcel As String, ByVal Folio As Object) As DataRow()
+        Return dtFILES.Select(String.Format("{0}='{1}' AND Folio = {2}", "FileExcel", FileExcel.Replace("'", "''"), Val(Folio)))
+    End Function
 
     ''' <summary>
     ''' Returns the cell text. The Is test compares references, so both branches give back the same
