@@ -374,6 +374,9 @@ Public Class xFEC780010
                 ' ID is the trimmed text of column 0, the folio, and is the key used to group
                 ' rows.
                 If dtDetail.Columns.Contains("ID") Then dr.Item("ID") = dr(0).ToString.Trim
+                ' A folio no longer in the grid was saved by an earlier click and is not saved
+                ' again.
+                If FolioRows(FileExcel, dr.Item("ID")).Length = 0 Then dr.Item("Procesado") = 1
             Next
 
             ' *****************************************************
@@ -423,7 +426,7 @@ Public Class xFEC780010
                             Dim cSucursal As New BusinessLayer.CLS_SucursalBAL
                             Operacion.Sucursal = cSucursal.GetSucursal(rowsFIND(0).Item(2))
                             ' A missing branch stops the whole save through the exception; the
-                            ' rows of the files not yet saved stay loaded so the user can retry.
+                            ' rows of the folios not yet saved stay loaded so the user can retry.
                             If Operacion.Sucursal Is Nothing Then
                                 MessageBox.Show("Sucursal ( " & rowsFIND(0).Item(2) & " ) no existe en F@cturak, se interrumpió el Proceso.", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 Throw New Exception()
@@ -494,8 +497,12 @@ Public Class xFEC780010
                         '**************************************************************************
                         operacionBal = New CLS_OperacionBAL
                         ' Each folio is saved as soon as it is built, so an error on a later folio
-                        ' leaves the earlier ones already stored.
+                        ' leaves the earlier ones already stored; they leave the grid, so saving
+                        ' again does not store them twice.
                         iNew_Doc = operacionBal.Save(Serie, Operacion)
+                        For Each drOld As DataRow In FolioRows(FileExcel, dr.Item("ID"))
+                            dtFILES.Rows.Remove(drOld)
+                        Next
                     End If
                 End If
             Next
@@ -510,6 +517,10 @@ Public Class xFEC780010
             dtFILES.Rows.Remove(drOld)
         Next
     End Sub
+
+    Private Function FolioRows(ByVal FileExcel As String, ByVal Folio As Object) As DataRow()
+        Return dtFILES.Select(String.Format("{0}='{1}' AND Folio = {2}", "FileExcel", FileExcel.Replace("'", "''"), Val(Folio)))
+    End Function
 
     Private Function verifyCell(ByVal field As String) As Object
         If field Is String.Empty Then
