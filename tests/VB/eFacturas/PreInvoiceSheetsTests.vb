@@ -214,13 +214,17 @@ Public Class PreInvoiceSheetsTests
     End Sub
 
     ''' <summary>
-    ''' [EXL_TMP]'s refusals: a folio of a series that does not exist stops the saving; a file that is
-    ''' no workbook closes the screen with its message.
+    ''' [EXL_TMP]'s refusals: a folio of a series that does not exist stops the saving, and saving again
+    ''' once the series exists stores the folio saved before it once; a file that is no workbook closes
+    ''' the screen with its message.
     ''' </summary>
     <Fact>
     Public Sub InterfaceTmpSheetWithUnknownSeriesOrNoWorkbookIsRefused()
         Dim rfc As String = "TMX" & Tag & "D4"
-        Dim file As String = Sheet("tmp.xls", 21, Line(1, Branch(), Customer(rfc), rfc, 1, "A"))
+        Dim sucursal As Integer = Branch()
+        Dim number As Integer = Customer(rfc)
+        Dim bookId As Integer = DalvatixTests.NewSerie("K" & Tag, New CLS_Book().GetId("eFact_Operaciones")).BookId
+        Dim file As String = Sheet("tmp.xls", 21, Line(1, sucursal, number, rfc, 1, "A", New Dictionary(Of Integer, Object) From {{1, "K" & Tag}}), Line(2, sucursal, number, rfc, 1, "B"))
         Dim broken As String = IO.Path.Combine(Folder, "roto.xls")
         IO.File.WriteAllText(broken, "no es un libro")
         Dim closed As Boolean
@@ -229,11 +233,14 @@ Public Class PreInvoiceSheetsTests
             look:=Sub(screen)
                       Member(Of BarItem)(screen, "ImportBarButtonItem").PerformClick()
                       Member(Of BarItem)(screen, "SaveBarButtonItem").PerformClick()
+                      DalvatixTests.NewSerie(Tag, bookId)
+                      Member(Of BarItem)(screen, "SaveBarButtonItem").PerformClick()
                       Member(Of BarItem)(screen, "ImportBarButtonItem").PerformClick()
                       closed = Not screen.Visible
                   End Sub)
 
         Assert.Contains(String.Format(": Serie ( {0} ) no existe en F@cturak, se interrumpió el Proceso.", Tag), said)
+        Assert.Equal({"A", "B"}, PreInvoices(bookId, rfc).Select(Function(o) o.Detalle(0).Identificacion))
         Assert.True(said.Any(Function(m) m.StartsWith(": ReadFileData: ")), String.Join(" | ", said))
         Assert.True(closed)
     End Sub
