@@ -275,7 +275,8 @@ Public Class PreInvoiceSheetsTests
 
     ''' <summary>
     ''' [EXL_2018]: the sheets of two imports are both saved, not the sheet refused before them; a sheet
-    ''' imported after saving (its folio as text, a blank description) is saved too.
+    ''' imported after saving (its folio as text, a blank description) is saved too, its folio once when
+    ''' the next folio's series, missing, stops the saving and the saving is done again once it exists.
     ''' </summary>
     <Fact>
     Public Sub Interface2018SheetsOfTwoImportsAreSavedButNotARefusedOne()
@@ -288,17 +289,19 @@ Public Class PreInvoiceSheetsTests
         Dim later As Dictionary(Of Integer, Object) = Line(3, sucursal, number, rfc, 3, "C", New Dictionary(Of Integer, Object) From {{0, "03"}})
         later.Remove(18)
         Dim files As String() = {Sheet("mal.xls", 22, Line(8, sucursal, number, rfc, 1, "X"), Line(9, sucursal, number + 1000, rfc, 1, "Y")),
-            Sheet("uno.xls", 22, Line(1, sucursal, number, rfc, 1, "A")), Sheet("dos.xls", 22, Line(2, sucursal, number, rfc, 2, "B")), Sheet("tres.xls", 22, later)}
+            Sheet("uno.xls", 22, Line(1, sucursal, number, rfc, 1, "A")), Sheet("dos.xls", 22, Line(2, sucursal, number, rfc, 2, "B")), Sheet("tres.xls", 22, later, Line(4, sucursal, number, rfc, 4, "D", New Dictionary(Of Integer, Object) From {{1, "Z" & Tag}}))}
 
         Answering(AddressOf Member(Of BarItem)(Main, "ImportacionFacturasExcelInterfase2018BButtonItm").PerformClick, files,
             look:=Sub(screen)
                       For Each item As String In {"ImportBarButtonItem", "ImportBarButtonItem", "ImportBarButtonItem", "SaveBarButtonItem", "ImportBarButtonItem", "SaveBarButtonItem"}
                           Member(Of BarItem)(screen, item).PerformClick()
                       Next
+                      DalvatixTests.NewSerie("Z" & Tag, serie.BookId)
+                      Member(Of BarItem)(screen, "SaveBarButtonItem").PerformClick()
                   End Sub)
 
         Dim ops As List(Of CLS_OperacionInfo) = PreInvoices(serie.BookId, rfc)
-        Assert.Equal({"A", "B", "C"}, ops.Select(Function(o) o.Detalle(0).Identificacion))
+        Assert.Equal({"A", "B", "C", "D"}, ops.Select(Function(o) o.Detalle(0).Identificacion))
         Assert.Equal("SIN DESCRIPCION", ops(2).Detalle(0).Descripcion)
     End Sub
 
