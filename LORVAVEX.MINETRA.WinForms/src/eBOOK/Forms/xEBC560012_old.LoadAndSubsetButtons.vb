@@ -205,8 +205,9 @@ Namespace eBook.Forms
                     SubSetGridView.RefreshData()
 
                     ' Records that the current user has viewed the listed documents in the
-                    ' signature history. It only runs when the grid has rows after the refresh.
-                    If SubSetGridView.RowCount > 0 Then
+                    ' signature history. It only runs when the grid has rows after the refresh and a
+                    ' signing cycle is loaded; a failure here is shown.
+                    If SubSetGridView.RowCount > 0 AndAlso m_CicloFirmasInfo IsNot Nothing Then
                         Dim sIniciales As String = gUsuario.Iniciales
                         Dim iGrupoFirmanteId As Integer = 0
                         Dim objCLSFIrmaDeDocumento As New CLS_FIrmaDeDocumento
@@ -359,6 +360,7 @@ Namespace eBook.Forms
                                 Throw New Exception("No existen grupos firmantes asociados a este ciclo")
                             End If
                         Catch ex As Exception
+                            MessageBox.Show(String.Format("EventsBarButtonItem_ItemClick: {0}", ex.Message))
                         End Try
                     End If
 
