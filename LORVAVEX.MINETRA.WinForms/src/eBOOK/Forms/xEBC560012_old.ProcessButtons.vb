@@ -182,7 +182,7 @@ Partial Public Class xEBC560012_old
                 If Not m_CicloFirmasInfo Is Nothing Then
                     If m_CicloFirmasInfo.ActivarFirmaLote Then
                         Dim bCrear_Matricula As Boolean = False
-                        Dim oMat As New CLS_MatriculaInfo
+                        Dim oMat As CLS_MatriculaInfo = Nothing
                         Dim oMat_BAL As New CLS_MatriculaBAL
 
                         Dim oGF As New CLS_GruposFirmantesInfo
@@ -228,7 +228,8 @@ Partial Public Class xEBC560012_old
                             oGF = oGF_BAL.GetEntityObject(GrupoFirmanteId)
                             If Not oGF Is Nothing Then
                                 oMat = oMat_BAL.GetMatriculas(oGF.Clave)
-
+                            Else
+                                Throw New Exception("El usuario no pertenece a ningún grupo firmante del ciclo de firma.")
                             End If
                             If oMat Is Nothing Then
                                 If MessageBox.Show(String.Format("No se encontró una serie asociada a este grupo firmante,{1}es necesario contar con una serie para poder continuar el proceso de firma por lotes{1}¿Desea generar la serie [{0}] y asociarla a este grupo firmante?", oGF.Clave, vbNewLine), "Información", MessageBoxButtons.OKCancel, MessageBoxIcon.Information) = DialogResult.OK Then
