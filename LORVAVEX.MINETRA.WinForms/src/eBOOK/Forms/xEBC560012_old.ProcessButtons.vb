@@ -197,6 +197,8 @@ Partial Public Class xEBC560012_old
                             oGF = oGF_BAL.GetEntityObject(GrupoFirmanteId)
                             If Not oGF Is Nothing Then
                                 oPasosFlujoDeTrabajoInfo = oPasosFlujoDeTrabajoBAL.GetEntityObjectByNumDoc(oGF.PasoFlujoTrabajo)
+                            Else
+                                Throw New Exception("El usuario no pertenece a ningún grupo firmante del ciclo de firma.")
                             End If
                             If Not oPasosFlujoDeTrabajoInfo Is Nothing Then
                                 oMat = oMat_BAL.GetMatriculas(oPasosFlujoDeTrabajoInfo.ClavePaso)
