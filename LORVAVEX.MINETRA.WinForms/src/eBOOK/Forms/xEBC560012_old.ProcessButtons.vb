@@ -110,7 +110,7 @@ Partial Public Class xEBC560012_old
                             CLS_OptionTypeInfo.eMinetraElement.Process
                                     ' For these option types only a two-part name=column
                                     ' expression adds a value, keyed by the left name.
-                                    Dim iColumn As String = arrParameters(1).Replace("&", "")
+                                    Dim iColumn As String = If(arrParameters.Length = 2, arrParameters(1).Replace("&", ""), "")
                                     If arrParameters.Length = 2 AndAlso oBook_Document.dtEnc.Columns.Contains(iColumn) Then
                                         oParameters.Add(arrParameters(0), oBook_Document.dtEnc.Rows(0)(iColumn))
                                     End If
