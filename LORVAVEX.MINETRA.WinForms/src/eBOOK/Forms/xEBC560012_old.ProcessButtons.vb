@@ -469,13 +469,16 @@ Partial Public Class xEBC560012_old
 
                                         If expressions IsNot Nothing AndAlso expressions.Count > 0 Then
                                             For Each i As String In expressions
-                                                ' Every ;-separated piece must be name=column. The
-                                                ' name left of the first "=" becomes the key, and
+                                                ' A ;-separated piece without "=", such as the empty
+                                                ' one after a trailing ";", is passed over. Every other
+                                                ' piece is name=column: the name left of the first "="
+                                                ' becomes the key, and
                                                 ' the column right of it supplies the value. For
                                                 ' "ID=&FOLIO;NOM=NOMBRE", key ID gets the FOLIO
                                                 ' value and key NOM gets the NOMBRE value. An "&" in
                                                 ' the column part is stripped and does not change
                                                 ' the key.
+                                                If InStr(i, "=") = 0 Then Continue For
                                                 Dim iParamName As String = i.Substring(0, InStr(i, "=") - 1)
 
                                                 Dim iExpression As String = i.Substring(InStr(i, "="))
