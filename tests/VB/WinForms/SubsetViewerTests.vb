@@ -281,7 +281,8 @@ Public Class SubsetViewerTests
     ''' <summary>
     ''' A process button of the subset runs its stored procedure with the checked rows' values and
     ''' the grid shows what it changed; one whose procedure fails says why, and one clicked once the
-    ''' viewer holds no subset does nothing.
+    ''' viewer holds no subset does nothing. A process of the signer's group on a PreCarga cycle runs
+    ''' on the checked document. Their name=column lists end in ";".
     ''' </summary>
     <Fact>
     Public Sub ProcessButtonRunsItsProcedureOnTheCheckedRows()
@@ -292,7 +293,7 @@ Public Class SubsetViewerTests
         Call New CLS_Button().FindBy(New CLS_ButtonInfo)
         Dim button As Integer = Functions.InsertinBook("iButtons", New List(Of CLS_FieldValues) From {New CLS_FieldValues("IdConfiguracion", subsetId), New CLS_FieldValues("ProgramName", "eBC560012"),
             New CLS_FieldValues("ProgramSectionName", "Consultas"), New CLS_FieldValues("IconPath", ""), New CLS_FieldValues("Prompt", "Marca" & Key),
-            New CLS_FieldValues("MinetraParameters", "@Claves=Clave"), New CLS_FieldValues("ProcessType", CInt(CLS_ButtonInfo.eType.Minetra)),
+            New CLS_FieldValues("MinetraParameters", "@Claves=Clave;"), New CLS_FieldValues("ProcessType", CInt(CLS_ButtonInfo.eType.Minetra)),
             New CLS_FieldValues("MinetraOptionType", CInt(LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_OptionTypeInfo.eMinetraElement.Procedimiento))}, Nothing)
         Using picture As New Drawing.Bitmap(16, 16), icon As New MemoryStream
             picture.Save(icon, Drawing.Imaging.ImageFormat.Png)
@@ -315,6 +316,19 @@ Public Class SubsetViewerTests
         Assert.Empty(WithDialogs(AddressOf failing.PerformClick, Sub(dialog) dialog.Close()))
         Assert.Equal(Cursors.Default, Viewer.Cursor)
         Viewer.SubSet = subset
+
+        Dim cycle As CLS_CicloDeFirmasInfo = NewCycle(CLS_CicloDeFirmasInfo.eTipoDeCiclo.PreCarga, {New Object() {"PRE", 1, "UP"}})
+        Dim grupo As Integer = CInt(New CLS_GruposFirmantesBAL().GetEntityObjects(cycle.Id).Rows(0)("NUM_DOC"))
+        TerminalProcedure()
+        Functions.InsertinBook("iButtons", New List(Of CLS_FieldValues) From {New CLS_FieldValues("IdConfiguracion", grupo), New CLS_FieldValues("ProgramName", "xEBC560000"),
+            New CLS_FieldValues("ProgramSectionName", "Procedimientos"), New CLS_FieldValues("Prompt", "Termina" & Key), New CLS_FieldValues("MinetraParameters", "@Clave=Clave;"),
+            New CLS_FieldValues("ProcessType", CInt(CLS_ButtonInfo.eType.Minetra)), New CLS_FieldValues("MinetraOptionType", CInt(LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_OptionTypeInfo.eMinetraElement.Process))}, Nothing)
+        Viewer.Close()
+        view = OpenOnCycle(cycle, grupo)
+        Check(view, "dos")
+        Dim termina As BarItem = Member(Of DevExpress.XtraBars.Ribbon.RibbonPageGroup)(Viewer, "ProcessesRibbonPageGroup").ItemLinks.Cast(Of BarItemLink)().Single(Function(l) l.Item.Caption = "Termina" & Key).Item
+        Assert.Empty(WithDialogs(AddressOf termina.PerformClick, Sub(dialog) dialog.Close()))
+        Assert.Equal("terminado", Me.Stored("dos")("Email"))
     End Sub
 
     ''' <summary>
@@ -367,10 +381,13 @@ Public Class SubsetViewerTests
 
     ''' <summary>
     ''' A cycle that ends by itself (AutoFinalizaProceso) runs its terminal procedure on every validated
-    ''' document as soon as the viewer opens.
+    ''' document as soon as the viewer opens; a cycle without signer groups says so on opening.
     ''' </summary>
     <Fact>
     Public Sub AutoEndingCycleRunsTheTerminalProcedureOnOpening()
+        Assert.Equal({"EventsBarButtonItem_ItemClick: No existen grupos firmantes asociados a este ciclo"},
+                     WithDialogs(Sub() OpenOnCycle(NewCycle(CLS_CicloDeFirmasInfo.eTipoDeCiclo.Autorizador, {})), Sub(dialog) dialog.Close()))
+        Viewer.Close()
         Dim cycle As CLS_CicloDeFirmasInfo = NewCycle(CLS_CicloDeFirmasInfo.eTipoDeCiclo.Autorizador, {New Object() {"AUT", 1, "UP"}}, TerminalProcedure())
         cycle.AutoFinalizaProceso = True
         OpenOnCycle(cycle)
@@ -396,13 +413,19 @@ Public Class SubsetViewerTests
 
     ''' <summary>
     ''' Firmas Por Lote creates, when asked, the series of the user's group and signs every listed
-    ''' document in that batch.
+    ''' document in that batch; without the user's group it says so, in either kind of cycle.
     ''' </summary>
     <Fact>
     Public Sub BatchSigningCreatesTheGroupsSeriesAndSignsEveryDocument()
         Dim cycle As CLS_CicloDeFirmasInfo = NewCycle(CLS_CicloDeFirmasInfo.eTipoDeCiclo.PreCarga, {New Object() {"LOTE", 1, "UP"}})
         Dim group As Integer = CInt(New CLS_GruposFirmantesBAL().GetEntityObjects(cycle.Id).Rows(0)("NUM_DOC"))
         OpenOnCycle(cycle, group)
+        Viewer.GrupoFirmanteId = 0
+        For Each tipo As CLS_CicloDeFirmasInfo.eTipoDeCiclo In {CLS_CicloDeFirmasInfo.eTipoDeCiclo.FlujoDeTrabajo, CLS_CicloDeFirmasInfo.eTipoDeCiclo.PreCarga}
+            cycle.TipodeCiclo = tipo
+            Assert.Equal({"El usuario no pertenece a ningún grupo firmante del ciclo de firma."}, Click("FirmasPorLoteBarButtonItem"))
+        Next
+        Viewer.GrupoFirmanteId = group
         Dim asked As List(Of String) = Click("FirmasPorLoteBarButtonItem",
                                              Sub(dialog)
                                                  If TypeOf dialog Is xEBD440010 Then
