@@ -214,13 +214,17 @@ Public Class PreInvoiceSheetsTests
     End Sub
 
     ''' <summary>
-    ''' [EXL_TMP]'s refusals: a folio of a series that does not exist stops the saving; a file that is
-    ''' no workbook closes the screen with its message.
+    ''' [EXL_TMP]'s refusals: a folio of a series that does not exist stops the saving, and saving again
+    ''' once the series exists stores the folio saved before it once; a file that is no workbook closes
+    ''' the screen with its message.
     ''' </summary>
     <Fact>
     Public Sub InterfaceTmpSheetWithUnknownSeriesOrNoWorkbookIsRefused()
         Dim rfc As String = "TMX" & Tag & "D4"
-        Dim file As String = Sheet("tmp.xls", 21, Line(1, Branch(), Customer(rfc), rfc, 1, "A"))
+        Dim sucursal As Integer = Branch()
+        Dim number As Integer = Customer(rfc)
+        Dim bookId As Integer = DalvatixTests.NewSerie("K" & Tag, New CLS_Book().GetId("eFact_Operaciones")).BookId
+        Dim file As String = Sheet("tmp.xls", 21, Line(1, sucursal, number, rfc, 1, "A", New Dictionary(Of Integer, Object) From {{1, "K" & Tag}}), Line(2, sucursal, number, rfc, 1, "B"))
         Dim broken As String = IO.Path.Combine(Folder, "roto.xls")
         IO.File.WriteAllText(broken, "no es un libro")
         Dim closed As Boolean
@@ -229,11 +233,14 @@ Public Class PreInvoiceSheetsTests
             look:=Sub(screen)
                       Member(Of BarItem)(screen, "ImportBarButtonItem").PerformClick()
                       Member(Of BarItem)(screen, "SaveBarButtonItem").PerformClick()
+                      DalvatixTests.NewSerie(Tag, bookId)
+                      Member(Of BarItem)(screen, "SaveBarButtonItem").PerformClick()
                       Member(Of BarItem)(screen, "ImportBarButtonItem").PerformClick()
                       closed = Not screen.Visible
                   End Sub)
 
         Assert.Contains(String.Format(": Serie ( {0} ) no existe en F@cturak, se interrumpió el Proceso.", Tag), said)
+        Assert.Equal({"A", "B"}, PreInvoices(bookId, rfc).Select(Function(o) o.Detalle(0).Identificacion))
         Assert.True(said.Any(Function(m) m.StartsWith(": ReadFileData: ")), String.Join(" | ", said))
         Assert.True(closed)
     End Sub
@@ -268,7 +275,8 @@ Public Class PreInvoiceSheetsTests
 
     ''' <summary>
     ''' [EXL_2018]: the sheets of two imports are both saved, not the sheet refused before them; a sheet
-    ''' imported after saving (its folio as text, a blank description) is saved too.
+    ''' imported after saving (its folio as text, a blank description) is saved too, its folio once when
+    ''' the next folio's series, missing, stops the saving and the saving is done again once it exists.
     ''' </summary>
     <Fact>
     Public Sub Interface2018SheetsOfTwoImportsAreSavedButNotARefusedOne()
@@ -281,17 +289,19 @@ Public Class PreInvoiceSheetsTests
         Dim later As Dictionary(Of Integer, Object) = Line(3, sucursal, number, rfc, 3, "C", New Dictionary(Of Integer, Object) From {{0, "03"}})
         later.Remove(18)
         Dim files As String() = {Sheet("mal.xls", 22, Line(8, sucursal, number, rfc, 1, "X"), Line(9, sucursal, number + 1000, rfc, 1, "Y")),
-            Sheet("uno.xls", 22, Line(1, sucursal, number, rfc, 1, "A")), Sheet("dos.xls", 22, Line(2, sucursal, number, rfc, 2, "B")), Sheet("tres.xls", 22, later)}
+            Sheet("uno.xls", 22, Line(1, sucursal, number, rfc, 1, "A")), Sheet("dos.xls", 22, Line(2, sucursal, number, rfc, 2, "B")), Sheet("tres.xls", 22, later, Line(4, sucursal, number, rfc, 4, "D", New Dictionary(Of Integer, Object) From {{1, "Z" & Tag}}))}
 
         Answering(AddressOf Member(Of BarItem)(Main, "ImportacionFacturasExcelInterfase2018BButtonItm").PerformClick, files,
             look:=Sub(screen)
                       For Each item As String In {"ImportBarButtonItem", "ImportBarButtonItem", "ImportBarButtonItem", "SaveBarButtonItem", "ImportBarButtonItem", "SaveBarButtonItem"}
                           Member(Of BarItem)(screen, item).PerformClick()
                       Next
+                      DalvatixTests.NewSerie("Z" & Tag, serie.BookId)
+                      Member(Of BarItem)(screen, "SaveBarButtonItem").PerformClick()
                   End Sub)
 
         Dim ops As List(Of CLS_OperacionInfo) = PreInvoices(serie.BookId, rfc)
-        Assert.Equal({"A", "B", "C"}, ops.Select(Function(o) o.Detalle(0).Identificacion))
+        Assert.Equal({"A", "B", "C", "D"}, ops.Select(Function(o) o.Detalle(0).Identificacion))
         Assert.Equal("SIN DESCRIPCION", ops(2).Detalle(0).Descripcion)
     End Sub
 

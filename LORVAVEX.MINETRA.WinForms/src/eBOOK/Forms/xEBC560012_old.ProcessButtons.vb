@@ -110,7 +110,7 @@ Partial Public Class xEBC560012_old
                             CLS_OptionTypeInfo.eMinetraElement.Process
                                     ' For these option types only a two-part name=column
                                     ' expression adds a value, keyed by the left name.
-                                    Dim iColumn As String = arrParameters(1).Replace("&", "")
+                                    Dim iColumn As String = If(arrParameters.Length = 2, arrParameters(1).Replace("&", ""), "")
                                     If arrParameters.Length = 2 AndAlso oBook_Document.dtEnc.Columns.Contains(iColumn) Then
                                         oParameters.Add(arrParameters(0), oBook_Document.dtEnc.Rows(0)(iColumn))
                                     End If
@@ -182,7 +182,7 @@ Partial Public Class xEBC560012_old
                 If Not m_CicloFirmasInfo Is Nothing Then
                     If m_CicloFirmasInfo.ActivarFirmaLote Then
                         Dim bCrear_Matricula As Boolean = False
-                        Dim oMat As New CLS_MatriculaInfo
+                        Dim oMat As CLS_MatriculaInfo = Nothing
                         Dim oMat_BAL As New CLS_MatriculaBAL
 
                         Dim oGF As New CLS_GruposFirmantesInfo
@@ -197,6 +197,8 @@ Partial Public Class xEBC560012_old
                             oGF = oGF_BAL.GetEntityObject(GrupoFirmanteId)
                             If Not oGF Is Nothing Then
                                 oPasosFlujoDeTrabajoInfo = oPasosFlujoDeTrabajoBAL.GetEntityObjectByNumDoc(oGF.PasoFlujoTrabajo)
+                            Else
+                                Throw New Exception("El usuario no pertenece a ningún grupo firmante del ciclo de firma.")
                             End If
                             If Not oPasosFlujoDeTrabajoInfo Is Nothing Then
                                 oMat = oMat_BAL.GetMatriculas(oPasosFlujoDeTrabajoInfo.ClavePaso)
@@ -228,7 +230,8 @@ Partial Public Class xEBC560012_old
                             oGF = oGF_BAL.GetEntityObject(GrupoFirmanteId)
                             If Not oGF Is Nothing Then
                                 oMat = oMat_BAL.GetMatriculas(oGF.Clave)
-
+                            Else
+                                Throw New Exception("El usuario no pertenece a ningún grupo firmante del ciclo de firma.")
                             End If
                             If oMat Is Nothing Then
                                 If MessageBox.Show(String.Format("No se encontró una serie asociada a este grupo firmante,{1}es necesario contar con una serie para poder continuar el proceso de firma por lotes{1}¿Desea generar la serie [{0}] y asociarla a este grupo firmante?", oGF.Clave, vbNewLine), "Información", MessageBoxButtons.OKCancel, MessageBoxIcon.Information) = DialogResult.OK Then
@@ -466,13 +469,16 @@ Partial Public Class xEBC560012_old
 
                                         If expressions IsNot Nothing AndAlso expressions.Count > 0 Then
                                             For Each i As String In expressions
-                                                ' Every ;-separated piece must be name=column. The
-                                                ' name left of the first "=" becomes the key, and
+                                                ' A ;-separated piece without "=", such as the empty
+                                                ' one after a trailing ";", is passed over. Every other
+                                                ' piece is name=column: the name left of the first "="
+                                                ' becomes the key, and
                                                 ' the column right of it supplies the value. For
                                                 ' "ID=&FOLIO;NOM=NOMBRE", key ID gets the FOLIO
                                                 ' value and key NOM gets the NOMBRE value. An "&" in
                                                 ' the column part is stripped and does not change
                                                 ' the key.
+                                                If InStr(i, "=") = 0 Then Continue For
                                                 Dim iParamName As String = i.Substring(0, InStr(i, "=") - 1)
 
                                                 Dim iExpression As String = i.Substring(InStr(i, "="))
